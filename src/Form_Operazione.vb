@@ -1,0 +1,21 @@
+Partial Public Class Form_Operazione
+    Dim m1, m2 As Long
+    Dim ret, ret50 As Size
+    Dim font_tmp As Font
+    Dim string_format As StringFormat
+    Dim layout_rect As Rectangle
+    Dim bmpImg As Bitmap
+    Dim tmp_x, tmp_y As Int16
+
+    Private Sub Form_Operazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        m1 = 9999
+        m2 = 999
+
+        ' Centre text horizontally but pin it to the top of its layout rectangle.
+        string_format.Alignment = StringAlignment.Center
+        string_format.LineAlignment = StringAlignment.Near
+
+        img()
+
+    End Sub
+End Class

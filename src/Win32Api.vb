@@ -1,0 +1,29 @@
+Module Win32Api
+    Declare Auto Function GetForegroundWindow Lib "user32" () As IntPtr
+    Declare Auto Function SetForegroundWindow Lib "user32" (ByVal hwnd As IntPtr) As Integer
+    Declare Auto Function GetWindowThreadProcessId Lib "user32" (ByVal hwnd As IntPtr, ByRef lpdwProcessID As Integer) As Integer
+
+    Public Function GetWT(ByVal hWnd As IntPtr) As String
+        Dim processID As Integer = 0
+        ' The returned thread ID is ignored; only the process ID is used.
+        GetWindowThreadProcessId(hWnd, processID)
+
+        ' Zero means the handle did not identify a window.
+        If processID = 0 Then
+            Return ""
+        End If
+
+        Dim P As Process = Process.GetProcessById(processID)
+        If P Is Nothing Then
+            Return ""
+        End If
+
+        ' Upper case lets callers compare process names regardless of case.
+        Return UCase(P.ProcessName)
+    End Function
+
+End Module
+'---------------------------------------------------------------------
+'Win32API.vb
+'Contiene la dichiarazione delle API Windows.
+'---------------------------------------------------------------------

@@ -1,0 +1,52 @@
+Partial Public Class main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Tzoom_piu As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Tzoom_meno As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Tzoom_100 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CB_zoom As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents B_pag_meno As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CB_pag As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents B_pag_piu As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_pag_Add As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_pag_modo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TB_pro As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TB_shell As System.Windows.Forms.ToolStripButton
+    Friend WithEvents EsportazioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GestionePagineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EliminaPaginaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents A4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents A3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents A4ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents A3PaysageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AltroFormatoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Lock_off As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Lock_on As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpzioniPDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_img As System.Windows.Forms.Button
+    Friend WithEvents T_Lince As System.Windows.Forms.Button
+    Friend WithEvents T_B As System.Windows.Forms.Button
+    Friend WithEvents T_tabel As System.Windows.Forms.Button
+    Friend WithEvents T_fun As System.Windows.Forms.Button
+    Friend WithEvents T_IRM As System.Windows.Forms.Button
+    Friend WithEvents MathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KernelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SintesiVocaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TB_tts As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents MStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SmallToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MediumToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BigToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolb1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tool_layers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tool_alignment_middle As System.Windows.Forms.ToolStripMenuItem
+End Class
