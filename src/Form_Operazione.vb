@@ -18,4 +18,16 @@ Partial Public Class Form_Operazione
         img()
 
     End Sub
+
+    ''' <summary>
+    ''' Draws the operation m1 over m2 centred in the PictureBox, as Form_Nodo previews its picture.
+    ''' </summary>
+    Sub img()
+        bmpImg = New Bitmap(PictureBox.Width, PictureBox.Height)
+        layout_rect = New Rectangle(0, 0, PictureBox.Width, PictureBox.Height)
+        Using grfx As Graphics = Graphics.FromImage(bmpImg)
+            grfx.DrawString(m1 & vbCrLf & m2, PictureBox.Font, Brushes.Black, layout_rect, string_format)
+        End Using
+        PictureBox.Image = bmpImg
+    End Sub
 End Class

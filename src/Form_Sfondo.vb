@@ -5,6 +5,8 @@
 Public Class Form_Sfondo
     Public conf As class_conf
     Private tmp_str_col As String
+    Public nodo_b As Color = Color.FromArgb(60, 60, 60)
+    Public nodo_s As Color = Color.FromArgb(206, 231, 255)
     Private Sub Form_Sfondo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim tmp_str As String
         tmp_str = conf.getConf("nodo_b")

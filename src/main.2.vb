@@ -64,7 +64,7 @@ Partial Public Class main
 
         Me.InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
+        If Thread.CurrentThread.GetApartmentState <> ApartmentState.STA Then Thread.CurrentThread.TrySetApartmentState(ApartmentState.STA)
 
         ' Catches exceptions on the UI thread as well as any left unhandled in the application
         ' domain.

@@ -53,12 +53,12 @@ Public Class shell
         ' 4) = "info".
         Select Case os
             Case "Unix"
-                If Right(TextBox.Text, 1) = vbLf Then
+                If Strings.Right(TextBox.Text, 1) = vbLf Then
                     SycAppendText(rand(Mid(TextBox.Text, offlen + 1, Len(TextBox.Text) - offlen - 1)))
                     SycAppendText("> ")
                 End If
             Case Else
-                If Right(TextBox.Text, 2) = vbCrLf Then
+                If Strings.Right(TextBox.Text, 2) = vbCrLf Then
                     SycAppendText(rand(Mid(TextBox.Text, offlen + 1, Len(TextBox.Text) - offlen - 2)))
                     SycAppendText("> ")
                 End If

@@ -1,7 +1,5 @@
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
-Imports Interop
-Imports Interop.SpeechLib
 ''' <summary>
 ''' Box element with up to three stacked parts: title, body text and an optional picture. Position
 ''' is kept as two canvas corners, loca_x1..loca_y2. The screen position is worked out on every draw
