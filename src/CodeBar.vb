@@ -228,8 +228,8 @@ Public Class CodeBar
         ' middle guard pattern
         sBarCode = sBarCode & CStr("01010")
 
-        ' Take the Last 7 Numbers and encode them All using the C Table
-        For j As Integer = 7 To m_BarcodeText.Length - 1
+        ' Take digits 7 to 11, then the check digit below, and encode them All using the C Table
+        For j As Integer = 7 To 11
             sBarCode = sBarCode & Tables(Val(m_BarcodeText.Chars(j))).EAN13_TabC
         Next
 
@@ -370,7 +370,7 @@ Public Class CodeBar
                 ' *************************************************
                 ' INST: Letra R
                 ' *************************************************
-                Case "R" : tmp_gui = tmp_gui & "111100011"
+                Case "R" : tmp_gui = tmp_gui & "011111001"
                 ' *************************************************
                 ' INST: Letra S
                 ' *************************************************

@@ -31,7 +31,7 @@ Public Class Form_barcode
 
         If (tmp_enco = "EAN-13") Then
             cb_code.SelectedIndex = 0
-            tmp_gui = tmpCodeBar.EAN13_getBar(tmp_codebar)
+            If tmp_codebar <> "" Then tmp_gui = tmpCodeBar.EAN13_getBar(tmp_codebar)
         End If
         ' This compares with "Code39" without a space, unlike the list item; an unmatched value
         ' selects nothing and leaves tmp_gui as it was.
@@ -50,6 +50,7 @@ Public Class Form_barcode
     Private Sub B_ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ok.Click
         end_bool = True
         tmp_codebar = TB_code.Text
+        tmp_enco = Replace(cb_code.Text, " ", "")
         Me.Close()
     End Sub
 

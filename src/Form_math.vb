@@ -116,16 +116,16 @@ Public Class Form_math
 
 
             ' Ctrl+F adds a fraction, Ctrl+P a power, Ctrl+R a root and Ctrl+G a Greek letter.
-            ' Ctrl+A acts like Esc.
-            If e.KeyValue = 70 Then
+            ' Ctrl+A acts like Esc. KeyCode is read, as Mono's KeyValue keeps the Ctrl bit.
+            If e.KeyCode = 70 Then
                 Rendering("", "Frazione_r")
-            ElseIf e.KeyValue = 80 Then
+            ElseIf e.KeyCode = 80 Then
                 Rendering("", "Potenza_r")
-            ElseIf e.KeyValue = 82 Then
+            ElseIf e.KeyCode = 82 Then
                 Rendering("", "Radice_r")
-            ElseIf e.KeyValue = 65 Then
+            ElseIf e.KeyCode = 65 Then
                 Rendering("", "esc")
-            ElseIf e.KeyValue = 71 Then
+            ElseIf e.KeyCode = 71 Then
                 Dim grec As Form_AlfabetoGreco
                 grec = New Form_AlfabetoGreco
 

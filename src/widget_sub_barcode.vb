@@ -136,11 +136,11 @@ Public Class widget_sub_barcode
             For x As Long = 1 To Len(tmp_gui)
 
                 If Mid(tmp_gui, x, 1) = "1" Then
-                    ' Bars stop 20 pixels above the bottom edge. That band holds the code
+                    ' Bars stop 20 pixels (times zoom) above the bottom edge. That band holds the code
                     ' text, which string_format aligns to the bottom.
-                    g.FillRectangle(Brushes.Black, tmp_x1, zoma_text.Y, tmp_passo, zoma_text.Height - 20)
+                    g.FillRectangle(Brushes.Black, tmp_x1, zoma_text.Y, tmp_passo, zoma_text.Height - 20 * zoom)
                 Else
-                    g.FillRectangle(Brushes.White, tmp_x1, zoma_text.Y, tmp_passo, zoma_text.Height - 20)
+                    g.FillRectangle(Brushes.White, tmp_x1, zoma_text.Y, tmp_passo, zoma_text.Height - 20 * zoom)
                 End If
                 tmp_x1 = tmp_x1 + tmp_passo
 

@@ -394,8 +394,8 @@ Public Class widget_tabella
 
     Public Sub DoubleClick(ByVal x As Long, ByVal y As Long)
         Dim pos_c, pos_r, ar1 As Long
-        x -= loca_x1
-        y -= loca_y1
+        x = (x - loca_x1) * zoma_text.Width / (loca_x2 - loca_x1)
+        y = (y - loca_y1) * zoma_text.Height / (loca_y2 - loca_y1)
         Logger.Log("tabelle", "Double Click " & x & " " & y, 127)
         Dim ce As Cellula
         Dim modific As Short
@@ -403,8 +403,8 @@ Public Class widget_tabella
         Dim ac1 As Long = 0
         Dim sr2 As Long
         ' The cell search uses the size stored in zoma_text by the last draw, so the table must
-        ' have been drawn first. A point on a divider or outside every cell leaves pos_c and pos_r
-        ' at 0, which targets cell 0, 0.
+        ' have been drawn first; x and y above are scaled to that size. A point on a divider or
+        ' outside every cell leaves pos_c and pos_r at 0, which targets cell 0, 0.
         For i As Long = 0 To Arr_c.Count
             If i = Arr_c.Count Then
                 sc2 = zoma_text.Width
