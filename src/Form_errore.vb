@@ -31,7 +31,6 @@ Public Class Form_errore
         ' The checkbox starts checked, so by default the dialog only closes and the program goes
         ' on; unchecked, End stops the whole process.
         If ChkContinua.Checked Then
-            Me.Dispose()
             Me.Close()
         Else
             End
@@ -53,7 +52,6 @@ Public Class Form_errore
     ''' </summary>
     Private Sub invia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles invia.Click
         If ChkContinua.Checked Then
-            Me.Dispose()
             Me.Close()
         Else
             End

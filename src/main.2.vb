@@ -35,6 +35,8 @@ Partial Public Class main
 
         path_file = New class_path
         conf = New class_conf(path_file)
+        ' The site's address can be pointed elsewhere (e.g. a stand-in on this machine) by the setting url.
+        url = conf.getConf_deuf("url", url)
         tmp_sta = New Class_versioning(conf)
 
         storico = New Class_Storico()
