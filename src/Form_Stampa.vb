@@ -78,6 +78,8 @@ Public Class Form_Stampa
             End If
 
         Next
+        ' Mono paints each new item before its check is set, so the list is repainted.
+        clb1.Invalidate()
         clb1.SelectedIndex = 0
         load_bool = False
     End Sub
@@ -85,7 +87,11 @@ Public Class Form_Stampa
         If Print() = -1 Then
             Exit Sub
         End If
+        ' Under Mono the preview leaves its own controller on the document, so Stampa after a
+        ' preview would print nothing; the printer's controller is put back.
+        Dim pc As PrintController = PrintDocument.PrintController
         PrintPreviewDialog.ShowDialog()
+        PrintDocument.PrintController = pc
     End Sub
     Private Sub PrintToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripButton.Click
         PrintDialog.AllowPrintToFile = False

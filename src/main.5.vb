@@ -545,6 +545,8 @@ Partial Public Class main
 #Region "export"
 
     Private Sub EsportazioneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EsportazioneToolStripMenuItem.Click
+        SelectClear()
+
         Dim f_esp As New class_Esportazione
         f_esp.root_pag = root_pag
         f_esp.ext()
