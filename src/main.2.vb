@@ -55,8 +55,8 @@ Partial Public Class main
         pag_w = 130
 
         ' The returned values are discarded; the calls only read conf with these defaults.
-        conf.getConf_deuf("mwm", "100")
-        conf.getConf_deuf("mhm", "30")
+        conf.getConf_deuf("mws", "100")
+        conf.getConf_deuf("mhs", "30")
         conf.getConf_deuf("mwm", "120")
         conf.getConf_deuf("mhm", "40")
         conf.getConf_deuf("mwb", "160")

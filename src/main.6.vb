@@ -91,8 +91,8 @@ Partial Public Class main
 
     Private Sub SmallToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SmallToolStripMenuItem.Click
         Dim tmp_h As Long, tmp_w As Long
-        tmp_w = valT(conf.getConf_deuf("mwm", "100"))
-        tmp_h = valT(conf.getConf_deuf("mhm", "30"))
+        tmp_w = valT(conf.getConf_deuf("mws", "100"))
+        tmp_h = valT(conf.getConf_deuf("mhs", "30"))
         ArrRendering(tmp_h, tmp_w)
         Me.Visible = True
         rendering()

@@ -12,7 +12,7 @@ Public Class thumbtack
 	Public t As Long
 	Public flag As Decimal = 0
 	Public Sub apri(ByVal tmp As String)
-		tmp = tmpcif.AES_Decrypt(tmp, "")
+		tmp = tmpcif.AES_Decrypt(tmp, "<AES_KEY>")
 		id = Mid(tmp, 1, 4)
 		data = Mid(tmp, 5, 22)
     Dim culture_en_US As New System.Globalization.CultureInfo("en-US")
@@ -23,6 +23,7 @@ Public Class thumbtack
 		l1 = Mid(tmp, 35, 4)
 		l2 = Mid(tmp, 39, 2)
 		label2 = Mid(tmp, 41, l1)
+		exUnix = label2
 		label1 = Mid(tmp, 41 + l1, l2)
 	End Sub
 	Function salva() As String

@@ -1,0 +1,117 @@
+Public Class ConfTests
+
+    ' A document wired as main.NuovoFoglio wires it.
+    Private Function Documento(ByVal p As class_path, ByVal conf As class_conf, ByVal fonts As class_fonts, ByVal imgs As Class_Images, ByVal tts As SintesiVocale) As file_pagina
+        Dim doc As New file_pagina
+        doc.getConf(conf)
+        doc.tts = tts
+        doc.file_Images = imgs
+        doc.file_font = fonts
+        doc.path_file = p
+        Return doc
+    End Function
+
+    <Fact>
+    Public Sub TwoPageDocumentSavedAsTxtOpensBackTheSame()
+        Dim p As New class_path
+        Dim conf As New class_conf(p)
+        Dim fonts As New class_fonts
+        Dim imgs As New Class_Images(p)
+        imgs.conf = conf
+        Dim tts As New SintesiVocale
+        Dim doc = Documento(p, conf, fonts, imgs, tts)
+
+        Dim t As New widget_text With {.tts = tts, .conf = conf, .font_c = fonts}
+        t.Nuovo("Ciao" & If(os = "Unix", vbLf, vbCrLf) & "mondo")
+        t.text_hash = fonts.NewFont("Arial", 14)
+        doc.obj_widget.Add(t)
+
+        Dim png = Path.Combine(Path.GetTempPath(), "conf_test.png")
+        Using b As New Bitmap(40, 20)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        Dim i As New widget_Images With {.file_Images = imgs}
+        i.Nuovo(imgs.nuova_img_path(png))
+        doc.obj_widget.Add(i)
+
+        Dim n As New widget_Nodo With {.tts = tts, .conf = conf, .tmp_Font = fonts, .file_Images = imgs}
+        n.Nuovo("Titolo")
+        n.Text_t = "Corpo del nodo"
+        doc.obj_widget.Add(n)
+
+        Dim tl As New widget_sub_timeline With {.tts = tts, .conf = conf, .loca_x1 = 100, .loca_y1 = 400, .loca_x2 = 500, .loca_y2 = 410}
+        For Each anno In {"1815", "1915"}
+            tl.Arr_thumbtack.Add(New thumbtack With {.data = "**********" & anno.PadRight(12, "*"c), .label1 = "1-Gennaio-" & anno, .exUnix = (CLng(anno) - 2000) * 31536000})
+        Next
+        tl.Arr_thumbtack(0).flag = 0
+        tl.Arr_thumbtack(1).flag = 1
+        doc.obj_widget.Add(tl)
+
+        Dim lk As New widget_Link With {.tts = tts, .conf = conf, .obj_widget = doc.obj_widget}
+        lk.Nuovo((n.loca_x1 + n.loca_x2) \ 2, (n.loca_y1 + n.loca_y2) \ 2, 500, 405)
+        doc.obj_widget.Add(lk)
+
+        doc.add_pag()
+        Dim tb As New widget_tabella With {.tts = tts, .file_Images = imgs, .color_br = Color.Red, .color_sf = Color.White}
+        doc.obj_widget.Add(tb)
+        Dim st As New widget_sub_tabella With {.tts = tts, .conf = conf}
+        st.Nuovo(50, 60, 0, 0)
+        doc.obj_widget.Add(st)
+        Dim m As New widget_math With {.tts = tts, .conf = conf, .file_Images = imgs, .loca_x1 = 10, .loca_y1 = 10, .loca_x2 = 200, .loca_y2 = 50, .Size_m = 15}
+        m.ArrMain.Add(New Latino_r("x"))
+        doc.obj_widget.Add(m)
+
+        Dim file = Path.Combine(Path.GetTempPath(), "conf_test.txt")
+        doc.salva(file)
+
+        fonts.Clear()
+        Dim back = Documento(p, conf, fonts, imgs, tts)
+        Assert.False(back.apri(file))
+        Assert.Equal(2L, back.totale_pagine)
+        Dim d1 As String = "", d2 As String = "", l As Long, a As New ArrayList
+        For pg = 0 To 1
+            Dim prima As ArrayList = doc.ArrPagina(pg).obj, dopo As ArrayList = back.ArrPagina(pg).obj
+            Assert.Equal(prima.Cast(Of Object).Select(Function(w) w.GetType.Name), dopo.Cast(Of Object).Select(Function(w) w.GetType.Name))
+            For w = 0 To prima.Count - 1
+                prima(w).salva(d1, l, a)
+                dopo(w).salva(d2, l, a)
+                ' widget_text writes back the colour fields it keeps unread, so only the start is compared.
+                Assert.StartsWith(d1, d2)
+            Next
+        Next
+        Dim pin As thumbtack = back.ArrPagina(0).obj(3).Arr_thumbtack(1)
+        Assert.Equal("1-Gennaio-1915", pin.label1)
+        Assert.Equal(tl.Arr_thumbtack(1).exUnix, pin.exUnix)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSurviveANewClassConf()
+        Dim p As New class_path
+        Dim conf As New class_conf(p)
+        conf.setConf("logo", "off")
+        conf.setConf("mws", "77")
+        Dim conf2 As New class_conf(p)
+        Assert.Equal("off", conf2.getConf("logo"))
+        Assert.Equal("77", conf2.getConf_deuf("mws", "100"))
+        Assert.Equal("", conf2.getConf("nessuna"))
+        Assert.Contains("logo=off", conf2.ListConf)
+    End Sub
+
+    <Fact>
+    Public Sub CipherRoundTripAndBarcodePayload()
+        Dim c As New Class_Cifrario
+        Assert.Equal("testo à", c.AES_Decrypt(c.AES_Encrypt("testo à", "k"), "k"))
+        Assert.Equal("", c.AES_Decrypt("non base64!", "k"))
+        Assert.Equal("riga", c.Dec("riga"))
+
+        Dim bc As New widget_sub_barcode
+        Dim payload = c.AES_Encrypt("EAN-13" & "4006381333931", bc.keypwd)
+        Assert.Equal(44, payload.Length)
+        Dim rec = ChrW(22) & "ID" & bc.ID & ChrW(20) & ChrW(22) & "TT" & "0044" & payload & ChrW(20)
+        bc.apri(rec, rec.Length)
+        Dim d As String = "", l As Long
+        bc.salva(d, l, New ArrayList)
+        Dim tt = d.Substring(d.IndexOf(ChrW(22) & "TT") + 7, 44)
+        Assert.Equal("EAN-134006381333931", c.AES_Decrypt(tt, bc.keypwd))
+    End Sub
+End Class
