@@ -417,7 +417,8 @@ Module ModuleExterne
 
                 If pri Or sec Then q = q & t
 
-            Else
+            ElseIf t <> vbNullChar Then
+                ' The vbNullChar that strsub gives for an empty input is not text.
                 q = q & t
             End If
 

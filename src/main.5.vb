@@ -361,6 +361,10 @@ Partial Public Class main
     End Sub
 
 
+    Private Sub b_Pausa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_Pausa.Click
+        tts.Pausa_tts()
+    End Sub
+
     Private Sub tts_End_tts() Handles tts.End_tts
         flag_play = False
         rendering()

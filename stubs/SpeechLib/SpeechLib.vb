@@ -69,15 +69,20 @@ Namespace SpeechLib
             tick.Enabled = False
         End Sub
 
+        ' As with SAPI's COM events, an error thrown by a listener goes back to the voice and is
+        ' dropped, and the reading goes on.
         Private Sub tick_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tick.Tick
-            If n < words.Count Then
-                RaiseEvent Word(stream, words(n).Index, words(n).Index, words(n).Length)
-                n += 1
-            Else
-                tick.Enabled = False
-                n += 1
-                RaiseEvent EndStream(stream, 0)
-            End If
+            Try
+                If n < words.Count Then
+                    n += 1
+                    RaiseEvent Word(stream, words(n - 1).Index, words(n - 1).Index, words(n - 1).Length)
+                Else
+                    tick.Enabled = False
+                    n += 1
+                    RaiseEvent EndStream(stream, 0)
+                End If
+            Catch
+            End Try
         End Sub
     End Class
 End Namespace
