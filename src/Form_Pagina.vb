@@ -25,7 +25,8 @@ Public Class Form_Pagina
     End Sub
 
     ''' <summary>
-    ''' Rebuilds the list box from Arr and resets tmp_max_pag to the page count.
+    ''' Rebuilds the list box from Arr. tmp_max_pag is not reset here, so a page added after a
+    ''' deletion still gets a label no other page has.
     ''' </summary>
     Public Sub refrech()
         LB_pag.Items.Clear()
@@ -39,7 +40,6 @@ Public Class Form_Pagina
                 End If
             Next
         Next
-        tmp_max_pag = Arr.Count
     End Sub
 
     Private Sub B_A_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_A.Click

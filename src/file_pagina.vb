@@ -102,7 +102,8 @@ Public Class file_pagina
 
     ''' <summary>
     ''' Inserts at list index numero, so the new page comes right after page numero and becomes
-    ''' current. Example: with 3 pages, add_preview(1) puts it at position 2 and its pag is 4.
+    ''' current. Example: with 3 pages, add_preview(1) puts it at position 2 and its pag is 2; every
+    ''' pag is renumbered to its list position, as del_pag, salva and Form_Pagina expect.
     ''' </summary>
     Public Sub add_preview(ByVal numero As Long)
 
@@ -111,6 +112,7 @@ Public Class file_pagina
         tmpPagina = New pagina
         tmpPagina.pag = totale_pagine
         ArrPagina.Insert(numero, tmpPagina)
+        For i As Long = 0 To ArrPagina.Count - 1 : ArrPagina.Item(i).pag = i + 1 : Next
 
         obj_foglio = ArrPagina.Item(corrente_pagine - 1).obj_foglio
         obj_widget = ArrPagina.Item(corrente_pagine - 1).obj
@@ -127,6 +129,7 @@ Public Class file_pagina
         tmpPagina = New pagina
         tmpPagina.pag = totale_pagine
         ArrPagina.Insert(numero - 1, tmpPagina)
+        For i As Long = 0 To ArrPagina.Count - 1 : ArrPagina.Item(i).pag = i + 1 : Next
 
         obj_foglio = ArrPagina.Item(corrente_pagine - 1).obj_foglio
         obj_widget = ArrPagina.Item(corrente_pagine - 1).obj

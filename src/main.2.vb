@@ -124,7 +124,7 @@ Partial Public Class main
 
         boot_rendering = False
         boot_load = True
-        rendering()
+        main_SizeChanged()
 
         rand_icon(Tool1.Location.X, Tool1.Location.Y + Tool1.Size.Height)
 
@@ -254,6 +254,7 @@ Partial Public Class main
         t = DateTime.Now - start
         ' Full render time, logged at level 32.
         Logger.Log("rendering ", "full: " & t.TotalMilliseconds & " ms", 32)
+        preview()
 
     End Sub
 
@@ -285,7 +286,7 @@ Partial Public Class main
         End If
 
         If os = "Unix" Then
-            PictureBox.Size = New Size(Me.Width - off_x_box - 18 - 8, Me.Height - off_y_box - 18 - 26)
+            PictureBox.Size = New Size(Me.Width - off_x_box - 18 - 8 - IIf(tool_pag_w = 0, 0, tool_pag_w + 18), Me.Height - off_y_box - 18 - 26)
         End If
 
         VScrollBar.Location = New Point(PictureBox.Size.Width + off_x_box, off_y_box)

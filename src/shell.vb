@@ -121,7 +121,7 @@ Public Class shell
 
             p = Process.GetCurrentProcess
             out &= "ID : " & p.Id & vbCrLf
-            For Each cid As Process In Process.GetProcesses()
+            For Each cid As Process In Process.GetProcessesByName(p.ProcessName)
                 If p.ProcessName = cid.ProcessName Then
                     ' The Id is padded to ten digits, so 1234 shows as 0000001234.
                     out &= Format(cid.Id, "0000000000") & " " & cid.Id & " " & cid.ProcessName & vbCrLf
