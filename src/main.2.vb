@@ -35,6 +35,8 @@ Partial Public Class main
 
         path_file = New class_path
         conf = New class_conf(path_file)
+        ' The site's address can be pointed elsewhere (e.g. a stand-in on this machine) by the setting url.
+        url = conf.getConf_deuf("url", url)
         tmp_sta = New Class_versioning(conf)
 
         storico = New Class_Storico()
@@ -55,8 +57,8 @@ Partial Public Class main
         pag_w = 130
 
         ' The returned values are discarded; the calls only read conf with these defaults.
-        conf.getConf_deuf("mwm", "100")
-        conf.getConf_deuf("mhm", "30")
+        conf.getConf_deuf("mws", "100")
+        conf.getConf_deuf("mhs", "30")
         conf.getConf_deuf("mwm", "120")
         conf.getConf_deuf("mhm", "40")
         conf.getConf_deuf("mwb", "160")
@@ -124,7 +126,7 @@ Partial Public Class main
 
         boot_rendering = False
         boot_load = True
-        rendering()
+        main_SizeChanged()
 
         rand_icon(Tool1.Location.X, Tool1.Location.Y + Tool1.Size.Height)
 
@@ -254,6 +256,7 @@ Partial Public Class main
         t = DateTime.Now - start
         ' Full render time, logged at level 32.
         Logger.Log("rendering ", "full: " & t.TotalMilliseconds & " ms", 32)
+        preview()
 
     End Sub
 
@@ -285,7 +288,7 @@ Partial Public Class main
         End If
 
         If os = "Unix" Then
-            PictureBox.Size = New Size(Me.Width - off_x_box - 18 - 8, Me.Height - off_y_box - 18 - 26)
+            PictureBox.Size = New Size(Me.Width - off_x_box - 18 - 8 - IIf(tool_pag_w = 0, 0, tool_pag_w + 18), Me.Height - off_y_box - 18 - 26)
         End If
 
         VScrollBar.Location = New Point(PictureBox.Size.Width + off_x_box, off_y_box)

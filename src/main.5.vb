@@ -361,6 +361,10 @@ Partial Public Class main
     End Sub
 
 
+    Private Sub b_Pausa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_Pausa.Click
+        tts.Pausa_tts()
+    End Sub
+
     Private Sub tts_End_tts() Handles tts.End_tts
         flag_play = False
         rendering()
@@ -545,6 +549,8 @@ Partial Public Class main
 #Region "export"
 
     Private Sub EsportazioneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EsportazioneToolStripMenuItem.Click
+        SelectClear()
+
         Dim f_esp As New class_Esportazione
         f_esp.root_pag = root_pag
         f_esp.ext()
