@@ -59,7 +59,8 @@ Public Class ClassPDF
 
     Public Sub NewPDF(ByVal o As Char, ByVal s As String)
         ' Only counters, the cross-reference map, pages, images and fonts are reset. ArrFile,
-        ' metadata and srt_data carry into the next document. o and s are not read here.
+        ' metadata and srt_data carry into the next document. o and s give the page tree's box.
+        def_o = str_for(o, s, 0, 0)
         CROSS_TABLE = 0
         num_pag = 0
         CROSS.Clear()
@@ -671,13 +672,13 @@ Public Class ClassPDF
             Next
             tmp_file.Write("trailer" & ControlChars.CrLf)
             tmp_file.Write("<<" & ControlChars.CrLf)
-            tmp_file.Write("/Size " & n_obj & ControlChars.CrLf)
+            tmp_file.Write("/Size " & n_obj + 1 & ControlChars.CrLf)
             tmp_file.Write("/Root " & obj_root & " 0 R" & ControlChars.CrLf)
             tmp_file.Write("/Info " & obj_info & " 0 R" & ControlChars.CrLf)
 
             tmp_file.Write(">>" & ControlChars.CrLf)
             tmp_file.Write("startxref" & ControlChars.CrLf)
-            tmp_file.Write(CROSS_TABLE + 2 & ControlChars.CrLf)
+            tmp_file.Write(CROSS_TABLE & ControlChars.CrLf)
             tmp_file.Write("%%EOF" & ControlChars.CrLf)
 
             tmp_file.Flush()
@@ -781,7 +782,7 @@ Public Class ClassPDF
     End Function
 
     ''' <summary>
-    ''' /Length is Len(s) in characters. The CrLf after s is the end-of-line before endstream and is
+    ''' /Length is the byte count of s. The CrLf after s is the end-of-line before endstream and is
     ''' not counted.
     ''' </summary>
     Public Function Write_data(ByVal n_obj As Long, ByRef w As StreamWriter, ByVal s As String) As Long
@@ -789,21 +790,21 @@ Public Class ClassPDF
         tmp_str = n_obj.ToString
         tmp_str = tmp_str & " 0 obj" & ControlChars.CrLf
         tmp_str = tmp_str & "<<" & ControlChars.CrLf
-        tmp_str = tmp_str & "    /Length " & Len(s) & ControlChars.CrLf
+        tmp_str = tmp_str & "    /Length " & System.Text.Encoding.Default.GetByteCount(s) & ControlChars.CrLf
         tmp_str = tmp_str & ">>" & ControlChars.CrLf
         tmp_str = tmp_str & "stream" & ControlChars.CrLf
         tmp_str = tmp_str & s & ControlChars.CrLf
         tmp_str = tmp_str & "endstream" & ControlChars.CrLf
         tmp_str = tmp_str & "endobj" & ControlChars.CrLf & ControlChars.CrLf
-        ' Encoding.Default is the system ANSI code page. Offsets add Len, a character count, so
-        ' they are byte offsets only while every character encodes to one byte.
+        ' Encoding.Default is the system code page (UTF-8 under Mono), so the bytes written, not
+        ' the characters, are returned for the offsets.
         Dim c As Byte() = System.Text.Encoding.Default.GetBytes(tmp_str)
         ' StreamWriter buffers text, so it is flushed before raw bytes go to BaseStream. Without
         ' this, earlier Write calls would land after this object.
         w.Flush()
         w.BaseStream.Write(c, 0, c.Length)
         w.Flush()
-        Return Len(tmp_str)
+        Return c.Length
     End Function
 
     Public Sub Write_obj(ByVal n_obj As Long, ByRef w As StreamWriter, ByVal s As String)

@@ -19,7 +19,18 @@ Public Class EleFile
         Return System.IO.Path.GetFileName(path)
     End Function
 
+    ''' <summary>
+    ''' Writes the object: header, the file's bytes as they are, trailer. Returns the bytes written.
+    ''' </summary>
     Public Function Write(ByRef w As StreamWriter) As Long
-        Return 0
+        Dim b As Byte() = File.ReadAllBytes(path)
+        Dim s As String = obj & " 0 obj" & vbCrLf & "<< /Length " & b.Length & ">>" & vbCrLf & "stream" & vbCrLf
+        Dim e As String = vbCrLf & "endstream" & vbCrLf & "endobj" & vbCrLf & vbCrLf
+        w.Write(s)
+        w.Flush()
+        w.BaseStream.Write(b, 0, b.Length)
+        w.Write(e)
+        w.Flush()
+        Return Len(s) + b.Length + Len(e)
     End Function
 End Class

@@ -25,7 +25,7 @@ Public Class cFont
     ''' <summary>
     ''' Returns only the dictionary, with no object number or obj/endobj lines. With no font
     ''' descriptor or widths, it relies on /BaseFont naming one of the PDF standard fonts. Text maps
-    ''' through WinAnsiEncoding.
+    ''' through WinAnsiEncoding, except Symbol, which keeps its own (Latin letters as Greek).
     ''' </summary>
     Public Function out() As String
 
@@ -34,7 +34,7 @@ Public Class cFont
         tmp = tmp & "    /Type /Font" & vbCrLf
         tmp = tmp & "    /BaseFont /" & font & vbCrLf
         tmp = tmp & "    /Subtype /Type1" & vbCrLf
-        tmp = tmp & "    /Encoding /WinAnsiEncoding" & vbCrLf
+        If font <> "Symbol" Then tmp = tmp & "    /Encoding /WinAnsiEncoding" & vbCrLf
         tmp = tmp & ">>"
         Return tmp
 

@@ -152,14 +152,20 @@ Partial Public Class main
             End If
         End If
 
-        s_tmp = tmp_file.apri()
+        ' The chosen path becomes the document's only once the file is read.
+        Dim tmp_f As New Class_File With {.conf = conf}
+        s_tmp = tmp_f.apri()
 
         ' "-1" means no file was chosen. The current document stays as it was.
         If s_tmp <> "-1" Then
+            Dim tmp_pag As file_pagina = root_pag
             NuovoFoglio()
             If root_pag.apri(s_tmp) = True Then
+                ' A refused file (a PDF made elsewhere) leaves the document and its path as they were.
+                root_pag = tmp_pag
                 rendering()
             Else
+                tmp_file = tmp_f
                 Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
 
                 rendering()
@@ -484,10 +490,11 @@ Partial Public Class main
     Private Sub TBpdf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TBpdf.Click
         Dim tmppath As String
         ' The preview goes into the temp folder under a random 4-character name. The file is
-        ' opened with the system's PDF handler.
+        ' opened with the system's PDF handler (on Unix the desktop opener, xdg-open, named
+        ' outright: Mono's shell execute never hands a file to it).
         tmppath = conf.path_file.path_tmp & "tmp" & RandomStr(4) & ".pdf"
         salva(tmppath)
-        Process.Start(tmppath)
+        If os = "Unix" Then Process.Start("xdg-open", """" & tmppath & """") Else Process.Start(tmppath)
     End Sub
 
     Private Sub OptionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem.Click
@@ -583,7 +590,7 @@ Partial Public Class main
 
 #Region "The help"
     Private Sub IndexToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IndexToolStripMenuItem.Click
-        Process.Start("http://help.example/")
+        If os = "Unix" Then Process.Start("xdg-open", "http://help.example/") Else Process.Start("http://help.example/")
     End Sub
 
     Private Sub TB_tts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_tts.Click
