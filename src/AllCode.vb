@@ -189,12 +189,16 @@ Public Class class_PressePapier
         ElseIf tmp_obj.GetType.Name = "widget_sub_timeline" Then
             tmp = New widget_sub_timeline(tmp_obj)
             Return tmp
+        ElseIf tmp_obj.GetType.Name = "widget_Link" Then
+            tmp = New widget_Link(tmp_obj)
+            Return tmp
         End If
         Return True
     End Function
     Public Sub taglia(ByVal ArrSelect As ArrayList, ByRef ArrWidget As ArrayList)
         If ArrSelect.Count = 0 Then Exit Sub
-
+        ' The caller then takes the selection off the page with Del, which records it in the history.
+        copia(ArrSelect, ArrWidget)
     End Sub
 
 

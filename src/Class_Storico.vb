@@ -106,6 +106,23 @@ Public Class Class_Storico
                         tmp_obj_a.tts = Me.tts
                         tmp_obj_a.tmp_Font = file_font
                         tmp_obj_a.file_Images = Me.file_Images
+                    ElseIf tmp_row_control = "LK" Then
+                        tmp_obj_a = New widget_Link
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
+                        tmp_obj_a.obj_widget = p.obj_widget
+                    ElseIf tmp_row_control = "e1" Then
+                        tmp_obj_a = New widget_sub_timeline
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
+                    ElseIf tmp_row_control = "o1" Then
+                        tmp_obj_a = New widget_sub_barcode
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
+                    ElseIf tmp_row_control = "k0" Then
+                        tmp_obj_a = New widget_sub_tabella
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
                     End If
                     tmp_obj_a.apri(r, Len(r))
                     p.obj_widget.Add(tmp_obj_a)
@@ -234,6 +251,23 @@ ciclo:
                         tmp_obj_a.tts = Me.tts
                         tmp_obj_a.tmp_Font = file_font
                         tmp_obj_a.file_Images = Me.file_Images
+                    ElseIf tmp_row_control = "LK" Then
+                        tmp_obj_a = New widget_Link
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
+                        tmp_obj_a.obj_widget = p.obj_widget
+                    ElseIf tmp_row_control = "e1" Then
+                        tmp_obj_a = New widget_sub_timeline
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
+                    ElseIf tmp_row_control = "o1" Then
+                        tmp_obj_a = New widget_sub_barcode
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
+                    ElseIf tmp_row_control = "k0" Then
+                        tmp_obj_a = New widget_sub_tabella
+                        tmp_obj_a.conf = Me.conf
+                        tmp_obj_a.tts = Me.tts
                     End If
                     tmp_obj_a.apri(r, Len(r))
                     p.obj_widget.Add(tmp_obj_a)

@@ -103,6 +103,7 @@ Partial Public Class main
 
     Private Sub CutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutToolStripMenuItem.Click
         tmp_PressePapier.taglia(ArrSelect, root_pag.obj_widget)
+        Del()
         rendering()
     End Sub
 
@@ -260,7 +261,7 @@ Partial Public Class main
         shell1.ShowDialog()
     End Sub
 
-    Private Sub B_pag_modo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_pag_modo.Click
+    Private Sub B_pag_modo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_pag_modo.Click, GestionePagineToolStripMenuItem.Click
 
         Dim pag_modo As New Form_Pagina
 

@@ -52,7 +52,20 @@ Public Class widget_Link
 
 
     Public Sub New(ByVal clone As widget_Link)
-
+        Me.New()
+        conf = clone.conf
+        tts = clone.tts
+        obj_widget = clone.obj_widget
+        ' As widget_tabella does: the copy is read back from the source's text, and gets its own ID.
+        Dim tmp_str As String = clone.salva_srt()
+        Me.apri(tmp_str, Len(tmp_str))
+        pp_x += 20
+        pp_y += 20
+        loca_x1 += pp_x
+        loca_y1 += pp_y
+        loca_x2 += pp_x
+        loca_y2 += pp_y
+        ID = RandomMD5()
     End Sub
     Public Sub New()
         ID = RandomMD5()
@@ -1285,6 +1298,18 @@ Public Class widget_Link
     Public Sub NewSize(ByVal w As Int64, ByVal h As Int64)
 
     End Sub
+    Public Sub setRectangle(ByVal tmp_rectangle As Rectangle)
+        loca_x1 = tmp_rectangle.X
+        loca_y1 = tmp_rectangle.Y
+        loca_x2 = tmp_rectangle.Width + loca_x1
+        loca_y2 = tmp_rectangle.Height + loca_y1
+    End Sub
+    Public Function getRectangle() As Rectangle
+        Dim a As Int64 = loca_x2 - loca_x1
+        Dim b As Int64 = loca_y2 - loca_y1
+        Dim rc As New Rectangle(loca_x1, loca_y1, a, b)
+        Return rc
+    End Function
 
 
 End Class

@@ -24,7 +24,7 @@ Public Class widget_sub_barcode
     Private fy2 As Long
     Private buff As String
 
-    Public Sub New(ByVal clone As widget_objet)
+    Public Sub New(ByVal clone As widget_sub_barcode)
         ID = RandomMD5()
         SelectPen = New Pen(Color.Black, 1)
         SelectPen.DashStyle = Drawing2D.DashStyle.Dash
@@ -37,6 +37,9 @@ Public Class widget_sub_barcode
         loca_x2 = clone.loca_x2 + pp_x
         loca_y2 = clone.loca_y2 + pp_y
         file_Images = clone.file_Images
+        bar_str = clone.bar_str
+        tmp_gui = clone.tmp_gui
+        tmp_enco = clone.tmp_enco
         string_format.Alignment = StringAlignment.Center
         string_format.LineAlignment = StringAlignment.Far
     End Sub
@@ -439,7 +442,8 @@ Public Class widget_sub_barcode
         tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
         tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
         tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "da" & Format(loca_y2, "0000") & ChrW(20)
+        Dim stmp As String = tmpcif.AES_Encrypt(tmp_enco & bar_str, keypwd)
+        tmp_file &= ChrW(22) & "TT" & Format(Len(stmp), "0000") & stmp & ChrW(20)
         '----------------------------------------------------------
         tmp_file = tmp_file & buff
         Return tmp_file

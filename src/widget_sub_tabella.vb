@@ -17,7 +17,7 @@ Public Class widget_sub_tabella
     ''' Module_info.pp_x and pp_y are shared and grow by 20 on every clone, so copies cascade. The
     ''' first clone is offset 20, the second 40, and so on.
     ''' </summary>
-    Public Sub New(ByVal clone As widget_objet)
+    Public Sub New(ByVal clone As widget_sub_tabella)
         ID = RandomMD5()
         SelectPen.DashStyle = Drawing2D.DashStyle.Dash
         Module_info.pp_x = Module_info.pp_x + 20

@@ -97,6 +97,13 @@ Public Class widget_tabella
         Return ft.flag_s
     End Function
 
+    Public Sub g_preview(ByRef g As Graphics, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal)
+        Dim tmp_select As Boolean = setSelect
+        setSelect = False
+        Me.g(g, off_x, off_y, zoom)
+        setSelect = tmp_select
+    End Sub
+
     Public Sub g(ByRef g As Graphics, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal)
         fx1 = off_x + (loca_x1 * zoom)
         fy1 = off_y + (loca_y1 * zoom)
