@@ -141,7 +141,9 @@ Public Class class_PressePapier
                 tmp.Nuovo(t)
             End If
             Return tmp
-        ElseIf Clipboard.ContainsImage Then
+        ' Under Mono the clipboard reports an image it then cannot give back; the copied widget
+        ' is then cloned below.
+        ElseIf Clipboard.ContainsImage AndAlso Clipboard.GetImage IsNot Nothing Then
             Dim image As Image
             Dim path As String
             Dim s As String

@@ -12,7 +12,7 @@ Public Class thumbtack
 	Public t As Long
 	Public flag As Decimal = 0
 	Public Sub apri(ByVal tmp As String)
-		tmp = tmpcif.AES_Decrypt(tmp, "")
+		tmp = tmpcif.AES_Decrypt(tmp, "<AES_KEY>")
 		id = Mid(tmp, 1, 4)
 		data = Mid(tmp, 5, 22)
     Dim culture_en_US As New System.Globalization.CultureInfo("en-US")

@@ -45,7 +45,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub CopyAndPasteABarcodeKeepsItsCode()
+    Public Sub PastedBarcodeAndTimelineKeepTheirContent()
         Dim f As New main
         f.Show()
         Dim b As New widget_sub_barcode
@@ -61,6 +61,15 @@ Public Class EditTests
         Assert.NotEqual(b.ID, p.ID)
         Dim tt = Function(w As Object) Mid(w.salva_srt, InStr(w.salva_srt, ChrW(22) & "TT"))
         Assert.Equal(tt(b), tt(p))
+
+        Dim t As New widget_sub_timeline
+        t.Arr_thumbtack.Add(New thumbtack With {.label1 = "Pin", .data = New String("*"c, 22)})
+        Pagina(f).obj_widget.Clear()
+        Pagina(f).obj_widget.Add(t)
+        f.All()
+        f.CopyToolStripMenuItem.PerformClick()
+        f.PasteToolStripMenuItem.PerformClick()
+        Assert.Equal("Pin", Pagina(f).obj_widget(1).Arr_thumbtack(0).label1)
         f.Dispose()
     End Sub
 End Class
