@@ -141,7 +141,9 @@ Public Class class_PressePapier
                 tmp.Nuovo(t)
             End If
             Return tmp
-        ElseIf Clipboard.ContainsImage Then
+        ' Under Mono the clipboard reports an image it then cannot give back; the copied widget
+        ' is then cloned below.
+        ElseIf Clipboard.ContainsImage AndAlso Clipboard.GetImage IsNot Nothing Then
             Dim image As Image
             Dim path As String
             Dim s As String
@@ -189,12 +191,16 @@ Public Class class_PressePapier
         ElseIf tmp_obj.GetType.Name = "widget_sub_timeline" Then
             tmp = New widget_sub_timeline(tmp_obj)
             Return tmp
+        ElseIf tmp_obj.GetType.Name = "widget_Link" Then
+            tmp = New widget_Link(tmp_obj)
+            Return tmp
         End If
         Return True
     End Function
     Public Sub taglia(ByVal ArrSelect As ArrayList, ByRef ArrWidget As ArrayList)
         If ArrSelect.Count = 0 Then Exit Sub
-
+        ' The caller then takes the selection off the page with Del, which records it in the history.
+        copia(ArrSelect, ArrWidget)
     End Sub
 
 
