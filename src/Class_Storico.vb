@@ -289,6 +289,8 @@ ciclo:
         ' path is set only by start, avanti or indietro. Before any of those, the delete fails and
         ' the error is swallowed.
         c = 0 ' reset del puntatore storico
+        ' A later input must not copy the deleted file as after an undo or redo.
+        reg = False
         Try
             System.IO.File.Delete(path)
         Catch ex As Exception

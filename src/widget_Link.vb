@@ -1126,10 +1126,11 @@ Public Class widget_Link
             End If
 
             ' "tt" carries a three-digit length before the text, so the field is 3 + 3 + t + 1
-            ' = 7 + t characters; a 12-character label takes 19.
+            ' = 7 + t characters; a 12-character label takes 19. Line breaks are kept as Chr(21),
+            ' as salva writes them, so the record stays on one line of the file.
             If Left(d, 3) = Chr(22) & "tt" Then
                 t = CLng(Mid(d, 4, 3))
-                text = Mid(d, 7, t)
+                text = Replace(Mid(d, 7, t), Chr(21), If(os = "Unix", vbLf, vbCrLf))
                 Ri(d, 7 + t)
                 tmp_f = True
             End If
@@ -1248,7 +1249,7 @@ Public Class widget_Link
         tmp_file &= Chr(22) & "ls" & Format(link_s, "000") & Chr(20)
         tmp_file &= Chr(22) & "lc" & Color2str(link_c) & Chr(20)
 
-        tmp_file &= Chr(22) & "tt" & Format(Len(text), "000") & text & Chr(20)
+        tmp_file &= Chr(22) & "tt" & Format(Len(NormalizzazioneTS(text)), "000") & NormalizzazioneTS(text) & Chr(20)
         tmp_file &= Chr(22) & "ts" & Format(text_s, "000") & Chr(20)
         tmp_file &= Chr(22) & "tc" & Color2str(text_c) & Chr(20)
         tmp_file &= Chr(22) & "tf" & Format(Len(text_f), "00") & text_f & Chr(20)
@@ -1281,7 +1282,7 @@ Public Class widget_Link
         tmp_file &= Chr(22) & "ls" & Format(link_s, "000") & Chr(20)
         tmp_file &= Chr(22) & "lc" & Color2str(link_c) & Chr(20)
 
-        tmp_file &= Chr(22) & "tt" & Format(Len(text), "000") & text & Chr(20)
+        tmp_file &= Chr(22) & "tt" & Format(Len(NormalizzazioneTS(text)), "000") & NormalizzazioneTS(text) & Chr(20)
         tmp_file &= Chr(22) & "ts" & Format(text_s, "000") & Chr(20)
         tmp_file &= Chr(22) & "tc" & Color2str(text_c) & Chr(20)
         tmp_file &= Chr(22) & "tf" & Format(Len(text_f), "00") & text_f & Chr(20)

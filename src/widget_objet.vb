@@ -189,8 +189,8 @@ Public Class widget_objet
         Dim continua As Boolean
         Do
             continua = False
-            ' apri expects the layout written by salva and loops until d is empty, so every field
-            ' left in d must start with one of these five keys.
+            ' apri expects the layout written by salva and loops until d is empty, or until a field
+            ' starts with none of these five keys (such as a negative coordinate, which is 5 wide).
             If Left(d, 3) = ChrW(22) & "ID" Then
                 ' The ID is read as exactly 32 characters. Removing 36 drops the 3-character key,
                 ' the 32-character ID and the ChrW(20) separator.
@@ -221,7 +221,7 @@ Public Class widget_objet
                 Ri(d, 8)
                 continua = True
             End If
-        Loop While 0 <> Len(d)
+        Loop While 0 <> Len(d) And continua
     End Sub
 
     Private tmp_file, buff As String

@@ -85,6 +85,27 @@ Public Class ConfTests
     End Sub
 
     <Fact>
+    Public Sub LinkLabelWithALineBreakComesBackFromTxt()
+        Dim p As New class_path
+        Dim conf As New class_conf(p)
+        Dim imgs As New Class_Images(p)
+        imgs.conf = conf
+        Dim doc = Documento(p, conf, New class_fonts, imgs, New SintesiVocale)
+        Dim lk As New widget_Link With {.conf = conf, .obj_widget = doc.obj_widget}
+        lk.Nuovo(100, 100, 300, 200)
+        lk.text = "prima" & If(os = "Unix", vbLf, vbCrLf) & "seconda"
+        lk.flag_n2 = 1
+        doc.obj_widget.Add(lk)
+        Dim file = Path.Combine(Path.GetTempPath(), "conf_link.txt")
+        doc.salva(file)
+        Dim back = Documento(p, conf, New class_fonts, imgs, New SintesiVocale)
+        back.apri(file)
+        ' The label's line break once split the record over two lines of the file.
+        Assert.Equal(lk.text, back.obj_widget(0).text)
+        Assert.Equal(1, back.obj_widget(0).flag_n2)
+    End Sub
+
+    <Fact>
     Public Sub SettingsSurviveANewClassConf()
         Dim p As New class_path
         Dim conf As New class_conf(p)
