@@ -483,6 +483,9 @@ Public Class file_pagina
             For i = 0 To totale_pagine - 1
                 pdf_doc.AddPage(ArrPagina.Item(i).obj_foglio.fog_ver, ArrPagina.Item(i).obj_foglio.fog_dim)
                 For x = 0 To ArrPagina.Item(i).obj.Count - 1
+                    ' Links and timelines take their PDF geometry from their last paint, so a page not
+                    ' shown since it was opened is painted once here, off screen at zoom 1.
+                    ArrPagina.Item(i).obj.Item(x).g_preview(Graphics.FromImage(New Bitmap(1, 1)), 0, 0, 1)
                     ArrPagina.Item(i).obj.Item(x).PDFout(pdf_doc, ArrPagina.Item(i).obj_foglio)
                 Next
                 ' The page number is drawn only when "numeropag" is "0".
