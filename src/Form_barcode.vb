@@ -48,7 +48,13 @@ Public Class Form_barcode
     End Sub
 
     Private Sub B_ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ok.Click
-        end_bool = True
+        ' EAN-13 is completed and drawn as Generate does it, and a code Generate refuses places nothing.
+        If (cb_code.Text = "EAN-13") Then
+            Call B_gen_Click(sender, e)
+            end_bool = IsNumeric(TB_code.Text)
+        Else
+            end_bool = True
+        End If
         tmp_codebar = TB_code.Text
         tmp_enco = Replace(cb_code.Text, " ", "")
         Me.Close()
@@ -62,7 +68,7 @@ Public Class Form_barcode
             End If
             If Len(TB_code.Text.ToString) < 13 Then
                 Dim tmp_barcode As String = TB_code.Text
-                Dim tmp_integer As Int64 = Convert.ToInt64(tmp_barcode)
+                Dim tmp_integer As Int64 = CLng(tmp_barcode)
                 ' Leading zeros are lost by the Int64 conversion and restored here to 12 digits
                 ' before the check digit is added, e.g. "12345" becomes "000000012345".
                 tmp_barcode = Format(tmp_integer, "000000000000")

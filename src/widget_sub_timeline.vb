@@ -380,9 +380,14 @@ Public Class widget_sub_timeline
         End If
     End Sub
     Public Sub DoubleClick(ByVal x As Long, ByVal y As Long)
-        ' t_zzz is the same list object as Arr_thumbtack, so the assignment below does not change
-        ' which list is used. Font, size and colour are applied only when new_bool is True.
-        Dim t_zzz As ArrayList = Arr_thumbtack
+        ' The dialog edits copies of the pins, made through salva and apri as the clone does, so
+        ' Annulla leaves the pins as they were. Pins, font, size and colour are taken only on OK.
+        Dim t_zzz As New ArrayList
+        For Each t As thumbtack In Arr_thumbtack
+            tmp_thumbtack = New thumbtack
+            tmp_thumbtack.apri(t.salva)
+            t_zzz.Add(tmp_thumbtack)
+        Next
         Dim A As New Form_linea_del_tempo
         A.Arr_temp = t_zzz
         A.tmp_font = tmp_font

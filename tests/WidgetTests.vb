@@ -296,12 +296,31 @@ Public Class WidgetTests
         Assert.Equal({0D, 1D}, pins.Select(Function(p) p.flag))
         Assert.Equal(10L, tl.loca_y2 - tl.loca_y1)
         Dim visto As Integer
+        ' Modifica and Elimina then Annulla leave the pins as they were; Elimina then OK keeps it.
         WhenShown(Of Form_linea_del_tempo)(Sub(d)
             visto = d.ListBox.Items.Count
+            WhenShown(Of Form_date)(Sub(fd)
+                fd.tbAnno.Text = "1800"
+                fd.B_ok.PerformClick()
+            End Sub)
+            d.ListBox.SelectedIndex = 1
+            d.BMod.PerformClick()
+            d.ListBox.SelectedIndex = 0
+            d.Bdel.PerformClick()
             d.B_A.PerformClick()
         End Sub)
         DoubleClick(f, 250, 305)
         Assert.Equal(2, visto)
+        pins = tl.Arr_thumbtack.Cast(Of thumbtack)
+        Assert.Equal({"1-Gennaio-1492", "1-Gennaio-1969"}, pins.Select(Function(p) p.label1))
+        Assert.Equal({0D, 1D}, pins.Select(Function(p) p.flag))
+        WhenShown(Of Form_linea_del_tempo)(Sub(d)
+            d.ListBox.SelectedIndex = 0
+            d.Bdel.PerformClick()
+            d.B_ok.PerformClick()
+        End Sub)
+        DoubleClick(f, 250, 305)
+        Assert.Equal({"1-Gennaio-1969"}, tl.Arr_thumbtack.Cast(Of thumbtack).Select(Function(p) p.label1))
         f.Dispose()
     End Sub
 
@@ -309,17 +328,22 @@ Public Class WidgetTests
     Public Sub BarcodesEan13AndCode39SubTableAndPlainObject()
         Dim f = Avvia()
         Dim refused As String = ""
+        ' A code Generate refuses is not placed by OK either; OK completes a short code as Generate does.
         WhenShown(Of Form_barcode)(Sub(d)
                                        d.TB_code.Text = "12A"
                                        d.B_gen.PerformClick()
                                        refused = d.tmp_gui
+                                       d.B_ok.PerformClick()
+                                   End Sub)
+        Oggetto(f, 1, 100, 100, 300, 180)
+        Assert.Equal(0, Len(refused))
+        Assert.Empty(Pag(f).obj_widget)
+        WhenShown(Of Form_barcode)(Sub(d)
                                        d.TB_code.Text = "400638133393"
-                                       d.B_gen.PerformClick()
                                        d.B_ok.PerformClick()
                                    End Sub)
         Oggetto(f, 1, 100, 100, 300, 180)
         Dim b = Pag(f).obj_widget(0)
-        Assert.Equal(0, Len(refused))
         Assert.Equal("4006381333931", Field(b, "bar_str"))
         Assert.Equal(95, Len(Field(b, "tmp_gui")))
         WhenShown(Of Form_barcode)(Sub(d)
