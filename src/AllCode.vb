@@ -221,6 +221,7 @@ Public Class SintesiVocale
     Private Tono As Short
     Private coretVoce As String
     Private flagSPAI As Boolean
+    Private flagPausa As Boolean
     Public Sub New()
         ' If SAPI cannot start, flagSPAI stays False and every speech method below does nothing.
         ' ArrVoice then holds only the placeholder entry.
@@ -261,6 +262,8 @@ Public Class SintesiVocale
     End Sub
     Public Sub Leggi_tts(ByVal text As String)
         If flagSPAI Then
+            ' SAPI keeps a paused voice paused until Resume, so a paused voice is resumed first.
+            If flagPausa Then Pausa_tts()
             Dim i As Integer
             For i = 0 To Voices.Count - 1
                 ' Voices are matched by their description text. With no match, the voice already
@@ -281,13 +284,16 @@ Public Class SintesiVocale
     End Sub
     Public Sub Stop_tts()
         If flagSPAI Then
+            If flagPausa Then Pausa_tts()
             ' Purging with no text drops everything still queued and ends the current speech.
             voice.Speak(Nothing, SpeechLib.SpeechVoiceSpeakFlags.SVSFPurgeBeforeSpeak)
         End If
     End Sub
     Public Sub Pausa_tts()
+        ' Pressed again, Pausa goes on with the paused reading.
         If flagSPAI Then
-            voice.Pause()
+            If flagPausa Then voice.Resume() Else voice.Pause()
+            flagPausa = Not flagPausa
         End If
     End Sub
     Private Sub voice_EndStream(ByVal StreamNumber As Integer, ByVal StreamPosition As Object) Handles voice.EndStream

@@ -62,41 +62,19 @@ Module ModuleGUI
                 End If
 
             ElseIf x = 0 Then
-                ' Position 0 reaches from 10 px left of the first character to its X plus half the
-                ' width of the second character.
+                ' Position 0 reaches from 10 px left of the first character to its middle.
                 List.Add(New System.Drawing.CharacterRange(0, 1))
-                List.Add(New System.Drawing.CharacterRange(1, 1))
                 s.SetMeasurableCharacterRanges(List.ToArray)
                 Region = g.MeasureCharacterRanges(text, f, b, s)
                 initXY1 = System.Drawing.Rectangle.Round(Region(0).GetBounds(g))
-                initXY2 = System.Drawing.Rectangle.Round(Region(1).GetBounds(g))
 
-                If initXY1.X - 10 <= x1 And x1 <= (initXY2.Width / 2.0 + initXY1.X) And initXY1.Y < y1 And y1 < initXY1.Y + initXY1.Height Then
+                If initXY1.X - 10 <= x1 And x1 <= (initXY1.Width / 2.0 + initXY1.X) And initXY1.Y < y1 And y1 < initXY1.Y + initXY1.Height Then
                     p1 = 0
                     l1c1 = True
                 End If
 
-                If initXY1.X - 10 <= x2 And x2 <= (initXY2.Width / 2.0 + initXY1.X) And initXY1.Y < y2 And y2 < initXY1.Y + initXY1.Height Then
+                If initXY1.X - 10 <= x2 And x2 <= (initXY1.Width / 2.0 + initXY1.X) And initXY1.Y < y2 And y2 < initXY1.Y + initXY1.Height Then
                     p2 = 0
-                    l2c2 = True
-                End If
-
-            ElseIf x = (Len(text) - 1) Then
-                ' Position Len-1 is centred on the left edge of the last character, half its width
-                ' on each side.
-                List.Add(New System.Drawing.CharacterRange(x, 1))
-
-                s.SetMeasurableCharacterRanges(List.ToArray)
-                Region = g.MeasureCharacterRanges(text, f, b, s)
-                initXY1 = System.Drawing.Rectangle.Round(Region(0).GetBounds(g))
-
-                If (initXY1.X - initXY1.Width / 2.0) <= x1 And x1 <= (initXY1.Width / 2.0 + initXY1.X) And (initXY1.Y < y1) And y1 < (initXY1.Y + initXY1.Height) Then
-                    p1 = x
-                    l1c1 = True
-                End If
-
-                If (initXY1.X - initXY1.Width / 2.0) <= x2 And x2 <= (initXY1.Width / 2.0 + initXY1.X) And (initXY1.Y < y2) And y2 < (initXY1.Y + initXY1.Height) Then
-                    p2 = x
                     l2c2 = True
                 End If
 
@@ -118,22 +96,22 @@ Module ModuleGUI
                     l2c2 = True
                 End If
             Else
-                ' Middle positions run from half a width left of character x to half the next
-                ' character's width right of its X. For X=40, width 10 and next width 8, the zone
-                ' is 35 to 44.
+                ' The other positions run from the middle of the previous character to the middle
+                ' of character x, so each zone meets the next. For X=40, previous width 10 and width
+                ' 8, the zone is 35 to 44.
+                List.Add(New System.Drawing.CharacterRange(x - 1, 1))
                 List.Add(New System.Drawing.CharacterRange(x, 1))
-                List.Add(New System.Drawing.CharacterRange(x + 1, 1))
                 s.SetMeasurableCharacterRanges(List.ToArray)
                 Region = g.MeasureCharacterRanges(text, f, b, s)
-                initXY1 = System.Drawing.Rectangle.Round(Region(0).GetBounds(g))
-                initXY2 = System.Drawing.Rectangle.Round(Region(1).GetBounds(g))
+                initXY1 = System.Drawing.Rectangle.Round(Region(1).GetBounds(g))
+                initXY2 = System.Drawing.Rectangle.Round(Region(0).GetBounds(g))
 
-                If (initXY1.X - initXY1.Width / 2.0) <= x1 And x1 <= (initXY2.Width / 2.0 + initXY1.X) And (initXY1.Y < y1) And y1 < (initXY1.Y + initXY1.Height) Then
+                If (initXY1.X - initXY2.Width / 2.0) <= x1 And x1 <= (initXY1.Width / 2.0 + initXY1.X) And (initXY1.Y < y1) And y1 < (initXY1.Y + initXY1.Height) Then
                     p1 = x
                     l1c1 = True
                 End If
 
-                If (initXY1.X - initXY1.Width / 2.0) <= x2 And x2 <= (initXY2.Width / 2.0 + initXY1.X) And (initXY1.Y < y2) And y2 < (initXY1.Y + initXY1.Height) Then
+                If (initXY1.X - initXY2.Width / 2.0) <= x2 And x2 <= (initXY1.Width / 2.0 + initXY1.X) And (initXY1.Y < y2) And y2 < (initXY1.Y + initXY1.Height) Then
                     p2 = x
                     l2c2 = True
                 End If

@@ -378,6 +378,10 @@ Partial Public Class main
     End Sub
 
     Private Sub tts_Word_tts(ByVal Position As Long, ByVal Length As Long, ByVal flag As Boolean) Handles tts.Word_tts
+        Logger.Log("rendering ", "TTS: " & Position & " " & Length, Logger.LogLevel.Debug)
+        ' The voice is shared with B_Col, Form_math and the words bar: only the words of main's own
+        ' reading (or its own call with flag True) are marked on the page.
+        If Not flag And Not flag_play Then Exit Sub
         start = DateTime.Now
         ' While this is True, the voice combo boxes do not write their choice to conf.
         boot_rendering = True
@@ -386,8 +390,6 @@ Partial Public Class main
 
         W = PictureBox.Width
         H = PictureBox.Height
-
-        Logger.Log("rendering ", "TTS: " & Position & " " & Length, Logger.LogLevel.Debug)
 
         tmp_off_x = root_pag.obj_foglio.off_x
         tmp_off_y = root_pag.obj_foglio.off_y

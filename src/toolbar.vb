@@ -11,12 +11,14 @@ Public Class toolbar
     Private tmp_txt As String
     ''' <summary>
     ''' Copies the selection of the last foreign foreground window with Ctrl+C, then puts back the
-    ''' earlier clipboard text. Any exception gives "".
+    ''' earlier clipboard text. Where no foreign window is known (no user32), the clipboard is read
+    ''' as it is. Any exception gives "".
     ''' </summary>
     Public Function Clipboard_GetText() As String
         'esegue get testo senza alterare la clipboard
         Try
             Dim a As String = Clipboard.GetText
+            If tmp_ID = IntPtr.Zero Then Return a
             ' A button click leaves the toolbar focused, so the remembered window is brought
             ' forward before the keys are sent.
             SetForegroundWindow(tmp_ID)

@@ -38,26 +38,82 @@ Public Class SpeechTests
         Mouse(f, "OnMouseDown", ink.Left - 3, ink.Top + ink.Height \ 2)
         Mouse(f, "OnMouseUp", ink.Right + 3, ink.Top + ink.Height \ 2)
 
+        ' A reading of B_Col or Form_math, on the same voice, marks nothing on main's page.
+        Field(f, "_tts").Leggi_tts("altro testo letto")
+        Assert.Empty(Lit(f, box))
+
         f.B_paly1.PerformClick()
+        Dim lefts = Lit(f, box)
+        ' Three words, each lit left of the next, then the page is drawn without highlight.
+        Assert.Equal(3, lefts.Count)
+        Assert.True(lefts(0) < lefts(1) AndAlso lefts(1) < lefts(2))
+        f.Dispose()
+    End Sub
+
+    ''' <summary>Left edge of the highlight on each redraw of the page, until one shows none.</summary>
+    Private Shared Function Lit(ByVal f As main, ByVal box As Rectangle) As List(Of Integer)
         Dim lefts As New List(Of Integer)
         Dim shown As Image = f.PictureBox.Image
         Dim until = DateTime.Now.AddSeconds(10)
-        Dim hl As Rectangle
         Do
             Application.DoEvents()
             Threading.Thread.Sleep(10)
             If f.PictureBox.Image IsNot shown Then
                 shown = f.PictureBox.Image
-                hl = Find(shown, box, Function(c) c.ToArgb = Color_Select.ToArgb)
-                If hl.IsEmpty Then Exit Do
+                Dim hl = Find(shown, box, Function(c) c.ToArgb = Color_Select.ToArgb)
+                If hl.IsEmpty Then Return lefts
                 lefts.Add(hl.Left)
             End If
         Loop While DateTime.Now < until
-        ' Three words, each lit left of the next, then the page is drawn without highlight.
-        Assert.Equal(3, lefts.Count)
-        Assert.True(lefts(0) < lefts(1) AndAlso lefts(1) < lefts(2))
-        Assert.True(hl.IsEmpty)
-        f.Dispose()
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub PausaHoldsTheReadingUntilPressedAgainOrLeggiOrStop()
+        Dim tts As New SintesiVocale
+        Dim words = 0
+        AddHandler tts.Word_tts, Sub(p, l, fl) words += 1
+        Dim wait = Sub(n As Integer)
+                       Dim until = DateTime.Now.AddSeconds(3)
+                       Do While words < n AndAlso DateTime.Now < until
+                           Application.DoEvents()
+                           Threading.Thread.Sleep(10)
+                       Loop
+                   End Sub
+        tts.Leggi_tts("uno due tre")
+        tts.Pausa_tts()
+        wait(1)
+        Assert.Equal(0, words)
+        tts.Pausa_tts()
+        wait(3)
+        Assert.Equal(3, words)
+        tts.Pausa_tts()
+        tts.Leggi_tts("quattro")
+        wait(4)
+        Assert.Equal(4, words)
+        tts.Pausa_tts()
+        tts.Stop_tts()
+        tts.Leggi_tts("cinque")
+        wait(5)
+        Assert.Equal(5, words)
+    End Sub
+
+    <Fact>
+    Public Sub DragStartAnywhereAlongTheTextChoosesTheNearestPosition()
+        ' Wide characters followed by narrow ones, where the zones once left gaps that gave 0.
+        Dim text = "WiWmil Wl mmiiWW"
+        Dim g = Graphics.FromImage(New Bitmap(400, 50))
+        Dim fnt As New Font("Arial", 20, GraphicsUnit.Pixel)
+        Dim b As New Rectangle(0, 0, 400, 50)
+        Dim sf As New StringFormat
+        Dim last = 0L, o, l As Long
+        ' Each drag ends left of the text, so its length is the position where it starts.
+        For x = 0 To CInt(g.MeasureString(text, fnt).Width) + 4
+            SelectTxt(x, 12, 0, 12, o, l, text, fnt, sf, b, g)
+            Assert.True(l >= last AndAlso l <= last + 1, "at x " & x & ": " & l & " after " & last)
+            last = l
+        Next
+        Assert.Equal(Len(text), last)
     End Sub
 
     <Fact>
@@ -66,12 +122,14 @@ Public Class SpeechTests
         f.Show()
         Application.DoEvents()
         Dim tick As New Timer With {.Interval = 300}
+        Dim kept As Boolean
         AddHandler tick.Tick, Sub()
                                   tick.Stop()
                                   Dim bar = Application.OpenForms.OfType(Of toolbar).First
-                                  ' An empty clipboard collects nothing.
-                                  Clipboard.Clear()
+                                  ' A clipboard without text collects nothing and is left as it was.
+                                  Clipboard.SetImage(New Bitmap(4, 4))
                                   bar.B_Text.PerformClick()
+                                  kept = Clipboard.ContainsImage
                                   Clipboard.SetText("testo copiato")
                                   bar.B_Text.PerformClick()
                                   Clipboard.SetText("nodo copiato")
@@ -85,6 +143,7 @@ Public Class SpeechTests
         Assert.Equal({"widget_text", "widget_Nodo"}, ws.Cast(Of Object).Select(Function(w) w.GetType.Name).ToArray)
         Assert.Equal("testo copiato", ws(0).get_text)
         Assert.Equal("nodo copiato", ws(1).Titolo_t)
+        Assert.True(kept)
         Assert.True(f.Visible)
         f.Dispose()
     End Sub

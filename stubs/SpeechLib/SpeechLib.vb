@@ -1,7 +1,7 @@
 ' Stand-in for the SAPI speech library (SpeechLib), which this machine lacks. It holds only the
 ' members SintesiVocale calls, makes no sound and offers one voice: Speak returns at once and then,
 ' on the thread that made the voice, raises Word for each word of the text with its position and
-' length, then EndStream.
+' length, then EndStream. As with SAPI, a paused voice stays paused, through any Speak, until Resume.
 Namespace SpeechLib
     Public Enum SpeechVoiceSpeakFlags
         SVSFDefault = 0
@@ -44,6 +44,7 @@ Namespace SpeechLib
         Private words As System.Text.RegularExpressions.MatchCollection
         Private n As Integer
         Private stream As Integer
+        Private paused As Boolean
 
         Public Sub New()
             Voice = GetVoices("", "").Item(0)
@@ -55,34 +56,36 @@ Namespace SpeechLib
 
         Public Function Speak(ByVal Text As String, ByVal Flags As SpeechVoiceSpeakFlags) As Integer
             tick.Enabled = False
+            words = Nothing
             If Text Is Nothing Then Return stream
             stream += 1
             words = System.Text.RegularExpressions.Regex.Matches(Text, "\S+")
             n = 0
             ' Faster rates give shorter words, as a real voice would.
             tick.Interval = Math.Max(20, 200 - Rate * 15)
-            tick.Enabled = True
+            tick.Enabled = Not paused
             Return stream
         End Function
 
         Public Sub Pause()
+            paused = True
             tick.Enabled = False
         End Sub
 
-        ' As with SAPI's COM events, an error thrown by a listener goes back to the voice and is
-        ' dropped, and the reading goes on.
+        Public Sub [Resume]()
+            paused = False
+            tick.Enabled = words IsNot Nothing AndAlso n <= words.Count
+        End Sub
+
         Private Sub tick_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tick.Tick
-            Try
-                If n < words.Count Then
-                    n += 1
-                    RaiseEvent Word(stream, words(n - 1).Index, words(n - 1).Index, words(n - 1).Length)
-                Else
-                    tick.Enabled = False
-                    n += 1
-                    RaiseEvent EndStream(stream, 0)
-                End If
-            Catch
-            End Try
+            If n < words.Count Then
+                n += 1
+                RaiseEvent Word(stream, words(n - 1).Index, words(n - 1).Index, words(n - 1).Length)
+            Else
+                tick.Enabled = False
+                n += 1
+                RaiseEvent EndStream(stream, 0)
+            End If
         End Sub
     End Class
 End Namespace
