@@ -20,7 +20,7 @@ Public Class Form_Opzioni
         If (tb_l_s.Text = "" Or tb_a_s.Text = "" Or tb_l_m.Text = "" Or tb_a_m.Text = "" Or tb_l_b.Text = "" Or tb_a_b.Text = "") Then
             MsgBox("Errer inserimento numero")
         Else
-            If (IsNumeric(tb_l_s.Text) And IsNumeric(tb_a_s.Text) And IsNumeric(tb_l_m.Text) And IsNumeric(tb_a_m.Text) And IsNumeric(tb_l_b.Text) And IsNumeric(tb_a_b.Text)) Then
+            If (Integer.TryParse(tb_l_s.Text, Nothing) And Integer.TryParse(tb_a_s.Text, Nothing) And Integer.TryParse(tb_l_m.Text, Nothing) And Integer.TryParse(tb_a_m.Text, Nothing) And Integer.TryParse(tb_l_b.Text, Nothing) And Integer.TryParse(tb_a_b.Text, Nothing)) Then
                 ' Nothing is saved, author included, unless all six sizes pass; on failure the
                 ' dialog stays open.
                 conf.setConf("mws", Convert.ToInt32(tb_l_s.Text))

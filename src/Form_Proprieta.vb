@@ -35,7 +35,8 @@ Public Class Form_Proprieta
         root_pag.Oggetto = Mid(TB_ogg.Text, 1, 99)
         root_pag.ParoleChiave = Mid(TB_PC.Text, 1, 99)
         root_pag.Autore = Mid(TB_aut.Text, 1, 99)
-        Me.Close()
+        ' OK tells main the document changed; setting it closes the dialog.
+        Me.DialogResult = DialogResult.OK
 
     End Sub
 End Class

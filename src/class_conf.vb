@@ -22,8 +22,9 @@ Public Class class_conf
     End Function
 
     Public Function getConf_deuf(ByVal key As String, ByVal deuf As String) As String
-        If values.ContainsKey(key) Then Return values(key)
-        Return deuf
+        ' A key with no value yet keeps the default, so later readers (Form_Opzioni) see it.
+        If Not values.ContainsKey(key) Then values(key) = deuf
+        Return values(key)
     End Function
 
     Public Sub setConf(ByVal key As String, ByVal value As String)

@@ -318,7 +318,7 @@ Public Class class_fonts
     End Function
 
     Sub Clear()
-        ArrEle.Clear()
+        Arr_fonts.Clear()
     End Sub
 
     'classe per singolo font contenuto nel array

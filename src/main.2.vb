@@ -56,13 +56,14 @@ Partial Public Class main
 
         pag_w = 130
 
-        ' The returned values are discarded; the calls only read conf with these defaults.
+        ' The returned values are discarded; the calls keep the sizes Small, Medium and Big use in conf,
+        ' so Form_Opzioni shows them.
         conf.getConf_deuf("mws", "100")
         conf.getConf_deuf("mhs", "30")
         conf.getConf_deuf("mwm", "120")
         conf.getConf_deuf("mhm", "40")
         conf.getConf_deuf("mwb", "160")
-        conf.getConf_deuf("mhb", "50")
+        conf.getConf_deuf("mhb", "40")
 
         Me.InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.

@@ -175,6 +175,7 @@ Partial Public Class main
 
                     tmpl = ArrSelect.Item(X).ver
                     storico.input(tmpS, ArrSelect.Item(X).ver, root_pag.corrente_pagine, "M"c, ArrSelect.Item(X).t_obj)
+                    flag_sava = True
                 Next
 
             End If

@@ -115,6 +115,7 @@ Partial Public Class main
         If tmp_obj.GetType.Name <> "Boolean" Then
             root_pag.obj_widget.Add(tmp_obj)
             storico.input(tmp_obj.salva_srt, tmp_obj.ver, root_pag.corrente_pagine, "A"c, tmp_obj.t_obj)
+            flag_sava = True
         End If
         rendering()
     End Sub
@@ -160,12 +161,16 @@ Partial Public Class main
         ' "-1" means no file was chosen. The current document stays as it was.
         If s_tmp <> "-1" Then
             Dim tmp_pag As file_pagina = root_pag
+            Dim tmp_fonts As New ArrayList(font_Images.Arr_fonts)
             NuovoFoglio()
             If root_pag.apri(s_tmp) = True Then
-                ' A refused file (a PDF made elsewhere) leaves the document and its path as they were.
+                ' A refused file (a PDF made elsewhere) leaves the document, its fonts and its path as
+                ' they were.
                 root_pag = tmp_pag
+                font_Images.Arr_fonts.AddRange(tmp_fonts)
                 rendering()
             Else
+                flag_sava = False
                 tmp_file = tmp_f
                 Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
 
@@ -241,7 +246,8 @@ Partial Public Class main
             If flag_sava = True Then
                 Dim i_msg As MsgBoxResult = MsgBox("Vuoi salvare?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, SoftName)
                 If i_msg = MsgBoxResult.Yes Then
-
+                    ' salva works only while flag is True, and nuovo has just lowered it.
+                    flag = True
                     salva()
                 End If
             End If
@@ -252,6 +258,7 @@ Partial Public Class main
             Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
 
             NuovoFoglio()
+            flag_sava = False
 
             rendering()
 
@@ -305,7 +312,7 @@ Partial Public Class main
     Private Sub TB_pro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_pro.Click
         Dim pro As New Form_Proprieta()
         pro.root_pag = root_pag
-        pro.ShowDialog()
+        If pro.ShowDialog() = DialogResult.OK Then flag_sava = True
     End Sub
 
 #Region "AddPage"
@@ -572,6 +579,7 @@ Partial Public Class main
 #Region "storico"
     Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoToolStripMenuItem.Click
         storico.indietro(root_pag)
+        flag_sava = True
         rendering()
     End Sub
 
@@ -582,6 +590,7 @@ Partial Public Class main
 
     Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoToolStripMenuItem.Click
         storico.avanti(root_pag)
+        flag_sava = True
         rendering()
     End Sub
 #End Region

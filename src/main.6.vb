@@ -148,6 +148,7 @@ Partial Public Class main
             End If
 
         Next
+        flag_sava = True
     End Sub
 
 #End Region
@@ -168,6 +169,7 @@ Partial Public Class main
             temp_w.Width = temp_h.Width
             ArrSelect(index).setRectangle(temp_w)
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -190,6 +192,7 @@ Partial Public Class main
                 ArrSelect(index).setRectangle(s)
             End If
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -215,6 +218,7 @@ Partial Public Class main
                 ArrSelect(index).setRectangle(s)
             End If
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -230,6 +234,7 @@ Partial Public Class main
             temp_w.Y = temp_h.Y
             ArrSelect(index).setRectangle(temp_w)
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -243,6 +248,7 @@ Partial Public Class main
             temp_w.X = temp_h.X
             ArrSelect(index).setRectangle(temp_w)
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -262,6 +268,7 @@ Partial Public Class main
             s.X = x - s.Width
             ArrSelect(index).setRectangle(s)
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -280,6 +287,7 @@ Partial Public Class main
             s.Y = x - s.Height
             ArrSelect(index).setRectangle(s)
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub
@@ -300,6 +308,7 @@ Partial Public Class main
             s.X = x - s.Width / 2
             ArrSelect(index).setRectangle(s)
         Next
+        flag_sava = True
         Me.Visible = True
         rendering()
     End Sub

@@ -25,6 +25,7 @@ Partial Public Class main
             ArrSelect.Item(k).setRectangle(ts2)
         Next
 
+        flag_sava = True
         Me.Visible = True
         rendering()
 

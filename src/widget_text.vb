@@ -437,6 +437,12 @@ Public Class widget_text
                 Ri(d, 9)
                 impl = True
             End If
+            If Left(d, 3) = "" & Chr(22) & "fr" Or Left(d, 3) = "" & Chr(22) & "fb" Or Left(d, 3) = "" & Chr(22) & "fg" Or Left(d, 3) = "" & Chr(22) & "ft" Then
+                ' One colour channel in three digits: 3 + 3 + 1 = 7. cf, which follows, sets the
+                ' whole colour.
+                Ri(d, 7)
+                impl = True
+            End If
             If Left(d, 3) = "" & Chr(22) & "cf" Then
                 ' The Color2str output is read as exactly 12 characters: 3 + 12 + 1 = 16.
                 ' text_hash must already be set, so fh has to come before cf, which is the order
@@ -447,9 +453,8 @@ Public Class widget_text
             End If
 
 
-            ' Any field not matched above, such as fr, fb, fg and ft written by salva, is copied
-            ' whole up to its Chr(20) separator into buff. salva and salva_srt append buff at the
-            ' end of their output.
+            ' Any field not matched above is copied whole up to its Chr(20) separator into buff. salva
+            ' and salva_srt append buff at the end of their output.
             If impl = False Then
                 Do
                     tmp_char = Left(d, 1)

@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 Public Class ConfTests
 
     ' A document wired as main.NuovoFoglio wires it.
@@ -75,13 +77,19 @@ Public Class ConfTests
             For w = 0 To prima.Count - 1
                 prima(w).salva(d1, l, a)
                 dopo(w).salva(d2, l, a)
-                ' widget_text writes back the colour fields it keeps unread, so only the start is compared.
-                Assert.StartsWith(d1, d2)
+                Assert.Equal(d1, d2)
             Next
         Next
         Dim pin As thumbtack = back.ArrPagina(0).obj(3).Arr_thumbtack(1)
         Assert.Equal("1-Gennaio-1915", pin.label1)
         Assert.Equal(tl.Arr_thumbtack(1).exUnix, pin.exUnix)
+
+        ' Saved again it gives the same file: text-box records and the fonts of the earlier document
+        ' once grew it on each open and save.
+        Dim file2 = Path.Combine(Path.GetTempPath(), "conf_test2.txt")
+        back.salva(file2)
+        Dim senzaData = Function(f As String) Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(f), ChrW(22) & "dm\d+", "")
+        Assert.Equal(senzaData(file), senzaData(file2))
     End Sub
 
     <Fact>
@@ -134,5 +142,103 @@ Public Class ConfTests
         bc.salva(d, l, New ArrayList)
         Dim tt = d.Substring(d.IndexOf(ChrW(22) & "TT") + 7, 44)
         Assert.Equal("EAN-134006381333931", c.AES_Decrypt(tt, bc.keypwd))
+    End Sub
+
+    Private Shared Function Campo(ByVal n As String) As FieldInfo
+        Return GetType(main).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance)
+    End Function
+
+    ' Runs act while a timer answers the first modal window of type T it opens with answer.
+    Private Shared Function Rispondendo(Of T As Form)(ByVal answer As Action(Of T), ByVal act As Action) As Boolean
+        Dim aperto As Boolean = False
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Modal)
+                                If d Is Nothing Then Return
+                                tm.Stop()
+                                aperto = True
+                                answer(d)
+                            End Sub
+        tm.Start()
+        act()
+        tm.Stop()
+        Return aperto
+    End Function
+
+    <Fact>
+    Public Sub OptionsOnAFreshStartShowTheSizesInUseAndRefuseADecimal()
+        Dim xdg = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
+        Dim m As New main
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", xdg)
+        Dim conf As class_conf = Campo("conf").GetValue(m)
+        Dim o As New Form_Opzioni With {.conf = conf}
+        o.Show()
+        Assert.Equal({"100", "30", "120", "40", "160", "40"}, {o.tb_l_s.Text, o.tb_a_s.Text, o.tb_l_m.Text, o.tb_a_m.Text, o.tb_l_b.Text, o.tb_a_b.Text})
+        o.PDF_Autore.Text = "Anna"
+        o.B_ok.PerformClick()
+        Assert.Equal("Anna", New class_conf(conf.path_file).getConf("PDF_Autore"))
+
+        o = New Form_Opzioni With {.conf = conf}
+        o.Show()
+        o.tb_l_s.Text = "90" : o.tb_l_b.Text = "12.5" : o.PDF_Autore.Text = "Bruno"
+        Assert.True(Rispondendo(Of Form)(Sub(d) d.Close(), Sub() o.B_ok.PerformClick()))
+        Assert.Equal("100Anna", conf.getConf("mws") & conf.getConf("PDF_Autore"))
+        o.Dispose()
+        m.Dispose()
+    End Sub
+
+    ' Each change marks the document unsaved, so New and Esci ask; Yes in New saves at once and
+    ' leaves a document that counts as unchanged.
+    <Fact>
+    Public Sub ChangesMarkTheDocumentAndNewSavesThemOnYes()
+        Dim f As New main
+        f.Show()
+        Application.DoEvents()
+        Dim pag As file_pagina = Campo("root_pag").GetValue(f)
+        For Each y In {100, 300}
+            Dim o As New widget_objet
+            o.Nuovo(100, y, 200, y + 50)
+            pag.obj_widget.Add(o)
+        Next
+        Dim fo = pag.obj_foglio
+        Dim mouse = Sub(what As String, x As Integer, y As Integer) GetType(Control).GetMethod(what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.PictureBox, {New MouseEventArgs(MouseButtons.Left, 1, fo.off_x + x * fo.zoom1, fo.off_y + y * fo.zoom1, 0)})
+        Dim passi As New Dictionary(Of String, Action) From {
+            {"drag", Sub()
+                         ' Long after the last click (rendering stamps start), so not a double click.
+                         Campo("start").SetValue(f, Date.MinValue)
+                         mouse("OnMouseDown", 150, 120)
+                         mouse("OnMouseUp", 170, 140)
+                     End Sub},
+            {"Small", Sub() f.SmallToolStripMenuItem.PerformClick()},
+            {"Copiare", Sub() f.tool_resize_horizon.PerformClick()},
+            {"Allineato", Sub() f.tool_alignment_middle.PerformClick()},
+            {"Incolla", Sub()
+                            f.CopyToolStripMenuItem.PerformClick()
+                            f.PasteToolStripMenuItem.PerformClick()
+                        End Sub},
+            {"Annulla", Sub() f.UndoToolStripMenuItem.PerformClick()},
+            {"Ripristina", Sub() f.RedoToolStripMenuItem.PerformClick()},
+            {"Proprieta", Sub() Rispondendo(Of Form_Proprieta)(Sub(d) d.B_ok.PerformClick(), Sub() f.TB_pro.PerformClick())}}
+        For Each p In passi
+            f.All()
+            Campo("flag_sava").SetValue(f, False)
+            p.Value.Invoke()
+            Assert.True(Campo("flag_sava").GetValue(f), p.Key)
+        Next
+
+        Dim file = Path.Combine(Path.GetTempPath(), "conf_nuovo.txt")
+        IO.File.Delete(file)
+        Dim tf = Campo("tmp_file").GetValue(f)
+        tf.GetType.GetField("path", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(tf, file)
+        Dim nuovo = Sub(risposta As String) Assert.True(Rispondendo(Of Form)(Sub(d) d.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = risposta).PerformClick(), Sub() f.NewToolStripMenuItem.PerformClick()))
+        ' Answered at once, well within the second nuovo's Timer1 takes.
+        nuovo("Yes")
+        Assert.Contains(ChrW(22) & "W", IO.File.ReadAllText(file))
+        Assert.False(Campo("flag_sava").GetValue(f))
+        Campo("flag_sava").SetValue(f, True)
+        nuovo("No")
+        Assert.False(Campo("flag_sava").GetValue(f))
+        f.Dispose()
     End Sub
 End Class
