@@ -21,15 +21,20 @@ Public Class pagina
     End Sub
 
     ''' <summary>
-    ''' Each widget's text is followed by Chr(5), and CRLF becomes Chr(7), so the result has no line
-    ''' breaks. For widgets "a" and "b" &amp; vbCrLf &amp; "c" it gives "a" &amp; Chr(5) &amp; "b"
-    ''' &amp; Chr(7) &amp; "c" &amp; Chr(5). No widgets give "".
+    ''' The sheet, then each widget as its type code and its text, each text after its length in 8
+    ''' digits; CRLF becomes Chr(7), so the result has no line breaks. For a text widget "a" it gives
+    ''' the sheet's length and text &amp; "t0" &amp; "00000001a". The history puts a deleted page
+    ''' back from it.
     ''' </summary>
     Public Function salva_srt() As String
         Dim res As String = ""
+        Dim s As String
         Dim t As Long
+        obj_foglio.salva(res, t, Nothing)
+        res = Format(t, "00000000") & res
         For t = 0 To obj.Count - 1
-            res = res & obj(t).salva_srt & Chr(5)
+            s = obj(t).salva_srt
+            res = res & obj(t).t_obj & Format(Len(s), "00000000") & s
         Next
         Return Replace(res, vbCrLf, Chr(7))
     End Function
@@ -109,7 +114,9 @@ Public Class class_PressePapier
         If ArrSelect(0).GetType.Name = "widget_text" Then
             tmp_obj = ArrSelect(0)
             tmp_str = tmp_obj.get_text
-            Clipboard.SetText(tmp_str.ToString)
+            ' Set as a plain string: Mono's SetText leaves a "System.String" format behind that makes
+            ' every later read of text from another program fail.
+            Clipboard.SetDataObject(tmp_str.ToString)
         ElseIf ArrSelect(0).GetType.Name = "widget_Images" Then
             tmp_obj = ArrSelect(0)
             My.Computer.Clipboard.Clear()
@@ -126,42 +133,47 @@ Public Class class_PressePapier
     Private lista As New ArrayList
     Public Function incolla() As Object
         ' Clipboard text is checked before images, and both before tmp_obj, so content copied from
-        ' another program wins over the last copied widget.
-        If Clipboard.ContainsText Then
-            Dim t As String = Clipboard.GetText
-            ' If the clipboard still holds exactly the copied widget's text, the widget is cloned
-            ' and keeps its settings. Otherwise a new widget is built from the plain text.
-            If tmp_obj.GetType.Name = "widget_text" AndAlso tmp_obj.get_text = t Then
-                tmp = New widget_text(tmp_obj)
-            Else
-                tmp = New widget_text
-                tmp.conf = conf
-                tmp.tts = tts
-                tmp.font_c = font_c
-                tmp.Nuovo(t)
+        ' another program wins over the last copied widget. What Mono cannot read (a picture from
+        ' another program) leaves the last copied widget to paste.
+        Try
+            If Clipboard.ContainsText Then
+                Dim t As String = Clipboard.GetText
+                ' If the clipboard still holds exactly the copied widget's text, the widget is cloned
+                ' and keeps its settings. Otherwise a new widget is built from the plain text.
+                If tmp_obj.GetType.Name = "widget_text" AndAlso tmp_obj.get_text = t Then
+                    tmp = New widget_text(tmp_obj)
+                Else
+                    tmp = New widget_text
+                    tmp.conf = conf
+                    tmp.tts = tts
+                    tmp.font_c = font_c
+                    tmp.Nuovo(t)
+                End If
+                Return tmp
+            ' Under Mono the clipboard reports an image it then cannot give back; the copied widget
+            ' is then cloned below.
+            ElseIf Clipboard.ContainsImage AndAlso Clipboard.GetImage IsNot Nothing Then
+                Dim image As Image
+                Dim path As String
+                Dim s As String
+                image = Clipboard.GetImage()
+                ' Every image paste writes a new PNG under the tmp folder with a random name before it
+                ' is registered with img.
+                path = path_file.path_tmp & RandomStr(4, "img") & ".png"
+                image.Save(path, Imaging.ImageFormat.Png)
+                s = img.nuova_img_path(path)
+                If tmp_obj.GetType.Name = "widget_Images" AndAlso tmp_obj.get_h = s Then
+                    tmp = New widget_Images(tmp_obj)
+                Else
+                    tmp = New widget_Images
+                    tmp.file_Images = img
+                    tmp.Nuovo(s)
+                End If
+                Return tmp
             End If
-            Return tmp
-        ' Under Mono the clipboard reports an image it then cannot give back; the copied widget
-        ' is then cloned below.
-        ElseIf Clipboard.ContainsImage AndAlso Clipboard.GetImage IsNot Nothing Then
-            Dim image As Image
-            Dim path As String
-            Dim s As String
-            image = Clipboard.GetImage()
-            ' Every image paste writes a new PNG under the tmp folder with a random name before it
-            ' is registered with img.
-            path = path_file.path_tmp & RandomStr(4, "img") & ".png"
-            image.Save(path, Imaging.ImageFormat.Png)
-            s = img.nuova_img_path(path)
-            If tmp_obj.GetType.Name = "widget_Images" AndAlso tmp_obj.get_h = s Then
-                tmp = New widget_Images(tmp_obj)
-            Else
-                tmp = New widget_Images
-                tmp.file_Images = img
-                tmp.Nuovo(s)
-            End If
-            Return tmp
-        ElseIf tmp_obj.GetType.Name = "widget_text" Then
+        Catch ex As Exception
+        End Try
+        If tmp_obj.GetType.Name = "widget_text" Then
             tmp = New widget_text(tmp_obj)
             Return tmp
         ElseIf tmp_obj.GetType.Name = "widget_Images" Then

@@ -66,64 +66,15 @@ Public Class Class_Storico
                 reader.Close()
             End Using
             If trovo = True Then
-                If p_ex <> p.corrente_pagine Then
+                If tmp_row_control <> "**" And p_ex <> p.corrente_pagine Then
                     p.set_pag(p_ex)
                 End If
-                ' For a "**" row only the page is switched. c and reg stay as they are.
-                If tmp_row_control = "**" Then GoTo ciclo
-                If ax = "A" Then
-                    If tmp_row_control = "t0" Then
-                        tmp_obj_a = New widget_text
-
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.font_c = Me.file_font
-                    ElseIf tmp_row_control = "i0" Then
-                        tmp_obj_a = New widget_Images
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "m0" Then
-                        tmp_obj_a = New widget_math
-
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "ta" Then
-                        tmp_obj_a = New widget_tabella
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "o0" Then
-                        tmp_obj_a = New widget_objet
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "N1" Then
-                        tmp_obj_a = New widget_Nodo
-
-                        tmp_obj_a.conf = Me.conf
-
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.tmp_Font = file_font
-                        tmp_obj_a.file_Images = Me.file_Images
-                    ElseIf tmp_row_control = "LK" Then
-                        tmp_obj_a = New widget_Link
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.obj_widget = p.obj_widget
-                    ElseIf tmp_row_control = "e1" Then
-                        tmp_obj_a = New widget_sub_timeline
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                    ElseIf tmp_row_control = "o1" Then
-                        tmp_obj_a = New widget_sub_barcode
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                    ElseIf tmp_row_control = "k0" Then
-                        tmp_obj_a = New widget_sub_tabella
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                    End If
+                ' A page row ("**") adds or deletes its page again.
+                If tmp_row_control = "**" Then
+                    If ax = "A" Then p.add_pag(p_ex) Else p.del_pag(p_ex)
+                    c += 1
+                ElseIf ax = "A" Then
+                    crea(tmp_row_control, p)
                     tmp_obj_a.apri(r, Len(r))
                     p.obj_widget.Add(tmp_obj_a)
                     c += 1
@@ -134,6 +85,8 @@ Public Class Class_Storico
                     ' removes only the first match.
                     For t As Long = 0 To p.obj_widget.Count - 1
                         If p.obj_widget(t).ID = id_work Then
+                            ' The row takes the state it replaces: undo and redo swap the two.
+                            riscrivi(c, p.obj_widget(t).salva_srt)
                             p.obj_widget(t).apri(r, Len(r))
 
                         End If
@@ -154,7 +107,6 @@ Public Class Class_Storico
 
                 reg = True
             End If
-ciclo:
         Catch ex As Exception
 
         End Try
@@ -195,12 +147,14 @@ ciclo:
                 reader.Close()
             End Using
             If trovo = True Then
-                If p_ex <> p.corrente_pagine Then
+                If tmp_row_control <> "**" And p_ex <> p.corrente_pagine Then
                     p.set_pag(p_ex)
                 End If
-                If tmp_row_control = "**" Then GoTo ciclo
-
-                If ax = "A" Then
+                ' Undo of a page row deletes the added page, or puts the deleted one back.
+                If tmp_row_control = "**" Then
+                    If ax = "A" Then p.del_pag(p_ex) Else apri_pag(p, p_ex, r)
+                    c -= 1
+                ElseIf ax = "A" Then
                     For t As Long = 0 To p.obj_widget.Count - 1
                         If p.obj_widget(t).ID = id_work Then
                             p.obj_widget.RemoveAt(t)
@@ -212,63 +166,13 @@ ciclo:
 
                     For t As Long = 0 To p.obj_widget.Count - 1
                         If p.obj_widget(t).ID = id_work Then
+                            riscrivi(c - 1, p.obj_widget(t).salva_srt)
                             p.obj_widget(t).apri(r, Len(r))
                         End If
                     Next
                     c -= 1
                 ElseIf ax = "E" Then
-                    If tmp_row_control = "t0" Then
-                        tmp_obj_a = New widget_text
-
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.font_c = Me.file_font
-                    ElseIf tmp_row_control = "i0" Then
-                        tmp_obj_a = New widget_Images
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "m0" Then
-                        tmp_obj_a = New widget_math
-
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "ta" Then
-                        tmp_obj_a = New widget_tabella
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "o0" Then
-                        tmp_obj_a = New widget_objet
-                        tmp_obj_a.file_Images = Me.file_Images
-
-                    ElseIf tmp_row_control = "N1" Then
-                        tmp_obj_a = New widget_Nodo
-
-                        tmp_obj_a.conf = Me.conf
-
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.tmp_Font = file_font
-                        tmp_obj_a.file_Images = Me.file_Images
-                    ElseIf tmp_row_control = "LK" Then
-                        tmp_obj_a = New widget_Link
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                        tmp_obj_a.obj_widget = p.obj_widget
-                    ElseIf tmp_row_control = "e1" Then
-                        tmp_obj_a = New widget_sub_timeline
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                    ElseIf tmp_row_control = "o1" Then
-                        tmp_obj_a = New widget_sub_barcode
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                    ElseIf tmp_row_control = "k0" Then
-                        tmp_obj_a = New widget_sub_tabella
-                        tmp_obj_a.conf = Me.conf
-                        tmp_obj_a.tts = Me.tts
-                    End If
+                    crea(tmp_row_control, p)
                     tmp_obj_a.apri(r, Len(r))
                     p.obj_widget.Add(tmp_obj_a)
                     c -= 1
@@ -277,11 +181,102 @@ ciclo:
 
                 reg = True
             End If
-ciclo:
         Catch ex As Exception
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A new widget of the kind a history row names by its two-character type code, joined to the
+    ''' services it needs.
+    ''' </summary>
+    Private Function crea(ByVal tmp_row_control As String, ByRef p As file_pagina) As Object
+        If tmp_row_control = "t0" Then
+            tmp_obj_a = New widget_text
+
+            tmp_obj_a.conf = Me.conf
+            tmp_obj_a.tts = Me.tts
+            tmp_obj_a.font_c = Me.file_font
+        ElseIf tmp_row_control = "i0" Then
+            tmp_obj_a = New widget_Images
+            tmp_obj_a.file_Images = Me.file_Images
+
+        ElseIf tmp_row_control = "m0" Then
+            tmp_obj_a = New widget_math
+
+            tmp_obj_a.conf = Me.conf
+            tmp_obj_a.tts = Me.tts
+            tmp_obj_a.file_Images = Me.file_Images
+
+        ElseIf tmp_row_control = "ta" Then
+            tmp_obj_a = New widget_tabella
+            tmp_obj_a.tts = Me.tts
+            tmp_obj_a.file_Images = Me.file_Images
+
+        ElseIf tmp_row_control = "o0" Then
+            tmp_obj_a = New widget_objet
+            tmp_obj_a.file_Images = Me.file_Images
+
+        ElseIf tmp_row_control = "N1" Then
+            tmp_obj_a = New widget_Nodo
+
+            tmp_obj_a.conf = Me.conf
+
+            tmp_obj_a.tts = Me.tts
+            tmp_obj_a.tmp_Font = file_font
+            tmp_obj_a.file_Images = Me.file_Images
+        ElseIf tmp_row_control = "LK" Then
+            tmp_obj_a = New widget_Link
+            tmp_obj_a.conf = Me.conf
+            tmp_obj_a.tts = Me.tts
+            tmp_obj_a.obj_widget = p.obj_widget
+        ElseIf tmp_row_control = "e1" Then
+            tmp_obj_a = New widget_sub_timeline
+            tmp_obj_a.conf = Me.conf
+            tmp_obj_a.tts = Me.tts
+        ElseIf tmp_row_control = "o1" Then
+            tmp_obj_a = New widget_sub_barcode
+            tmp_obj_a.conf = Me.conf
+            tmp_obj_a.tts = Me.tts
+        ElseIf tmp_row_control = "k0" Then
+            tmp_obj_a = New widget_sub_tabella
+            tmp_obj_a.conf = Me.conf
+            tmp_obj_a.tts = Me.tts
+        End If
+        Return tmp_obj_a
+    End Function
+
+    ''' <summary>
+    ''' Row n keeps its 23-character head and takes d as its data.
+    ''' </summary>
+    Private Sub riscrivi(ByVal n As Long, ByVal d As String)
+        Dim righe() As String = System.IO.File.ReadAllLines(path, System.Text.Encoding.Default)
+        For i As Long = 0 To UBound(righe)
+            If CLng(Mid(righe(i), 1, 8)) = n Then righe(i) = Mid(righe(i), 1, 23) + d
+        Next
+        System.IO.File.WriteAllLines(path, righe, System.Text.Encoding.Default)
+    End Sub
+
+    ''' <summary>
+    ''' Puts a deleted page back as page n from its row, which pagina.salva_srt wrote: the sheet,
+    ''' then each widget as its type code and its data, each data after its length.
+    ''' </summary>
+    Private Sub apri_pag(ByRef p As file_pagina, ByVal n As Long, ByVal d As String)
+        Dim l As Long
+        d = Replace(d, Chr(7), vbCrLf)
+        p.add_pag(n)
+        l = CLng(Mid(d, 1, 8))
+        p.obj_foglio.apri(Mid(d, 9, l), l)
+        d = Mid(d, 9 + l)
+        Do While d <> ""
+            crea(Mid(d, 1, 2), p)
+            l = CLng(Mid(d, 3, 8))
+            tmp_obj_a.apri(Mid(d, 11, l), l)
+            p.obj_widget.Add(tmp_obj_a)
+            d = Mid(d, 11 + l)
+        Loop
+    End Sub
+
     Public Sub finestra(ByRef p As file_pagina)
 
     End Sub

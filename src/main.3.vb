@@ -27,6 +27,9 @@ Partial Public Class main
         ' Right clicks are ignored before start is touched, so they never affect double-click
         ' timing.
         If e.Button = Windows.Forms.MouseButtons.Right Then Exit Sub
+        ' Ctrl is read from the keyboard: after a dialog opened by a Ctrl shortcut, the Ctrl release
+        ' goes to the dialog and KeyUp never clears bool_Ctrl.
+        bool_Ctrl = (ModifierKeys And Keys.Control) = Keys.Control
         Logger.Log("Select", " Select " & ArrSelect.Count, 32)
         flagMouse = True
         sx = e.X

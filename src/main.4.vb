@@ -25,17 +25,17 @@ Partial Public Class main
 
             I_img = 0
             I_nodo = 0
-            ' These counts cover every widget on the page, not just the selection.
-            For temp_I = 0 To root_pag.obj_widget.Count - 1
-                If root_pag.obj_widget(temp_I).GetType.Name = "widget_Nodo" Then I_nodo = I_nodo + 1
-                If root_pag.obj_widget(temp_I).GetType.Name = "widget_Images" Then I_img = I_img + 1
+            ' These counts cover the selected widgets.
+            For temp_I = 0 To ArrSelect.Count - 1
+                If ArrSelect(temp_I).GetType.Name = "widget_Nodo" Then I_nodo = I_nodo + 1
+                If ArrSelect(temp_I).GetType.Name = "widget_Images" Then I_img = I_img + 1
             Next
 
             SmallToolStripMenuItem.Visible = True
             MediumToolStripMenuItem.Visible = True
             BigToolStripMenuItem.Visible = True
 
-            ' The layers tool is offered only when the page holds no image widgets.
+            ' The layers tool is offered only when no selected widget is an image.
             If I_img = 0 Then tool_layers.Visible = True Else tool_layers.Visible = False
 
             ' Resize and alignment tools need at least two selected widgets.
@@ -73,8 +73,7 @@ Partial Public Class main
                 tool_alignment_left.Visible = True
                 tool_alignment_right.Visible = True
             End If
-            ' Export is offered only when the number of selected widgets equals the number of
-            ' image widgets on the page.
+            ' Export is offered only when every selected widget is an image.
             If ArrSelect.Count = I_img Then
                 toolb3.Visible = True
                 tool_image_export.Visible = True

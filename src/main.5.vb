@@ -478,6 +478,9 @@ Partial Public Class main
     End Sub
 
     Private Sub Lock_off_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lock_off.Click
+        ' A locked page keeps no selection, so nothing can be dragged or deleted.
+        SelectClear()
+        rendering()
         Lock = True
         Lock_off.Visible = False
         Lock_on.Visible = True
@@ -589,8 +592,9 @@ Partial Public Class main
 #Region "Delete Page Attiva"
     Private Sub EliminaPaginaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EliminaPaginaToolStripMenuItem.Click
         ' A deleted page is recorded with version 0 and type "**", which marks it as a whole page
-        ' rather than a widget.
-        storico.input(root_pag.del_pag(CB_pag.Text), 0, CB_pag.Text, "E"c, "**")
+        ' rather than a widget. The only page is kept, del_pag then gives "" and nothing is recorded.
+        Dim s As String = root_pag.del_pag(CB_pag.Text)
+        If s <> "" Then storico.input(s, 0, CB_pag.Text, "E"c, "**")
         rendering_pag()
     End Sub
 #End Region

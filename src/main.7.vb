@@ -235,9 +235,9 @@ Partial Public Class main
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
-            ' With a single page, only "add" is offered, so the last page can never be deleted
-            ' from here.
-            If root_pag.ArrPagina.Count = 1 Then
+            ' With a single page, or a click that picks none, only "add" is offered, so no page is
+            ' deleted from here by mistake.
+            If root_pag.ArrPagina.Count = 1 Or buff_peg = 0 Then
                 add_tool_preview.Visible = True
                 del_tool_preview.Visible = False
             Else

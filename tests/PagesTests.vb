@@ -120,6 +120,20 @@ Public Class PagesTests
         f.tb_toolbar.PerformClick()
         f.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub MargineSopraLeMiniatureNonOffreElimina()
+        Dim f As New main
+        f.Show()
+        f.B_pag_Add.PerformClick()
+        f.tb_toolbar.PerformClick()
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.tool_preview, {New MouseEventArgs(MouseButtons.Right, 1, 50, 5, 0)})
+        Dim offerte = {f.add_tool_preview.Available, f.del_tool_preview.Available}
+        f.previewStrip.Close()
+        f.tb_toolbar.PerformClick()
+        f.Dispose()
+        Assert.Equal({True, False}, offerte)
+    End Sub
 #End Region
 
 #Region "Proprietà del documento"

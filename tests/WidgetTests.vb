@@ -94,6 +94,12 @@ Public Class WidgetTests
         Raise(c, If(su, "OnKeyUp", "OnKeyDown"), New KeyEventArgs(k))
     End Sub
 
+    ''' <summary>Holds or lets go Ctrl in Mono's keyboard state, where the program reads it for a click.</summary>
+    Private Shared Sub Ctrl(ByVal giu As Boolean)
+        Dim kb = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        CType(Field(kb, "key_state_table"), Byte())(Keys.ControlKey) = If(giu, &H80, 0)
+    End Sub
+
     ''' <summary>Picks a kind in the T_IRM chooser, then drags it on the page.</summary>
     Private Shared Sub Oggetto(ByVal f As main, ByVal kind As Integer, ByVal x1 As Long, ByVal y1 As Long, ByVal x2 As Long, ByVal y2 As Long)
         WhenShown(Of Form_AddOgg)(Sub(d)
@@ -125,9 +131,9 @@ Public Class WidgetTests
         Dim w = Pag(f).obj_widget, o As widget_objet = w(2)
         Drag(f, 150, 120, 150, 120)
         Assert.Equal({w(0)}, Sel(f).ToArray)
-        Tasto(f, Keys.ControlKey Or Keys.Control)
+        Ctrl(True)
         Drag(f, 350, 120, 350, 120)
-        Tasto(f, Keys.ControlKey, True)
+        Ctrl(False)
         Assert.Equal({w(0), w(1)}, Sel(f).ToArray)
         f.SelectAllToolStripMenuItem.PerformClick()
         Assert.Equal(3, Sel(f).Count)
