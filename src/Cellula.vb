@@ -42,7 +42,8 @@ Public Class Cellula
     End If
 		ac = c
 		ar = r
-		Return f.flag_ok
+		Nuovo = f.flag_ok
+		f.Dispose()
   End Function
   Function modific() As Long
     Dim f As New Form_Tabella_obj
@@ -56,7 +57,8 @@ Public Class Cellula
       immagine = file_Images.get_img(img_h)
       rxy = immagine.Height / immagine.Width
     End If
-    Return f.flag_ok
+    modific = f.flag_ok
+    f.Dispose()
   End Function
 
   Sub g_preview(ByRef g As Graphics, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal)

@@ -241,6 +241,7 @@ Public Class Form_Tabella_obj
         New_form.flag_o = True
 
         New_form.ShowDialog()
+        New_form.Dispose()
         ' The dialog closes after the table editor without copying these edits into tmp_Cellula.
         Me.flag_ok = 2
         Me.Close()

@@ -73,6 +73,7 @@ Public Class Form_linea_del_tempo
             ' The entry is kept only when tmp_annule is set; otherwise the list is unchanged.
             Arr_temp.Add(addtumb.tmp_thumbtack)
         End If
+        addtumb.Dispose()
         Call rand()
         Call cam()
 
@@ -94,6 +95,7 @@ Public Class Form_linea_del_tempo
             End If
 
         End If
+        tmp_tumb.Dispose()
         Call rand()
         Call cam()
 

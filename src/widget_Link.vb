@@ -655,7 +655,7 @@ Public Class widget_Link
         fwf.conf = conf
         fwf.tmp_wl = Me
         fwf.ShowDialog()
-
+        fwf.Dispose()
     End Sub
 
     Public Function tts_text(ByRef flag As Int64) As String

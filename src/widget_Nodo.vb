@@ -215,7 +215,8 @@ Public Class widget_Nodo
             img = file_Images.get_img(img_h)
             rxy = img.Height / img.Width
         End If
-        Return tmp_Form.flag_ok
+        Nuovo = tmp_Form.flag_ok
+        tmp_Form.Dispose()
     End Function
 
     ''' <summary>
@@ -516,6 +517,7 @@ Public Class widget_Nodo
             img = file_Images.get_img(img_h)
             rxy = img.Height / img.Width
         End If
+        tmp_Form.Dispose()
     End Sub
 
 #Region "tts"

@@ -82,7 +82,8 @@ Public Class widget_sub_barcode
         tmp_enco = tmpFBarCode.tmp_enco
         bar_str = tmpFBarCode.tmp_codebar
 
-        Return tmpFBarCode.end_bool
+        Nuovo = tmpFBarCode.end_bool
+        tmpFBarCode.Dispose()
 
     End Function
     '-----------------------------------------------------------------
@@ -323,6 +324,7 @@ Public Class widget_sub_barcode
             bar_str = tmpFBarCode.tmp_codebar
 
         End If
+        tmpFBarCode.Dispose()
     End Sub
     '-----------------------------------------------------------------
     Public Sub apri(ByRef d As String, ByRef l As Long)

@@ -105,6 +105,7 @@ Public Class widget_sub_timeline
         A.ShowDialog()
 
         Nuovo = A.new_bool
+        A.Dispose()
     End Function
     'zone stampe grafiche-----------------------------------------------------------------------------------------------------------
     Private fx1 As Long
@@ -395,6 +396,7 @@ Public Class widget_sub_timeline
             tmp_color = A.tmp_color
             Arr_thumbtack = t_zzz
         End If
+        A.Dispose()
     End Sub
     'imposta file------------------------------------------------------------------------------------------------------------------------
     Public Sub apri(ByRef d As String, ByRef l As Long)

@@ -94,7 +94,8 @@ Public Class widget_tabella
             Arr_r.Add(1 / r * i)
         Next
 
-        Return ft.flag_s
+        Nuovo = ft.flag_s
+        ft.Dispose()
     End Function
 
     Public Sub g_preview(ByRef g As Graphics, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal)
