@@ -480,12 +480,13 @@ Public Class file_pagina
             pdf_doc.NewPDF()
             pdf_doc.getAuthor(conf.getConf("PDF_Autore"))
             pdf_doc.getCreator(SoftName + " " + SoftVer)
+            Dim bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
             For i = 0 To totale_pagine - 1
                 pdf_doc.AddPage(ArrPagina.Item(i).obj_foglio.fog_ver, ArrPagina.Item(i).obj_foglio.fog_dim)
                 For x = 0 To ArrPagina.Item(i).obj.Count - 1
                     ' Links and timelines take their PDF geometry from their last paint, so a page not
                     ' shown since it was opened is painted once here, off screen at zoom 1.
-                    ArrPagina.Item(i).obj.Item(x).g_preview(Graphics.FromImage(New Bitmap(1, 1)), 0, 0, 1)
+                    ArrPagina.Item(i).obj.Item(x).g_preview(g, 0, 0, 1)
                     ArrPagina.Item(i).obj.Item(x).PDFout(pdf_doc, ArrPagina.Item(i).obj_foglio)
                 Next
                 ' The page number is drawn only when "numeropag" is "0".
@@ -493,6 +494,8 @@ Public Class file_pagina
                     pdf_doc.AddTest(15, 15, i + 1, TYPE1.CourierNew, 8)
                 End If
             Next
+            g.Dispose()
+            bmp.Dispose()
 
             ' Embeds the encoded text so that apri can read it back through PDFex.getData.
             pdf_doc.getData(tmp_str)
