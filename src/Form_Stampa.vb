@@ -156,8 +156,11 @@ Public Class Form_Stampa
 
         inx = pag2inx(Arr_pag(i_arr))
 
+        ' Page units are points. Mono's printer draws text in points whatever the page unit, so
+        ' the page is drawn in points for its text to stay inside its boxes.
+        e.Graphics.PageUnit = GraphicsUnit.Point
         For p As Long = 0 To root_pag.ArrPagina(inx).obj.Count - 1
-            root_pag.ArrPagina(inx).obj.Item(p).g(e.Graphics, 0, 0, 1.39)
+            root_pag.ArrPagina(inx).obj.Item(p).g(e.Graphics, 0, 0, 1)
         Next
 
         ' The job ends after the last checked page.

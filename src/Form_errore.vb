@@ -9,6 +9,8 @@ Public Class Form_errore
 
     Dim thread_e As Threading.Thread
     Dim msg As String
+    Dim raw As String
+    Dim ui As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
 
     Sub New(ByVal Message As String)
@@ -20,6 +22,7 @@ Public Class Form_errore
         ' send_error posts the text of this box, prefix included, so what is shown here is what
         ' gets sent.
         Me.RtbErrore.Text = msg + Message
+        raw = Me.RtbErrore.Text
 
         thread_e = New Threading.Thread(New Threading.ThreadStart(AddressOf send_error))
         thread_e.Start()
@@ -60,7 +63,7 @@ Public Class Form_errore
 
     ''' <summary>
     ''' Runs on the background thread; any failure, such as no network, ends in a message box
-    ''' instead of an exception.
+    ''' shown on the UI thread instead of an exception.
     ''' </summary>
     Sub send_error()
 
@@ -79,14 +82,14 @@ Public Class Form_errore
             ' Set HTML Form Variables (for POST)
             '-----------------------------------------------------
             myRequestDictionary.Add("os", Module_info.os & " " & Module_info.SoftVerT)
-            myRequestDictionary.Add("raw", Me.RtbErrore.Text)
+            myRequestDictionary.Add("raw", raw)
             myRequestDictionary.Add("user", My.Computer.Name)
             '------------------------------------------------------
             ' POST to the error page
             '------------------------------------------------------
             Dim responseArray As Byte() = wc.UploadValues(Module_info.url + "/error.php", "POST", myRequestDictionary)
         Catch Excep As System.Exception
-            MsgBox("Can't load Web page" & vbCrLf & Excep.Message)
+            ui.Post(Sub(o) MsgBox("Can't load Web page" & vbCrLf & Excep.Message), Nothing)
         End Try
 
     End Sub

@@ -342,17 +342,16 @@ Partial Public Class main
     End Sub
 
     ''' <summary>
-    ''' Every widget on the page is deselected, not only those in ArrSelect, before the list is
-    ''' emptied.
+    ''' Every widget on every page is deselected, not only those in ArrSelect, before the list is
+    ''' emptied, so nothing left selected on another page is drawn by an export or a print.
     ''' </summary>
     Sub SelectClear()
 
-        Dim i As Long
-        For i = 0 To root_pag.obj_widget.Count - 1
-
-            root_pag.obj_widget(i).setSelect = False
-
-        Next i
+        For Each p As pagina In root_pag.ArrPagina
+            For Each w As Object In p.obj
+                w.setSelect = False
+            Next
+        Next
 
         ArrSelect.Clear()
     End Sub

@@ -138,8 +138,8 @@ Public Class shell
         End If
 
         If str = "path open" Then
-            ' Starting a folder path opens it in the Windows file browser.
-            System.Diagnostics.Process.Start(path_file.path_AD)
+            ' The folder opens in the file browser; on Unix through the desktop opener.
+            If os = "Unix" Then Process.Start("xdg-open", """" & path_file.path_AD & """") Else Process.Start(path_file.path_AD)
         End If
 
         ' Any input beginning with "conf." lists every setting, whatever follows the dot.

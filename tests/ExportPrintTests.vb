@@ -1,4 +1,5 @@
 Imports System.Drawing.Printing
+Imports System.Reflection
 
 Public Class ExportPrintTests
     ' A document of n A4 pages; page k holds a black-framed box at x = 100 * k.
@@ -17,16 +18,38 @@ Public Class ExportPrintTests
         Return b.GetPixel(x, y).GetBrightness < 0.5
     End Function
 
-    ' Runs ext() while a timer plays the user on Form_Esportazione (its dialog is modal).
+    ' No dark pixel in the w x h rectangle at x, y.
+    Private Function Vuoto(b As Bitmap, x As Integer, y As Integer, w As Integer, h As Integer) As Boolean
+        Return Not Enumerable.Range(x, w).Any(Function(i) Enumerable.Range(y, h).Any(Function(j) Nero(b, i, j)))
+    End Function
+
+    ' A timer, which also ticks inside modal loops, plays the user on the first form T shown.
+    Private Sub Quando(Of T As Form)(utente As Action(Of T))
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                If d Is Nothing Then Return
+                                tm.Stop()
+                                utente(d)
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ' Runs ext() while the timer plays the user on Form_Esportazione (its dialog is modal).
     Private Sub Esporta(esp As class_Esportazione, utente As Action(Of Form_Esportazione))
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               utente(Application.OpenForms.OfType(Of Form_Esportazione).First)
-                           End Sub
-        t.Start()
+        Quando(utente)
         esp.ext()
     End Sub
+
+    ' The form's PrintPage handler, run on a white 1200 x 1200 bitmap as PrintDocument.Print runs it
+    ' (Mono's Print itself needs an installed printer); False when no page follows.
+    Private Function StampaPagina(f As Form_Stampa, pagina As Bitmap) As Boolean
+        Dim g As Graphics = Graphics.FromImage(pagina)
+        g.Clear(Color.White)
+        Dim e As New PrintPageEventArgs(g, Rectangle.Empty, Rectangle.Empty, New PageSettings)
+        f.GetType.GetMethod("PrintDocument_PrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.PrintDocument, e})
+        Return e.HasMorePages
+    End Function
 
     <Fact>
     Public Sub ExportWritesChosenPageAndCancelWritesNothing()
@@ -52,28 +75,92 @@ Public Class ExportPrintTests
     Public Sub PageChoiceSendsThosePagesToPrint()
         Dim f As New Form_Stampa With {.root_pag = Documento(3)}
         f.Show()
-        ' The form's PrintPage handler, run as PrintDocument.Print runs it (Mono's Print itself
-        ' needs an installed printer).
-        Dim stampa = f.GetType.GetMethod("PrintDocument_PrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         For Each scelta In {(1, {1, 3}), (2, {2}), (3, {1, 2})}
             f.CB_SePag.SelectedIndex = scelta.Item1
             If scelta.Item1 = 3 Then f.clb1.SetItemChecked(0, True) ' Personalizate: tick page 1 besides 2
             f.Print()
             Dim pagine As New List(Of Bitmap)
-            Dim e As PrintPageEventArgs
             Do
                 pagine.Add(New Bitmap(1200, 1200))
-                Dim g As Graphics = Graphics.FromImage(pagine.Last)
-                g.Clear(Color.White)
-                e = New PrintPageEventArgs(g, Rectangle.Empty, Rectangle.Empty, New PageSettings)
-                stampa.Invoke(f, {f.PrintDocument, e})
-            Loop While e.HasMorePages
+            Loop While StampaPagina(f, pagine.Last)
             Assert.Equal(scelta.Item2.Length, pagine.Count)
             For i As Integer = 0 To pagine.Count - 1
-                ' Print draws at 1.39 times the page size.
-                Assert.True(Nero(pagine(i), CInt(100 * scelta.Item2(i) * 1.39), 170))
+                ' Print draws in points, the page's unit: 4/3 pixels a unit on this 96 dpi bitmap.
+                Assert.True(Nero(pagine(i), CInt(100 * scelta.Item2(i) * 4 / 3), 170))
             Next
         Next
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub WidgetLeftSelectedOnAnotherPageIsNeitherExportedNorPrinted()
+        Quando(Of logo)(Sub(l) l.Close())
+        Dim f As New main
+        f.Show()
+        Dim doc As file_pagina = GetType(main).GetField("root_pag", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+        Dim w As New widget_objet
+        w.Nuovo(100, 100, 150, 150)
+        doc.obj_widget.Add(w)
+        f.SelectAllToolStripMenuItem.PerformClick()
+        f.B_pag_Add.PerformClick()
+        Dim file As String = Path.Combine(Path.GetTempPath, RandomStr(6, "sel") & ".png")
+        Quando(Of Form_Esportazione)(Sub(d)
+                                         d.Arr_pag.Add("1") : d.tip_file = "png" : d.muti = 1
+                                         d.tip_path = file : d.flag_ok = True
+                                         d.Close()
+                                     End Sub)
+        f.EsportazioneToolStripMenuItem.PerformClick()
+        Using b As New Bitmap(file)
+            Assert.True(Nero(b, 100, 120))
+            ' The dashed frame 4 units outside the box and the handles 8 outside.
+            Assert.True(Vuoto(b, 88, 88, 10, 70))
+        End Using
+        Dim carta As New Bitmap(1200, 1200)
+        Quando(Of Form_Stampa)(Sub(d)
+                                   d.Print()
+                                   StampaPagina(d, carta)
+                                   d.Close()
+                               End Sub)
+        f.PrintToolStripMenuItem.PerformClick()
+        Assert.True(Nero(carta, 133, 160))
+        Assert.True(Vuoto(carta, 117, 117, 13, 93))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ErrorReportNotSentIsToldOnTheUiThread()
+        ' url points at a closed local port, so the post fails at once.
+        Dim f As New Form_errore("boom")
+        Dim sulUi As Boolean? = Nothing, fine As Date = Now.AddSeconds(20)
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                Dim m = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType.Name = "MessageBoxForm" AndAlso x.Visible)
+                                If m IsNot Nothing Then
+                                    sulUi = Not m.InvokeRequired
+                                    m.BeginInvoke(New MethodInvoker(AddressOf m.Close))
+                                ElseIf sulUi IsNot Nothing OrElse Now > fine Then
+                                    tm.Stop()
+                                    f.Close()
+                                End If
+                            End Sub
+        tm.Start()
+        f.ShowDialog()
+        f.Dispose()
+        Assert.True(sulUi)
+    End Sub
+
+    <Fact>
+    Public Sub ShellPathOpenHandsTheFolderToTheDesktopOpener()
+        Dim log As String = Path.GetTempFileName
+        Environment.SetEnvironmentVariable("OPENER_LOG", log)
+        Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/opener")) & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim pth As New class_path
+        Dim s As New shell With {.conf = New class_conf(pth), .path_file = pth}
+        s.rand("path open")
+        Dim fine As Date = Now.AddSeconds(10)
+        While File.ReadAllText(log) = "" AndAlso Now < fine
+            Threading.Thread.Sleep(100)
+        End While
+        Assert.Equal(pth.path_AD, File.ReadAllText(log).Trim)
     End Sub
 End Class
