@@ -546,6 +546,7 @@ Partial Public Class main
         storico.close()
 
         del_tmp()
+        Me.Dispose()
         Try
             End
         Catch ex As Exception
