@@ -558,6 +558,7 @@ Partial Public Class main
         storico.close()
 
         del_tmp()
+        Me.Dispose()
         Try
             End
         Catch ex As Exception
