@@ -23,21 +23,9 @@ Public Class ExportPrintTests
         Return Not Enumerable.Range(x, w).Any(Function(i) Enumerable.Range(y, h).Any(Function(j) Nero(b, i, j)))
     End Function
 
-    ' A timer, which also ticks inside modal loops, plays the user on the first form T shown.
-    Private Sub Quando(Of T As Form)(utente As Action(Of T))
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                If d Is Nothing Then Return
-                                tm.Stop()
-                                utente(d)
-                            End Sub
-        tm.Start()
-    End Sub
-
     ' Runs ext() while the timer plays the user on Form_Esportazione (its dialog is modal).
     Private Sub Esporta(esp As class_Esportazione, utente As Action(Of Form_Esportazione))
-        Quando(utente)
+        WidgetTests.WhenShown(utente)
         esp.ext()
     End Sub
 
@@ -94,7 +82,7 @@ Public Class ExportPrintTests
 
     <Fact>
     Public Sub WidgetLeftSelectedOnAnotherPageIsNeitherExportedNorPrinted()
-        Quando(Of logo)(Sub(l) l.Close())
+        WidgetTests.WhenShown(Of logo)(Sub(l) l.Close())
         Dim f As New main
         f.Show()
         Dim doc As file_pagina = GetType(main).GetField("root_pag", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
@@ -104,7 +92,7 @@ Public Class ExportPrintTests
         f.SelectAllToolStripMenuItem.PerformClick()
         f.B_pag_Add.PerformClick()
         Dim file As String = Path.Combine(Path.GetTempPath, RandomStr(6, "sel") & ".png")
-        Quando(Of Form_Esportazione)(Sub(d)
+        WidgetTests.WhenShown(Of Form_Esportazione)(Sub(d)
                                          d.Arr_pag.Add("1") : d.tip_file = "png" : d.muti = 1
                                          d.tip_path = file : d.flag_ok = True
                                          d.Close()
@@ -116,7 +104,7 @@ Public Class ExportPrintTests
             Assert.True(Vuoto(b, 88, 88, 10, 70))
         End Using
         Dim carta As New Bitmap(1200, 1200)
-        Quando(Of Form_Stampa)(Sub(d)
+        WidgetTests.WhenShown(Of Form_Stampa)(Sub(d)
                                    d.Print()
                                    StampaPagina(d, carta)
                                    d.Close()

@@ -15,7 +15,7 @@ Public Class WidgetTests
     End Function
 
     ''' <summary>Runs act on the first shown form T, from a timer that also ticks inside modal loops.</summary>
-    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+    Friend Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
         Dim tm As New Timer With {.Interval = 20}
         AddHandler tm.Tick, Sub()
                                 Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
