@@ -264,7 +264,7 @@ Public Class Form_Pagina
         Next
         root_pag.ArrPagina = tmp_arr
         root_pag.totale_pagine = tmp_arr.Count
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
 #Region "aggiungi Pagina di Magliettea"

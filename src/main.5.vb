@@ -281,7 +281,7 @@ Partial Public Class main
         pag_modo.storico = storico
         pag_modo.root_pag = root_pag
 
-        pag_modo.ShowDialog()
+        If pag_modo.ShowDialog() = DialogResult.OK Then flag_sava = True
 
         ' After the page-format dialog, the view goes back to page 1 so it matches the edited
         ' format.
@@ -318,25 +318,30 @@ Partial Public Class main
 #Region "AddPage"
     Private Sub A4ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A4ToolStripMenuItem.Click
         root_pag.add_pag()
+        flag_sava = True
         rendering_pag()
     End Sub
     Private Sub A3ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A3ToolStripMenuItem.Click
         root_pag.add_pag("A3", "v"c)
+        flag_sava = True
         rendering_pag()
     End Sub
     Private Sub A4ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A4ToolStripMenuItem1.Click
         root_pag.add_pag("A4", "o"c)
+        flag_sava = True
         rendering_pag()
     End Sub
 
     Private Sub A3PaysageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A3PaysageToolStripMenuItem.Click
         root_pag.add_pag("A3", "o"c)
+        flag_sava = True
         rendering_pag()
     End Sub
 
 
     Private Sub AltroFormatoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AltroFormatoToolStripMenuItem.Click
         root_pag.add_pag(True)
+        flag_sava = True
         rendering_pag()
     End Sub
 #End Region
@@ -606,7 +611,7 @@ Partial Public Class main
         ' A deleted page is recorded with version 0 and type "**", which marks it as a whole page
         ' rather than a widget. The only page is kept, del_pag then gives "" and nothing is recorded.
         Dim s As String = root_pag.del_pag(CB_pag.Text)
-        If s <> "" Then storico.input(s, 0, CB_pag.Text, "E"c, "**")
+        If s <> "" Then storico.input(s, 0, CB_pag.Text, "E"c, "**") : flag_sava = True
         rendering_pag()
     End Sub
 #End Region

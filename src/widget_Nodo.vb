@@ -1040,6 +1040,7 @@ Public Class widget_Nodo
     Public Sub apri(ByRef d As String, ByRef l As Long)
         Dim a As Long = Len(d)
         Dim b As Boolean
+        buff = "" : img_h = ""
         ' Tags are tested in a fixed sequence, but each match removes its field before the next
         ' test. One pass may therefore consume several fields, and any field order is accepted.
         Do
@@ -1235,8 +1236,8 @@ Public Class widget_Nodo
         t2 = Text_a.Alignment
         tmp_file += ChrW(22) & "xs" & Format(t1, "00") & Format(t2, "00") & ChrW(20)
         tmp_file += ChrW(22) & "xr" & Rect2str(Text_z) & ChrW(20)
-        ' Picture fields are written only when a picture is set. apri leaves img_h and img_z
-        ' unchanged when they are absent.
+        ' Picture fields are written only when a picture is set. apri clears img_h first, so a
+        ' record without them opens with no picture.
         If img_h <> "" Then
             tmp_file += ChrW(22) & "ih" & img_h & ChrW(20)
             tmp_file += ChrW(22) & "ir" & Rect2str(img_z) & ChrW(20)

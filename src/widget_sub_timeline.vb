@@ -407,6 +407,7 @@ Public Class widget_sub_timeline
     Public Sub apri(ByRef d As String, ByRef l As Long)
         Dim x As Long = Len(d)
         Dim dim_str As String
+        Arr_thumbtack.Clear()
         Do
             Dim print As Boolean = False
             ' Each field is Chr(22), a two-character tag and the value. The count passed to Ri
@@ -448,8 +449,6 @@ Public Class widget_sub_timeline
                 print = True
                 tmp_thumbtack = New thumbtack
                 tmp_thumbtack.apri(s_tmp)
-                ' Pins are appended, so loading into an instance that already holds pins keeps
-                ' those pins.
                 Arr_thumbtack.Add(tmp_thumbtack)
             End If
 

@@ -487,6 +487,7 @@ Public Class widget_tabella
 
     Public Sub apri(ByRef d As String, ByRef l As Long)
         Dim misd As Long = Len(d)
+        Arr_c.Clear() : Arr_r.Clear() : Arr_obj.Clear() : buff = ""
         Do
             Dim cx As Boolean = False
             ' Every pass tests all tags, so records can appear in any order.

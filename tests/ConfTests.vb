@@ -217,6 +217,7 @@ Public Class ConfTests
                             f.CopyToolStripMenuItem.PerformClick()
                             f.PasteToolStripMenuItem.PerformClick()
                         End Sub},
+            {"Aggiungi Pagina", Sub() f.B_pag_Add.PerformClick()},
             {"Annulla", Sub() f.UndoToolStripMenuItem.PerformClick()},
             {"Ripristina", Sub() f.RedoToolStripMenuItem.PerformClick()},
             {"Proprieta", Sub() Rispondendo(Of Form_Proprieta)(Sub(d) d.B_ok.PerformClick(), Sub() f.TB_pro.PerformClick())}}

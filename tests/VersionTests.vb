@@ -45,10 +45,8 @@ Public Class VersionTests
         SiteStandIn.Reports.Clear()
         StandIn("1.6 3 0")
         Dim f As New Form_errore("boom" & vbCrLf & "at prova")
-        Dim t As Date = Now.AddSeconds(20)
-        While SiteStandIn.Reports.Count = 0 AndAlso Now < t
-            Threading.Thread.Sleep(100)
-        End While
+        ' The site stops only once the report's thread has read the answer.
+        CType(GetType(Form_errore).GetField("thread_e", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Threading.Thread).Join(20000)
         SiteStandIn.Stop()
         url = "http://127.0.0.1:9"
         f.Dispose()

@@ -279,6 +279,15 @@ Public Class WidgetTests
         Dim celle = CType(Field(t, "Arr_obj"), ArrayList).Cast(Of Cellula)
         Assert.Equal({"z200"}, celle.Select(Function(c) c.text))
         Assert.Equal({2L, 1L}, {celle(0).ac, celle(0).ar})
+        ' Moved, undone and redone, the table keeps its dividers and its cell.
+        Dim prima = t.salva_srt
+        Drag(f, 150, 120, 180, 120)
+        Dim dopo = t.salva_srt
+        Assert.NotEqual(prima, dopo)
+        f.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(prima, t.salva_srt)
+        f.RedoToolStripMenuItem.PerformClick()
+        Assert.Equal(dopo, t.salva_srt)
         f.Dispose()
     End Sub
 
