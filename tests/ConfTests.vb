@@ -201,15 +201,8 @@ Public Class ConfTests
             o.Nuovo(100, y, 200, y + 50)
             pag.obj_widget.Add(o)
         Next
-        Dim fo = pag.obj_foglio
-        Dim mouse = Sub(what As String, x As Integer, y As Integer) GetType(Control).GetMethod(what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.PictureBox, {New MouseEventArgs(MouseButtons.Left, 1, fo.off_x + x * fo.zoom1, fo.off_y + y * fo.zoom1, 0)})
         Dim passi As New Dictionary(Of String, Action) From {
-            {"drag", Sub()
-                         ' Long after the last click (rendering stamps start), so not a double click.
-                         Campo("start").SetValue(f, Date.MinValue)
-                         mouse("OnMouseDown", 150, 120)
-                         mouse("OnMouseUp", 170, 140)
-                     End Sub},
+            {"drag", Sub() WidgetTests.Drag(f, 150, 120, 170, 140)},
             {"Small", Sub() f.SmallToolStripMenuItem.PerformClick()},
             {"Copiare", Sub() f.tool_resize_horizon.PerformClick()},
             {"Allineato", Sub() f.tool_alignment_middle.PerformClick()},

@@ -77,7 +77,7 @@ Public Class WidgetTests
     End Sub
 
     ''' <summary>Press at one page point and release at another, long after any earlier click.</summary>
-    Private Shared Sub Drag(ByVal f As main, ByVal x1 As Long, ByVal y1 As Long, ByVal x2 As Long, ByVal y2 As Long)
+    Friend Shared Sub Drag(ByVal f As main, ByVal x1 As Long, ByVal y1 As Long, ByVal x2 As Long, ByVal y2 As Long)
         GetType(main).GetField("start", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, Date.MinValue)
         Mouse(f, "OnMouseDown", Pt(f, x1, y1))
         Mouse(f, "OnMouseMove", Pt(f, x2, y2))
