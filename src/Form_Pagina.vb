@@ -155,18 +155,21 @@ Public Class Form_Pagina
                 sw = True
             End If
         Next
-        ' Only pag, label and pag_new are exchanged. Items is left as is, so the two positions in
-        ' the list stay put and their contents trade places.
+        ' Only pag, label, pag_new and pag_f are exchanged. Items is left as is, so the two
+        ' positions in the list stay put and their contents trade places.
         Dim tmp_n As Long = Arr(tmp1).pag
         Dim tmp_l As String = Arr(tmp1).label
         Dim tmp_nw As Boolean = Arr(tmp1).pag_new
+        Dim tmp_f As Char = Arr(tmp1).pag_f
         Arr(tmp1).pag = Arr(tmp2).pag
         Arr(tmp1).label = Arr(tmp2).label
         Arr(tmp1).pag_new = Arr(tmp2).pag_new
+        Arr(tmp1).pag_f = Arr(tmp2).pag_f
 
         Arr(tmp2).pag = tmp_n
         Arr(tmp2).label = tmp_l
         Arr(tmp2).pag_new = tmp_nw
+        Arr(tmp2).pag_f = tmp_f
         refrech()
     End Sub
 
@@ -184,13 +187,16 @@ Public Class Form_Pagina
                     Dim tmp_n As Long = Arr(tmp1).pag
                     Dim tmp_l As String = Arr(tmp1).label
                     Dim tmp_nw As Boolean = Arr(tmp1).pag_new
+                    Dim tmp_f As Char = Arr(tmp1).pag_f
                     Arr(tmp1).pag = Arr(tmp2).pag
                     Arr(tmp1).label = Arr(tmp2).label
                     Arr(tmp1).pag_new = Arr(tmp2).pag_new
+                    Arr(tmp1).pag_f = Arr(tmp2).pag_f
 
                     Arr(tmp2).pag = tmp_n
                     Arr(tmp2).label = tmp_l
                     Arr(tmp2).pag_new = tmp_nw
+                    Arr(tmp2).pag_f = tmp_f
                 End If
             Next
         Next
@@ -210,13 +216,16 @@ Public Class Form_Pagina
                     Dim tmp_n As Long = Arr(tmp1).pag
                     Dim tmp_l As String = Arr(tmp1).label
                     Dim tmp_nw As Boolean = Arr(tmp1).pag_new
+                    Dim tmp_f As Char = Arr(tmp1).pag_f
                     Arr(tmp1).pag = Arr(tmp2).pag
                     Arr(tmp1).label = Arr(tmp2).label
                     Arr(tmp1).pag_new = Arr(tmp2).pag_new
+                    Arr(tmp1).pag_f = Arr(tmp2).pag_f
 
                     Arr(tmp2).pag = tmp_n
                     Arr(tmp2).label = tmp_l
                     Arr(tmp2).pag_new = tmp_nw
+                    Arr(tmp2).pag_f = tmp_f
                     ' Leaving here is needed: after the swap the same label sits at i + 1 and
                     ' would match again, pushing the page to the end of the list.
                     Exit For

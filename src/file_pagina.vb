@@ -168,7 +168,7 @@ Public Class file_pagina
     End Function
 
     Public Function add_asc(ByVal foglio As String, ByVal v As Char) As pagina
-        Dim tmp As New pagina(foglio)
+        Dim tmp As New pagina(foglio, v)
         Return tmp
     End Function
 

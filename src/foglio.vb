@@ -40,7 +40,6 @@ Public Class foglio
 
     Public Sub New(ByVal foglio As Boolean)
         lodoZoom()
-        MsgBox("")
         pag_x = 841 : pag_y = 595
         off_x = 25 : off_y = 25
         fog_dim = "A4" : fog_ver = "o"
