@@ -51,7 +51,7 @@ Public Class Form_barcode
         ' EAN-13 is completed and drawn as Generate does it, and a code Generate refuses places nothing.
         If (cb_code.Text = "EAN-13") Then
             Call B_gen_Click(sender, e)
-            end_bool = IsNumeric(TB_code.Text)
+            end_bool = IsNumeric(TB_code.Text) And Not TB_code.Text Like "*[!0-9]*"
         Else
             end_bool = True
         End If
@@ -63,7 +63,8 @@ Public Class Form_barcode
     Private Sub B_gen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_gen.Click
 
         If (cb_code.Text = "EAN-13") Then
-            If (IsNumeric(TB_code.Text) = False) Then
+            ' Only digits make a code: IsNumeric also takes "12.5" or "1e3", which CLng turns into another number.
+            If (IsNumeric(TB_code.Text) = False) Or TB_code.Text Like "*[!0-9]*" Then
                 Exit Sub
             End If
             If Len(TB_code.Text.ToString) < 13 Then
@@ -76,10 +77,12 @@ Public Class Form_barcode
                 TB_code.Text = tmp_barcode
 
             ElseIf Len(TB_code.Text.ToString) = 13 Then
-                Dim tmp_barcode As String = TB_code.Tag
-                If tmpCodeBar.EAN13_CheckSum(tmp_barcode) Then
-                    If DialogResult = MessageBox.Show("Is Dot Net Perls awesome?", "Important Question", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                        Exit Sub
+                ' The check digit worked out from the first 12 typed digits is appended to them and
+                ' compared with the typed code; Yes takes the right one.
+                Dim tmp_barcode As String = Mid(TB_code.Text, 1, 12)
+                If tmpCodeBar.EAN13_CheckSum(tmp_barcode) And tmp_barcode <> TB_code.Text Then
+                    If MessageBox.Show("La cifra di controllo non è corretta: il codice giusto è " & tmp_barcode & ". Correggere il codice?", "EAN-13", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                        TB_code.Text = tmp_barcode
                     End If
                 End If
             End If

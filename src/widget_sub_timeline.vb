@@ -103,6 +103,9 @@ Public Class widget_sub_timeline
         ' list.
         A.Arr_temp = Arr_thumbtack
         A.ShowDialog()
+        tmp_font = A.tmp_font
+        tmp_size = A.tmp_size
+        tmp_color = A.tmp_color
 
         Nuovo = A.new_bool
         A.Dispose()

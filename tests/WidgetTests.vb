@@ -14,11 +14,12 @@ Public Class WidgetTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Tutti(x)))
     End Function
 
-    ''' <summary>Runs act on the first shown form T, from a timer that also ticks inside modal loops.</summary>
-    Friend Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+    ''' <summary>Runs act on the first shown form T (of the class named nome, if given), from a timer that
+    ''' also ticks inside modal loops.</summary>
+    Friend Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T), Optional ByVal nome As String = Nothing)
         Dim tm As New Timer With {.Interval = 20}
         AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                Dim d = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso (nome Is Nothing OrElse x.GetType.Name = nome))
                                 If d Is Nothing Then Return
                                 tm.Stop()
                                 act(d)
@@ -302,6 +303,7 @@ Public Class WidgetTests
                                                    End Sub)
                                                    d.BAdd.PerformClick()
                                                Next
+                                               d.CB_Taille.SelectedIndex = 5
                                                d.B_ok.PerformClick()
                                            End Sub)
         Oggetto(f, 3, 100, 300, 400, 320)
@@ -310,6 +312,7 @@ Public Class WidgetTests
         Assert.Equal({"1-Gennaio-1492", "1-Gennaio-1969"}, pins.Select(Function(p) p.label1))
         Assert.Equal({0D, 1D}, pins.Select(Function(p) p.flag))
         Assert.Equal(10L, tl.loca_y2 - tl.loca_y1)
+        Assert.Equal(18S, tl.tmp_size)
         Dim visto As Integer
         ' Modifica and Elimina then Annulla leave the pins as they were; Elimina then OK keeps it.
         WhenShown(Of Form_linea_del_tempo)(Sub(d)
@@ -343,14 +346,17 @@ Public Class WidgetTests
     Public Sub BarcodesEan13AndCode39SubTableAndPlainObject()
         Dim f = Avvia()
         Dim refused As String = ""
-        ' A code Generate refuses is not placed by OK either; OK completes a short code as Generate does.
-        WhenShown(Of Form_barcode)(Sub(d)
-                                       d.TB_code.Text = "12A"
-                                       d.B_gen.PerformClick()
-                                       refused = d.tmp_gui
-                                       d.B_ok.PerformClick()
-                                   End Sub)
-        Oggetto(f, 1, 100, 100, 300, 180)
+        ' A code Generate refuses (letters, a decimal point) is not placed by OK either; OK completes a
+        ' short code as Generate does.
+        For Each testo In {"12A", "12.5"}
+            WhenShown(Of Form_barcode)(Sub(d)
+                                           d.TB_code.Text = testo
+                                           d.B_gen.PerformClick()
+                                           refused &= d.tmp_gui
+                                           d.B_ok.PerformClick()
+                                       End Sub)
+            Oggetto(f, 1, 100, 100, 300, 180)
+        Next
         Assert.Equal(0, Len(refused))
         Assert.Empty(Pag(f).obj_widget)
         WhenShown(Of Form_barcode)(Sub(d)
@@ -361,6 +367,14 @@ Public Class WidgetTests
         Dim b = Pag(f).obj_widget(0)
         Assert.Equal("4006381333931", Field(b, "bar_str"))
         Assert.Equal(95, Len(Field(b, "tmp_gui")))
+        ' A 13-digit code with a wrong check digit is offered the right one, and Yes takes it.
+        WhenShown(Of Form_barcode)(Sub(d)
+                                       WhenShown(Of Form)(Sub(m) m.Controls.OfType(Of Button).First(Function(x) x.Text.Replace("&", "") = "Yes").PerformClick(), "MessageBoxForm")
+                                       d.TB_code.Text = "4006381333930"
+                                       d.B_ok.PerformClick()
+                                   End Sub)
+        DoubleClick(f, 200, 140)
+        Assert.Equal("4006381333931", Field(b, "bar_str"))
         WhenShown(Of Form_barcode)(Sub(d)
                                        d.cb_code.SelectedIndex = 1
                                        d.TB_code.Text = "CIAO"
