@@ -216,7 +216,7 @@ Public Class ClassPDF
         dt.setSty(all)
         dt.setText(text)
         dt.setDim(size)
-        dt.setFont(AddFont(font))
+        dt.setFont(AddFont(font, s))
         tmp_widget.Add(dt)
     End Sub
 
@@ -237,7 +237,7 @@ Public Class ClassPDF
         dt.setText(text)
         dt.setDim(size)
         dt.setColor(c)
-        dt.setFont(AddFont(CType(font, TYPE1), s))
+        dt.setFont(AddFont([Enum].Parse(GetType(TYPE1), Replace(font, " ", "")), s))
         tmp_widget.Add(dt)
     End Sub
     Public Sub AddTest(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long)
@@ -540,7 +540,8 @@ Public Class ClassPDF
 
     Public Function OutPDF(ByVal path As String) As Long
         Try
-            Dim tmp_file As New StreamWriter(path)
+            ' Latin-1 writes one byte a character, so the character counts below are the offsets.
+            Dim tmp_file As New StreamWriter(path, False, System.Text.Encoding.GetEncoding(28591))
             Dim tmp_n_p As Long
             Dim tmp_s As String
             Dim Tmp_Write As Long
@@ -718,6 +719,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & ">>" & ControlChars.CrLf
         tmp_str = tmp_str & "stream" & ControlChars.CrLf
 
+        CROSS.Add(n_obj, CROSS_TABLE)
         CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
@@ -735,8 +737,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & "endstream" & ControlChars.CrLf
         tmp_str = tmp_str & "endobj" & ControlChars.CrLf & ControlChars.CrLf
 
-        CROSS.Add(n_obj, CROSS_TABLE)
-        CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
+        CROSS_TABLE = CROSS_TABLE + tmp_length + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
         tmp_read.Close()
@@ -755,6 +756,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & "<< /Length " & tmp_length & ">>" & ControlChars.CrLf
         tmp_str = tmp_str & "stream" & ControlChars.CrLf
 
+        CROSS.Add(n_obj, CROSS_TABLE)
         CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
@@ -768,8 +770,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & "endstream" & ControlChars.CrLf
         tmp_str = tmp_str & "endobj" & ControlChars.CrLf & ControlChars.CrLf
 
-        CROSS.Add(n_obj, CROSS_TABLE)
-        CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
+        CROSS_TABLE = CROSS_TABLE + tmp_length + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
         tmp_read.Close()

@@ -109,7 +109,7 @@ Module ModuleExterne
         sr1.Close()
 
         If b(0) = &H89 And b(1) = &H50 And b(2) = &H4E And b(3) = &H47 Then Return "png"
-        If b(0) = &HFF And b(1) = &HD8 And b(2) = &HFF And b(3) = &HE0 Then Return "jpg"
+        If b(0) = &HFF And b(1) = &HD8 And b(2) = &HFF Then Return "jpg"
 
         Return ""
 

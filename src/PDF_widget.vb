@@ -408,7 +408,9 @@ Public Class PDF_widget_Ellipse
         tmp &= "b*" & vbCrLf
         tmp &= "Q" & vbCrLf
 
-        Return tmp
+        ' The control points follow the current culture, which can use a comma, but PDF numbers
+        ' need a dot.
+        Return tmp.Replace(",", ".")
 
     End Function
 

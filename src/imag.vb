@@ -60,7 +60,7 @@ Public Class imag
                 ElseIf tmp_img.PixelFormat = &H200F Then
                     tmp_s &= "    /ColorSpace" & vbCrLf
                     tmp_s &= "    /DeviceCMYK" & vbCrLf
-                    tmp_s &= "    /BitsPerComponent 4" & vbCrLf
+                    tmp_s &= "    /BitsPerComponent 8" & vbCrLf
                 Else
                     tmp_s &= "    /ColorSpace" & vbCrLf
                     tmp_s &= "    /DeviceRGB" & vbCrLf

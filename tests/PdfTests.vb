@@ -23,6 +23,15 @@ Public Class PdfTests
         Dim im As New widget_Images With {.file_Images = d.file_Images}
         im.Nuovo(d.file_Images.nuova_img_path(png))
         d.obj_widget.Add(im)
+        ' A camera's JPEG starts with an Exif block (APP1) where others have JFIF's APP0.
+        Dim jpg = Path.Combine(Path.GetTempPath, "pdftest.jpg")
+        Using b As New Bitmap(40, 30), ms As New MemoryStream
+            b.Save(ms, Imaging.ImageFormat.Jpeg)
+            File.WriteAllBytes(jpg, New Byte() {&HFF, &HD8, &HFF, &HE1, 0, 8, &H45, &H78, &H69, &H66, 0, 0}.Concat(ms.ToArray.Skip(2)).ToArray)
+        End Using
+        Dim ex As New widget_Images With {.file_Images = d.file_Images}
+        ex.Nuovo(d.file_Images.nuova_img_path(jpg))
+        d.obj_widget.Add(ex)
         d.add_pag()
         Dim t As New widget_text With {.font_c = d.file_font, .text_hash = d.file_font.NewFont("Arial", 12)}
         t.Nuovo("è (1) \")
@@ -30,8 +39,16 @@ Public Class PdfTests
         Dim m As New widget_math With {.loca_x1 = 100, .loca_y1 = 300, .loca_x2 = 200, .loca_y2 = 340}
         m.ArrMain.Add(New Greco_r("a"))
         d.obj_widget.Add(m)
+        Dim tl As New widget_sub_timeline With {.loca_x1 = 100, .loca_y1 = 400, .loca_x2 = 500, .loca_y2 = 410}
+        tl.Arr_thumbtack.Add(New thumbtack With {.data = "**********1815********", .label1 = "1-Gennaio-1815", .exUnix = -5679360000})
+        d.obj_widget.Add(tl)
         Dim pdf = Path.Combine(Path.GetTempPath, "pdftest.pdf")
+        ' Saved in Italy, where numbers take a decimal comma, with an accented author.
+        d.conf.setConf("PDF_Autore", "Niccolò")
+        Dim cu = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
         d.salva(pdf)
+        Threading.Thread.CurrentThread.CurrentCulture = cu
 
         ' startxref points at the xref table, each entry at its object, and /Size counts entry 0.
         Dim s = Latin1(pdf)
@@ -45,6 +62,8 @@ Public Class PdfTests
         ' Text is escaped in WinAnsi; the Symbol font keeps its own encoding for the Greek letter.
         Assert.Contains("(\350 \(1\) \\) Tj", s)
         Assert.Matches("/BaseFont /Symbol\s+/Subtype /Type1\s+>>", s)
+        Assert.Equal(2, Regex.Matches(s, "/Filter \[/DCTDecode \]").Count)
+        Assert.Matches("\r\n(\d+(\.\d+)? ){6}c\r\n", s) ' the timeline pin's curves
 
         ' A catalogue without the picture gets it back from the file.
         File.Delete(d.file_Images.get_path(im.img))
