@@ -78,8 +78,13 @@ Public Class Class_Images
             End If
         Next
         tmp_f = path_file_in.path_i & nome
-        ' An existing file with this name is not overwritten.
+        ' An existing file with this name is not overwritten: the same content is reused as is,
+        ' other content keeps it and the copy gets a four-character RandomStr suffix.
         If IO.File.Exists(tmp_f) Then
+            If tmp_md5 <> GetMD5(tmp_f) Then
+                tmp_f = path_file_in.path_i & IO.Path.GetFileNameWithoutExtension(nome) & RandomStr(4) & IO.Path.GetExtension(nome)
+                IO.File.Copy(path, tmp_f)
+            End If
         Else
             IO.File.Copy(path, tmp_f)
         End If
@@ -112,11 +117,12 @@ Public Class Class_Images
         OFD.InitialDirectory = conf.getConf("img")
         If OFD.ShowDialog() = DialogResult.OK Then
             tmp = OFD.FileName
-            ' Only these two extensions are converted to JPEG before hashing.
+            ' Only these two extensions are converted to JPEG before hashing, in the temporary
+            ' folder so that a stored picture of the same name is not overwritten.
             If IO.Path.GetExtension(tmp) = ".bmp" Or IO.Path.GetExtension(tmp) = ".gif" Then
 
                 Dim IMM As Image = System.Drawing.Image.FromFile(tmp)
-                tmp_f = path_file_in.path_i & IO.Path.GetFileNameWithoutExtension(tmp) & ".jpg"
+                tmp_f = path_file_in.path_tmp & IO.Path.GetFileNameWithoutExtension(tmp) & ".jpg"
                 IMM.Save(tmp_f, System.Drawing.Imaging.ImageFormat.Jpeg)
                 tmp = tmp_f
             End If

@@ -229,6 +229,16 @@ Public Class WidgetTests
         End Sub)
         DoubleClick(f, 180, 80)
         Assert.Equal("Titolo", visto)
+        ' A bitmap named like the stored b.jpg is turned into a JPEG of its own: b.jpg keeps its content.
+        Dim bmp = IO.Path.Combine(dir, "b.bmp")
+        Using b As New Bitmap(40, 20)
+            b.Save(bmp, Imaging.ImageFormat.Bmp)
+        End Using
+        PickFile(bmp)
+        f.T_img.PerformClick()
+        Drag(f, 20, 150, 100, 190)
+        Dim j As widget_Images = Pag(f).obj_widget(1)
+        Assert.Equal(j.img, GetMD5(Pag(f).file_Images.get_path(j.img)))
         f.Dispose()
     End Sub
 
