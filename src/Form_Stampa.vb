@@ -163,9 +163,11 @@ Public Class Form_Stampa
             root_pag.ArrPagina(inx).obj.Item(p).g(e.Graphics, 0, 0, 1)
         Next
 
-        ' The job ends after the last checked page.
+        ' The job ends after the last checked page, and the next job (the preview's own print
+        ' button runs no Print) starts again from the first.
         If i_arr = (Arr_pag.Count - 1) Then
             e.HasMorePages = False
+            i_arr = 0
         Else
             i_arr += 1
             inx = pag2inx(Arr_pag(i_arr))

@@ -67,14 +67,17 @@ Public Class ExportPrintTests
             f.CB_SePag.SelectedIndex = scelta.Item1
             If scelta.Item1 = 3 Then f.clb1.SetItemChecked(0, True) ' Personalizate: tick page 1 besides 2
             f.Print()
-            Dim pagine As New List(Of Bitmap)
-            Do
-                pagine.Add(New Bitmap(1200, 1200))
-            Loop While StampaPagina(f, pagine.Last)
-            Assert.Equal(scelta.Item2.Length, pagine.Count)
-            For i As Integer = 0 To pagine.Count - 1
-                ' Print draws in points, the page's unit: 4/3 pixels a unit on this 96 dpi bitmap.
-                Assert.True(Nero(pagine(i), CInt(100 * scelta.Item2(i) * 4 / 3), 170))
+            ' The preview's job, then its own print button's, which runs no Print first.
+            For Each lavoro In {"anteprima", "stampa"}
+                Dim pagine As New List(Of Bitmap)
+                Do
+                    pagine.Add(New Bitmap(1200, 1200))
+                Loop While StampaPagina(f, pagine.Last)
+                Assert.Equal(scelta.Item2.Length, pagine.Count)
+                For i As Integer = 0 To pagine.Count - 1
+                    ' Print draws in points, the page's unit: 4/3 pixels a unit on this 96 dpi bitmap.
+                    Assert.True(Nero(pagine(i), CInt(100 * scelta.Item2(i) * 4 / 3), 170))
+                Next
             Next
         Next
         f.Close()
