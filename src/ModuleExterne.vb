@@ -164,7 +164,7 @@ Module ModuleExterne
 
     Function RandomStr(ByVal len_str As Short)
 
-        Dim z As Random = New Random()
+        Static z As Random = New Random()
         Dim Char_set As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789"
         Dim Random_str As String = ""
         Dim Rand As Integer
