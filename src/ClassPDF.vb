@@ -375,9 +375,8 @@ Public Class ClassPDF
     Public Sub AddImag(ByVal path_i As String, ByVal x As Long, ByVal y As Short)
         Dim new_x As String
         Dim p As PDF_widget_Img
-        ' The extension test is case-sensitive: only ".png" is converted, and any other path,
-        ' ".PNG" included, is passed on unchanged.
-        If Path.GetExtension(path_i) = ".png" Then
+        ' Only ".png", in any case, is converted; any other path is passed on unchanged.
+        If LCase(Path.GetExtension(path_i)) = ".png" Then
             ' The source PNG is also registered as an attached file, so it appears in the FILE
             ' section of data_add.
             AddFile(path_i, "", Tipo_File.file_img)
@@ -404,7 +403,7 @@ Public Class ClassPDF
     Public Sub AddImag(ByVal path_i As String, ByVal x As Long, ByVal y As Short, ByVal zoom As Decimal)
         Dim new_x As String
         Dim p As PDF_widget_Img
-        If Path.GetExtension(path_i) = ".png" Then
+        If LCase(Path.GetExtension(path_i)) = ".png" Then
             AddFile(path_i, "", Tipo_File.file_img)
             Dim tmp_source As Image = Image.FromFile(path_i)
             Dim tmp_temp As New Bitmap(tmp_source.Width, tmp_source.Height)
@@ -428,7 +427,7 @@ Public Class ClassPDF
     Public Sub AddImag(ByVal path_i As String, ByVal x As Long, ByVal y As Short, ByVal w As Long, ByVal h As Short)
         Dim new_x As String
         Dim p As PDF_widget_Img
-        If Path.GetExtension(path_i) = ".png" Then
+        If LCase(Path.GetExtension(path_i)) = ".png" Then
             AddFile(path_i, "", Tipo_File.file_img)
             Dim tmp_source As Image = Image.FromFile(path_i)
 

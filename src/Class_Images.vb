@@ -119,7 +119,7 @@ Public Class Class_Images
             tmp = OFD.FileName
             ' Only these two extensions are converted to JPEG before hashing, in the temporary
             ' folder so that a stored picture of the same name is not overwritten.
-            If IO.Path.GetExtension(tmp) = ".bmp" Or IO.Path.GetExtension(tmp) = ".gif" Then
+            If LCase(IO.Path.GetExtension(tmp)) = ".bmp" Or LCase(IO.Path.GetExtension(tmp)) = ".gif" Then
 
                 Dim IMM As Image = System.Drawing.Image.FromFile(tmp)
                 tmp_f = path_file_in.path_tmp & IO.Path.GetFileNameWithoutExtension(tmp) & ".jpg"

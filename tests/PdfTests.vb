@@ -15,7 +15,7 @@ Public Class PdfTests
     <Fact>
     Public Sub PdfSaveAndOpenKeepsPagesWidgetsAndPicture()
         Dim d = NewDoc()
-        Dim png = Path.Combine(Path.GetTempPath, "pdftest.png")
+        Dim png = Path.Combine(Path.GetTempPath, "pdftest.PNG") ' an extension in capitals, too
         Using b As New Bitmap(40, 30)
             Graphics.FromImage(b).Clear(Color.Red)
             b.Save(png, Imaging.ImageFormat.Png)
