@@ -216,7 +216,7 @@ Public Class ClassPDF
         dt.setSty(all)
         dt.setText(text)
         dt.setDim(size)
-        dt.setFont(AddFont(font))
+        dt.setFont(AddFont(font, s))
         tmp_widget.Add(dt)
     End Sub
 
@@ -237,7 +237,7 @@ Public Class ClassPDF
         dt.setText(text)
         dt.setDim(size)
         dt.setColor(c)
-        dt.setFont(AddFont(CType(font, TYPE1), s))
+        dt.setFont(AddFont([Enum].Parse(GetType(TYPE1), Replace(font, " ", "")), s))
         tmp_widget.Add(dt)
     End Sub
     Public Sub AddTest(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long)
@@ -375,9 +375,8 @@ Public Class ClassPDF
     Public Sub AddImag(ByVal path_i As String, ByVal x As Long, ByVal y As Short)
         Dim new_x As String
         Dim p As PDF_widget_Img
-        ' The extension test is case-sensitive: only ".png" is converted, and any other path,
-        ' ".PNG" included, is passed on unchanged.
-        If Path.GetExtension(path_i) = ".png" Then
+        ' Only ".png", in any case, is converted; any other path is passed on unchanged.
+        If LCase(Path.GetExtension(path_i)) = ".png" Then
             ' The source PNG is also registered as an attached file, so it appears in the FILE
             ' section of data_add.
             AddFile(path_i, "", Tipo_File.file_img)
@@ -404,7 +403,7 @@ Public Class ClassPDF
     Public Sub AddImag(ByVal path_i As String, ByVal x As Long, ByVal y As Short, ByVal zoom As Decimal)
         Dim new_x As String
         Dim p As PDF_widget_Img
-        If Path.GetExtension(path_i) = ".png" Then
+        If LCase(Path.GetExtension(path_i)) = ".png" Then
             AddFile(path_i, "", Tipo_File.file_img)
             Dim tmp_source As Image = Image.FromFile(path_i)
             Dim tmp_temp As New Bitmap(tmp_source.Width, tmp_source.Height)
@@ -428,7 +427,7 @@ Public Class ClassPDF
     Public Sub AddImag(ByVal path_i As String, ByVal x As Long, ByVal y As Short, ByVal w As Long, ByVal h As Short)
         Dim new_x As String
         Dim p As PDF_widget_Img
-        If Path.GetExtension(path_i) = ".png" Then
+        If LCase(Path.GetExtension(path_i)) = ".png" Then
             AddFile(path_i, "", Tipo_File.file_img)
             Dim tmp_source As Image = Image.FromFile(path_i)
 
@@ -540,7 +539,8 @@ Public Class ClassPDF
 
     Public Function OutPDF(ByVal path As String) As Long
         Try
-            Dim tmp_file As New StreamWriter(path)
+            ' Latin-1 writes one byte a character, so the character counts below are the offsets.
+            Dim tmp_file As New StreamWriter(path, False, System.Text.Encoding.GetEncoding(28591))
             Dim tmp_n_p As Long
             Dim tmp_s As String
             Dim Tmp_Write As Long
@@ -718,6 +718,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & ">>" & ControlChars.CrLf
         tmp_str = tmp_str & "stream" & ControlChars.CrLf
 
+        CROSS.Add(n_obj, CROSS_TABLE)
         CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
@@ -735,8 +736,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & "endstream" & ControlChars.CrLf
         tmp_str = tmp_str & "endobj" & ControlChars.CrLf & ControlChars.CrLf
 
-        CROSS.Add(n_obj, CROSS_TABLE)
-        CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
+        CROSS_TABLE = CROSS_TABLE + tmp_length + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
         tmp_read.Close()
@@ -755,6 +755,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & "<< /Length " & tmp_length & ">>" & ControlChars.CrLf
         tmp_str = tmp_str & "stream" & ControlChars.CrLf
 
+        CROSS.Add(n_obj, CROSS_TABLE)
         CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
@@ -768,8 +769,7 @@ Public Class ClassPDF
         tmp_str = tmp_str & "endstream" & ControlChars.CrLf
         tmp_str = tmp_str & "endobj" & ControlChars.CrLf & ControlChars.CrLf
 
-        CROSS.Add(n_obj, CROSS_TABLE)
-        CROSS_TABLE = CROSS_TABLE + Len(tmp_str)
+        CROSS_TABLE = CROSS_TABLE + tmp_length + Len(tmp_str)
         w.Write(tmp_str)
         w.Flush()
         tmp_read.Close()

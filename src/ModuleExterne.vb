@@ -109,7 +109,7 @@ Module ModuleExterne
         sr1.Close()
 
         If b(0) = &H89 And b(1) = &H50 And b(2) = &H4E And b(3) = &H47 Then Return "png"
-        If b(0) = &HFF And b(1) = &HD8 And b(2) = &HFF And b(3) = &HE0 Then Return "jpg"
+        If b(0) = &HFF And b(1) = &HD8 And b(2) = &HFF Then Return "jpg"
 
         Return ""
 
@@ -164,7 +164,7 @@ Module ModuleExterne
 
     Function RandomStr(ByVal len_str As Short)
 
-        Dim z As Random = New Random()
+        Static z As Random = New Random()
         Dim Char_set As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789"
         Dim Random_str As String = ""
         Dim Rand As Integer
