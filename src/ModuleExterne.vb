@@ -299,12 +299,12 @@ Module ModuleExterne
     Function Rect2str(ByVal r As Rectangle) As String
         Dim rstr As String
 
-        ' Each field is three digits, 12 characters in all, and str2Rect reads them at fixed
-        ' positions. A value above 999 or below -99 widens its field and shifts the rest.
-        rstr = Format(r.X, "000")
-        rstr = rstr & Format(r.Y, "000")
-        rstr = rstr & Format(r.Width, "000")
-        rstr = rstr & Format(r.Height, "000")
+        ' Each field is three characters, 12 in all, and str2Rect reads them at fixed positions.
+        ' A value above 999 or below -99 widens its field and shifts the rest.
+        rstr = Format(r.X, "000;-00")
+        rstr = rstr & Format(r.Y, "000;-00")
+        rstr = rstr & Format(r.Width, "000;-00")
+        rstr = rstr & Format(r.Height, "000;-00")
 
         Return rstr
 

@@ -359,8 +359,7 @@ Public Class widget_Images
 
             If Left(d, 3) = Chr(22) & "x1" Then
                 ' Coordinates are read as exactly four characters because salva writes them
-                ' with Format "0000". A value outside 0..9999, or a negative one, would not be
-                ' four characters and would shift every record after it.
+                ' with Format "0000;-000", four characters for any value from -999 to 9999.
                 loca_x1 = Mid(d, 4, 4)
                 Ri(d, 8)
                 flagCorre = True
@@ -416,10 +415,10 @@ Public Class widget_Images
         a.Add("img" & img)
         tmp_file = ""
         tmp_file &= Chr(22) & "ID" & ID & Chr(20)
-        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
         tmp_file &= Chr(22) & "im" & img & Chr(20)
         ' Unknown records kept by apri are written back unchanged.
         tmp_file &= buff
@@ -435,10 +434,10 @@ Public Class widget_Images
     Public Function salva_srt() As String
         tmp_file = ""
         tmp_file &= Chr(22) & "ID" & ID & Chr(20)
-        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
         tmp_file &= Chr(22) & "im" & img & Chr(20)
 
         Return tmp_file

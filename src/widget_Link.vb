@@ -1215,13 +1215,12 @@ Public Class widget_Link
         tmp_file = ""
 
         tmp_file &= Chr(22) & "ID" & ID & Chr(20)
-        ' Coordinates are written with at least four digits and read back as exactly four, so
-        ' only values 0 to 9999 survive a round trip. 12345 or -5 would shift every later
-        ' field.
-        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        ' Coordinates are written and read back as exactly four characters, so values from -999
+        ' to 9999 survive a round trip ("-005" for -5). 12345 would shift every later field.
+        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         ' Only node and timeline ends store a target ID. A free end is restored from its x and
         ' y fields alone.
@@ -1268,10 +1267,10 @@ Public Class widget_Link
     Public Function salva_srt() As String
         tmp_file = ""
         tmp_file &= Chr(22) & "ID" & ID & Chr(20)
-        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file &= Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file &= Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         If n1.GetType.Name = "widget_Nodo" Then _
             tmp_file &= Chr(22) & "n1" & n1.ID & Chr(20)

@@ -203,11 +203,11 @@ Public Class widget_esempio
     Public Sub salva(ByRef d As String, ByRef l As Long, ByRef a As ArrayList)
         tmp_file = ""
         tmp_file = tmp_file & Chr(22) & "ID" & ID & Chr(20)
-        ' Only values from 0 to 9999 fit apri's fixed four-character field.
-        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        ' Values from -999 to 9999 fit apri's fixed four-character field.
+        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
         tmp_file = tmp_file & buff
         d = tmp_file
         l = Len(tmp_file)

@@ -190,7 +190,7 @@ Public Class widget_objet
         Do
             continua = False
             ' apri expects the layout written by salva and loops until d is empty, or until a field
-            ' starts with none of these five keys (such as a negative coordinate, which is 5 wide).
+            ' starts with none of these five keys.
             If Left(d, 3) = ChrW(22) & "ID" Then
                 ' The ID is read as exactly 32 characters. Removing 36 drops the 3-character key,
                 ' the 32-character ID and the ChrW(20) separator.
@@ -228,12 +228,12 @@ Public Class widget_objet
     Public Sub salva(ByRef d As String, ByRef l As Long, ByRef a As ArrayList)
         tmp_file = ""
         tmp_file &= ChrW(22) & "ID" & ID & ChrW(20)
-        ' Format "0000" gives exactly four characters only for values from 0 to 9999, which is the
-        ' fixed width apri reads back.
-        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        ' Format "0000;-000" gives exactly four characters for values from -999 to 9999, which is
+        ' the fixed width apri reads back.
+        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         tmp_file &= buff
         d = tmp_file
         ' Without buff, the length is 36 + 4 × 8 = 68.
@@ -243,10 +243,10 @@ Public Class widget_objet
     Public Function salva_srt() As String
         tmp_file = ""
         tmp_file &= ChrW(22) & "ID" & ID & ChrW(20)
-        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         tmp_file &= buff
         Return tmp_file
     End Function

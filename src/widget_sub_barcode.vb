@@ -419,10 +419,10 @@ Public Class widget_sub_barcode
         tmp_file &= ChrW(22) & "ID" & ID & ChrW(20)
         ' Coordinates are written as four-digit fields and read back as exactly 4 characters.
         ' They must stay within 0 to 9999 for the fixed widths to line up.
-        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         ' The encoding name and the code are encrypted together as one field. The bar pattern
         ' is left out because apri regenerates it.
         Dim stmp As String = tmpcif.AES_Encrypt(tmp_enco & bar_str, keypwd)
@@ -440,10 +440,10 @@ Public Class widget_sub_barcode
 
         tmp_file = ""
         tmp_file &= ChrW(22) & "ID" & ID & ChrW(20)
-        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file &= ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         Dim stmp As String = tmpcif.AES_Encrypt(tmp_enco & bar_str, keypwd)
         tmp_file &= ChrW(22) & "TT" & Format(Len(stmp), "0000") & stmp & ChrW(20)
         '----------------------------------------------------------

@@ -207,9 +207,9 @@ Public Class widget_sub_tabella
                 flag = True
             End If
             If (Left(d, 3) = ChrW(22) & "x1") Then
-                ' Exactly four characters are read, so a save and load round trip holds only for
-                ' coordinates from 0 to 9999. A negative or five-digit value widens the field and
-                ' throws every later field out of step.
+                ' Exactly four characters are read, so a save and load round trip holds for
+                ' coordinates from -999 to 9999. A five-digit value widens the field and throws
+                ' every later field out of step.
                 loca_x1 = Mid(d, 4, 4)
                 ' 4 + 4 is the 3-character tag, 4 digits and 1 separator.
                 Ri(d, 4 + 4)
@@ -242,10 +242,10 @@ Public Class widget_sub_tabella
         tmp_file = ""
         tmp_file = tmp_file & ChrW(22) & "ID" & ID & ChrW(20)
         ' The four-digit zero padding here is what apri relies on when it reads fixed widths.
-        tmp_file = tmp_file & ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         tmp_file = tmp_file & buff
         d = tmp_file
         l = Len(tmp_file)
@@ -256,10 +256,10 @@ Public Class widget_sub_tabella
     Public Function salva_srt() As String
         tmp_file = ""
         tmp_file = tmp_file & ChrW(22) & "ID" & ID & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file = tmp_file & ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file = tmp_file & ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         tmp_file = tmp_file & buff
         Return tmp_file
     End Function

@@ -482,10 +482,10 @@ Public Class widget_sub_timeline
         ' These widths must match apri. Coordinates and size need 0 to 9999 to fill exactly four
         ' digits, the font name needs fewer than 1000 characters, and each pin record needs fewer
         ' than 10000.
-        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         For t As Long = 0 To Arr_thumbtack.Count - 1
             tmp_thumbtack = Arr_thumbtack(t)
@@ -507,10 +507,10 @@ Public Class widget_sub_timeline
     Public Function salva_srt() As String
         tmp_file = ""
         tmp_file = tmp_file & Chr(22) & "ID" & ID & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         For t As Long = 0 To Arr_thumbtack.Count - 1
             tmp_thumbtack = Arr_thumbtack(t)

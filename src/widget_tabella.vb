@@ -590,10 +590,10 @@ Public Class widget_tabella
         ' here must also be added there and in apri.
         tmp_file += Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file += Chr(22) & "cb" & Color2str(color_br) & Chr(20)
         tmp_file += Chr(22) & "sb" & Color2str(color_sf) & Chr(20)
@@ -619,10 +619,10 @@ Public Class widget_tabella
         tmp_file = ""
         tmp_file += Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file += Chr(22) & "cb" & Color2str(color_br) & Chr(20)
         tmp_file += Chr(22) & "sb" & Color2str(color_sf) & Chr(20)

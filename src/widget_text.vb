@@ -392,8 +392,8 @@ Public Class widget_text
 
             If Left(d, 3) = "" & Chr(22) & "x1" Then
                 ' Fixed-width field of 8 characters: Chr(22), two-letter tag, four digits and the
-                ' Chr(20) separator. Coordinates must stay within 0..9999 so that Format(...,
-                ' "0000") writes exactly the four digits read here.
+                ' Chr(20) separator. Format(..., "0000;-000") writes exactly the four characters
+                ' read here for any coordinate from -999 to 9999.
                 loca_x1 = Mid(d, 4, 4)
                 Ri(d, 8)
                 impl = True
@@ -490,10 +490,10 @@ Public Class widget_text
         tmp_file = ""
         tmp_file &= "" & Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file &= "" & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file &= "" & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file &= "" & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file &= "" & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         ' The length counts the encoded text, after line breaks become Chr(21), because apri reads
         ' that many characters before decoding.
@@ -528,10 +528,10 @@ Public Class widget_text
         tmp_file = ""
         tmp_file &= "" & Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file &= "" & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file &= "" & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file &= "" & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file &= "" & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file &= "" & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file &= "" & Chr(22) & "TT" & Format(Len(tmp_text), "000000") & tmp_text & Chr(20)
 

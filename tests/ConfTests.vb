@@ -26,6 +26,8 @@ Public Class ConfTests
         Dim t As New widget_text With {.tts = tts, .conf = conf, .font_c = fonts}
         t.Nuovo("Ciao" & If(os = "Unix", vbLf, vbCrLf) & "mondo")
         t.text_hash = fonts.NewFont("Arial", 14)
+        ' Dragged past the page's left and top edges, as the image and the object below.
+        t.setRectangle(New Rectangle(-15, -120, 100, 100))
         doc.obj_widget.Add(t)
 
         Dim png = Path.Combine(Path.GetTempPath(), "conf_test.png")
@@ -34,11 +36,14 @@ Public Class ConfTests
         End Using
         Dim i As New widget_Images With {.file_Images = imgs}
         i.Nuovo(imgs.nuova_img_path(png))
+        i.setRectangle(New Rectangle(-30, 10, 40, 20))
         doc.obj_widget.Add(i)
 
         Dim n As New widget_Nodo With {.tts = tts, .conf = conf, .tmp_Font = fonts, .file_Images = imgs}
         n.Nuovo("Titolo")
         n.Text_t = "Corpo del nodo"
+        ' The title area as last drawn with the page scrolled right and down.
+        n.Titolo_z = New Rectangle(-20, -5, 100, 30)
         doc.obj_widget.Add(n)
 
         Dim tl As New widget_sub_timeline With {.tts = tts, .conf = conf, .loca_x1 = 100, .loca_y1 = 400, .loca_x2 = 500, .loca_y2 = 410}
@@ -52,6 +57,9 @@ Public Class ConfTests
         Dim lk As New widget_Link With {.tts = tts, .conf = conf, .obj_widget = doc.obj_widget}
         lk.Nuovo((n.loca_x1 + n.loca_x2) \ 2, (n.loca_y1 + n.loca_y2) \ 2, 500, 405)
         doc.obj_widget.Add(lk)
+        Dim o As New widget_objet
+        o.Nuovo(-40, -5, 60, 70)
+        doc.obj_widget.Add(o)
 
         doc.add_pag()
         Dim tb As New widget_tabella With {.tts = tts, .file_Images = imgs, .color_br = Color.Red, .color_sf = Color.White}
