@@ -38,6 +38,8 @@ Module ModuleGUI
         l2c2 = False
         p1 = 0
         p2 = 0
+        ' An empty text (a table cell with only a colour or picture) has no character to measure.
+        If text = "" Then Return False
         For x = 0 To Len(text)
             List.Clear()
             ' With one character, a start point over it gives position 0 and an end point gives 1,

@@ -5,7 +5,7 @@ Public Class thumbtack
 	Dim tmp As String
 	Dim tmp2 As String
   Dim tmpDec As Decimal
-	Public data As String = "****************"
+	Public data As String = "**********************"
 	Public label1 As String = ""
 	Public label2 As String = ""
 	Public exUnix As Long

@@ -114,6 +114,8 @@ Public Class SpeechTests
             last = l
         Next
         Assert.Equal(Len(text), last)
+        ' A table cell with no text gives no selection.
+        Assert.False(SelectTxt(0, 12, 100, 12, o, l, "", fnt, sf, b, g))
     End Sub
 
     <Fact>
