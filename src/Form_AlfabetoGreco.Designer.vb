@@ -189,7 +189,7 @@ Partial Class Form_AlfabetoGreco
         Me.BMai_V.Name = "BMai_V"
         Me.BMai_V.Size = New System.Drawing.Size(35, 35)
         Me.BMai_V.TabIndex = 134
-        Me.BMai_V.Text = "V"
+        Me.BMai_V.Text = "N"
         Me.BMai_V.UseVisualStyleBackColor = True
         '
         'BMai_M
@@ -429,7 +429,7 @@ Partial Class Form_AlfabetoGreco
         Me.BMin_v.Name = "BMin_v"
         Me.BMin_v.Size = New System.Drawing.Size(35, 35)
         Me.BMin_v.TabIndex = 110
-        Me.BMin_v.Text = "v"
+        Me.BMin_v.Text = "n"
         Me.BMin_v.UseVisualStyleBackColor = True
         '
         'BMin_m

@@ -83,7 +83,7 @@ Public Class Form_AlfabetoGreco
     End Sub
 
     Private Sub BMin_v_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_v.Click
-        c("v")
+        c("n")
     End Sub
 
     Private Sub BMin_x_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_x.Click
@@ -181,7 +181,7 @@ Public Class Form_AlfabetoGreco
     End Sub
 
     Private Sub BMai_V_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_V.Click
-        c("V")
+        c("N")
     End Sub
 
     Private Sub BMai_X_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_X.Click

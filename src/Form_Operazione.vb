@@ -2,7 +2,7 @@ Partial Public Class Form_Operazione
     Dim m1, m2 As Long
     Dim ret, ret50 As Size
     Dim font_tmp As Font
-    Dim string_format As StringFormat
+    Dim string_format As New StringFormat
     Dim layout_rect As Rectangle
     Dim bmpImg As Bitmap
     Dim tmp_x, tmp_y As Int16

@@ -59,7 +59,7 @@ Public Class Form_math
     ''' <summary>
     ''' Filled from ComboBox2zoom and passed to every element's tts_wort when drawing.
     ''' </summary>
-    Private zoom As Long
+    Private zoom As Decimal
 
     Private ArrMain As System.Collections.ArrayList
     Private tmp_obj

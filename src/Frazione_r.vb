@@ -202,13 +202,14 @@ Public Class Frazione_r
         For i = 0 To m1.Count - 1
             m1(i).Area(g, ix, ih, zoom, d_txt)
             x1 = x1 + ix
-            by = Math.Max(ih, by)
+            h1 = Math.Max(ih, h1)
         Next
         For i = 0 To m2.Count - 1
             m2(i).Area(g, ix, ih, zoom, d_txt)
             x2 = x2 + ix
-            by = by + Math.Max(ih, by)
+            h2 = Math.Max(ih, h2)
         Next
+        by = h1 + h2
 
         ' The reported width adds 10 * zoom of padding, so zoom 1.5 adds 15.
         bx = Math.Max(x1, x2) + (10 * zoom)

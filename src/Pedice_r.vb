@@ -135,9 +135,10 @@ Public Class Pedice_r
     Public Sub apri(ByVal tmp As String)
         Dim item1, dim1, val As String
         Dim v1 As Object
+        ' The block's own header (Chr(5) and its four-digit length) is dropped once.
+        Ri(tmp, 5)
         Do
             If Left(tmp, 1) = Chr(5) Then
-                Ri(tmp, 5)
                 ' Positions follow the record from salva: 2 is the type, 3 to 6 the length, 7
                 ' onward the payload.
                 item1 = Mid(tmp, 2, 1)

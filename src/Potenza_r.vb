@@ -134,9 +134,10 @@ Public Class Potenza_r
     Sub apri(ByVal tmp As String)
         Dim buff_tipo As String, buff_len As String, buff_dati As String
         Dim selt1
+        ' The block's own header (Chr(5) and its four-digit length) is dropped once.
+        Ri(tmp, 5)
         Do
             If Left(tmp, 1) = Chr(5) Then
-                Ri(tmp, 5)
                 ' After the marker, position 2 holds the tipo, 3-6 the length and data starts at
                 ' 7.
                 buff_tipo = Mid(tmp, 2, 1)

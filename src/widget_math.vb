@@ -454,12 +454,12 @@ Public Class widget_math
 
         tmp_file = tmp_file & Chr(22) & "ID" & ID & Chr(20)
 
-        ' The reader takes exactly four characters, so coordinates must stay between 0 and 9999 to
-        ' round-trip. A negative value formats to five characters.
-        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        ' The reader takes exactly four characters, so coordinates must stay between -999 and 9999
+        ' to round-trip.
+        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file = tmp_file & Chr(22) & "sf" & Format(Size_m, "00") & Chr(20)
 
@@ -483,10 +483,10 @@ Public Class widget_math
 
         tmp_file = tmp_file & Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file = tmp_file & Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file = tmp_file & Chr(22) & "sf" & Format(Size_m, "00") & Chr(20)
 

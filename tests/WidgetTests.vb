@@ -389,6 +389,7 @@ Public Class WidgetTests
     <Fact>
     Public Sub FormulaTypedWithStructureKeysAndGreekLetter()
         Dim f = Avvia()
+        Dim nu As String = "", largo As New List(Of Integer)
         WhenShown(Of logo_math)(Sub(l) l.Close())
         WhenShown(Of Form_math)(Sub(d)
                                     Dim scrivi = Sub(s As String)
@@ -399,11 +400,22 @@ Public Class WidgetTests
                                                  End Sub
                                     scrivi("2+")
                                     Tasto(d, Keys.F Or Keys.Control) : scrivi("1") : Tasto(d, Keys.Down) : scrivi("3") : Tasto(d, Keys.Right)
-                                    Tasto(d, Keys.P Or Keys.Control) : scrivi("2") : Tasto(d, Keys.Right)
+                                    ' Nu is picked inside the power, which then holds three elements.
+                                    WhenShown(Of Form_AlfabetoGreco)(Sub(g)
+                                                                         nu = g.BMai_V.Text & g.BMin_v.Text
+                                                                         g.BMin_v.PerformClick()
+                                                                     End Sub)
+                                    Tasto(d, Keys.P Or Keys.Control) : scrivi("2") : Tasto(d, Keys.G Or Keys.Control) : Tasto(d, Keys.Right)
                                     Tasto(d, Keys.R Or Keys.Control) : scrivi("5") : Tasto(d, Keys.Right)
                                     WhenShown(Of Form_AlfabetoGreco)(Sub(g) g.c("p"c))
                                     Tasto(d, Keys.G Or Keys.Control)
                                     scrivi("7") : Tasto(d, Keys.Back)
+                                    ' The formula is drawn wider at 125% than at 100%.
+                                    For Each z In {3, 4}
+                                        d.ts_zoom.SelectedIndex = z
+                                        Dim img As Bitmap = d.PictureBox.Image
+                                        largo.Add(Enumerable.Range(0, img.Width).Last(Function(x) Enumerable.Range(0, img.Height).Any(Function(y) img.GetPixel(x, y).R < 100)))
+                                    Next
                                     d.B_ok.PerformClick()
                                 End Sub)
         f.T_fun.PerformClick()
@@ -412,6 +424,9 @@ Public Class WidgetTests
         Assert.Equal({"Latino_r", "Frazione_r", "Latino_r", "Potenza_r", "Latino_r", "Radice_r", "Latino_r", "Greco_r"},
                      m.ArrMain.Cast(Of Object).Select(Function(o) o.GetType.Name))
         Assert.True(Inchiostro(f, 100, 100, 400, 160, Function(c) c.R < 100) > 50)
+        Assert.Equal("Nn", nu)
+        Assert.Contains(" ni ", m.ArrMain(3).tts)
+        Assert.True(largo(1) > largo(0))
         Dim visto As Integer
         WhenShown(Of Form_math)(Sub(d)
             visto = CType(Field(d, "ArrMain"), ArrayList).Count
@@ -419,6 +434,14 @@ Public Class WidgetTests
         End Sub)
         DoubleClick(f, 250, 130)
         Assert.Equal(8, visto)
+        ' Dragged past the top edge, the formula and its power come back from its saved record.
+        Drag(f, 250, 130, 250, 130)
+        Drag(f, 250, 130, 250, 10)
+        Dim rec As String = "", back As New widget_math
+        m.salva(rec, 0, Nothing)
+        back.apri(rec, Len(rec))
+        Assert.Equal(-20L, back.loca_y1)
+        Assert.Equal(m.salva_srt, back.salva_srt)
         f.Dispose()
     End Sub
 #End Region
@@ -451,6 +474,16 @@ Public Class WidgetTests
         Dim b As New B_Col
         Assert.Equal(184L, b.Gindex("Ciao mondo."))
         Assert.Equal(139L, b.Gindex("Ciao mondo. Questo e un testo."))
+    End Sub
+
+    <Fact>
+    Public Sub FractionIsAsTallAsItsTallestNumeratorAndDenominatorElements()
+        Dim g = Graphics.FromImage(New Bitmap(1, 1)), d As New d_gui, w, h, hf As Long
+        Dim uno As New Latino_r("1"), fr As New Frazione_r(New Latino_r("1"), New Latino_r("3"))
+        fr.addDenominatore(New Latino_r("4"))
+        uno.Area(g, w, h, 1, d)
+        fr.Area(g, w, hf, 1, d)
+        Assert.Equal(2 * h, hf)
     End Sub
 
     <Fact>
