@@ -70,8 +70,7 @@ Public Class Form_date
                 End If
 
                 If Mid(tmp_thumbtack.data, 11, 12) <> "************" Then
-                    tmpjoock = CShort(Mid(tmp_thumbtack.data, 11, 12).Replace("*", ""))
-                    tbAnno.Text = CInt(tmpjoock)
+                    tbAnno.Text = CInt(Mid(tmp_thumbtack.data, 11, 12).Replace("*", ""))
                 End If
 
                 If Mid(tmp_thumbtack.data, 1, 2) <> "**" Then
@@ -113,8 +112,9 @@ Public Class Form_date
         End If
 
         ' The same date is passed as both triples, and a result other than True aborts before
-        ' anything is stored.
-        If cdtset(cb_giorno.SelectedIndex, cb_mesi.SelectedIndex, CInt(tbAnno.Text), cb_giorno.SelectedIndex, cb_mesi.SelectedIndex, CInt(tbAnno.Text)) <> True Then
+        ' anything is stored. With no year the date is unset ("**") and not checked; a year that is
+        ' not a whole number is refused.
+        If tbAnno.Text <> "" AndAlso (Not Integer.TryParse(tbAnno.Text, Nothing) OrElse cdtset(cb_giorno.SelectedIndex, cb_mesi.SelectedIndex, CInt(tbAnno.Text), cb_giorno.SelectedIndex, cb_mesi.SelectedIndex, CInt(tbAnno.Text)) <> True) Then
             MsgBox("abcd")
             Exit Sub
         End If
@@ -168,7 +168,7 @@ Public Class Form_date
         GenLabel()
         tmp_thumbtack.data = tmp
         tmp_thumbtack.label1 = tbLabel.Text
-        tmp_thumbtack.exUnix = exUnix.Text
+        tmp_thumbtack.exUnix = Val(exUnix.Text)
         tmp_annule = True
         Me.Close()
 
@@ -293,7 +293,7 @@ Public Class Form_date
 
         tbLabel.Text = ""
 
-        If cb_giorno.SelectedIndex <> 0 And cb_mesi.SelectedIndex <> 0 And Len(tbAnno.Text) <> 0 Then
+        If cb_giorno.SelectedIndex <> 0 And cb_mesi.SelectedIndex <> 0 And Integer.TryParse(tbAnno.Text, Nothing) Then
             tbLabel.Text =
                             cb_giorno.Text & "-" &
                             cb_mesi.Text & "-" &

@@ -337,6 +337,23 @@ Public Class WidgetTests
         DoubleClick(f, 250, 305)
         Assert.Equal({"1-Gennaio-1969"}, tl.Arr_thumbtack.Cast(Of thumbtack).Select(Function(p) p.label1))
         f.Dispose()
+        ' A "-" typed in the year, then the date cleared and a time set: the pin keeps "**" for its date.
+        Dim pin As New Form_date With {.tmp_new = True}
+        pin.Show()
+        pin.tbAnno.Text = "-"
+        pin.B_data.PerformClick()
+        pin.cb_ora.SelectedIndex = 9
+        pin.B_ok.PerformClick()
+        Assert.Equal("0800" & New String("*"c, 18), pin.tmp_thumbtack.data)
+        ' A five-digit year comes back when the pin is edited again.
+        pin = New Form_date With {.tmp_new = True}
+        pin.Show()
+        pin.tbAnno.Text = "40000"
+        pin.B_ok.PerformClick()
+        Dim again As New Form_date With {.tmp_thumbtack = pin.tmp_thumbtack}
+        again.Show()
+        Assert.Equal("40000", again.tbAnno.Text)
+        again.Dispose()
     End Sub
 
     <Fact>
