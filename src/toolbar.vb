@@ -11,14 +11,21 @@ Public Class toolbar
     Private tmp_txt As String
     ''' <summary>
     ''' Copies the selection of the last foreign foreground window with Ctrl+C, then puts back the
-    ''' earlier clipboard text. Where no foreign window is known (no user32), the clipboard is read
-    ''' as it is. Any exception gives "".
+    ''' earlier clipboard content. Where no foreign window is known (no user32), the clipboard is
+    ''' read as it is. Any exception gives "".
     ''' </summary>
     Public Function Clipboard_GetText() As String
         'esegue get testo senza alterare la clipboard
         Try
             Dim a As String = Clipboard.GetText
             If tmp_ID = IntPtr.Zero Then Return a
+            ' Every format of the earlier clipboard (a picture, files, rich text) is kept to be put
+            ' back, and the clipboard is emptied, so text found after Ctrl+C is the selection.
+            Dim old As New DataObject
+            For Each k As String In Clipboard.GetDataObject.GetFormats(False)
+                old.SetData(k, Clipboard.GetData(k))
+            Next
+            Clipboard.Clear()
             ' A button click leaves the toolbar focused, so the remembered window is brought
             ' forward before the keys are sent.
             SetForegroundWindow(tmp_ID)
@@ -37,10 +44,9 @@ Public Class toolbar
             Dim b As String = Clipboard.GetText
             Console.WriteLine(GetWT(tmp_ID))
             Threading.Thread.Sleep(100)
-            ' Clipboard.SetText throws on an empty string, so an empty earlier clipboard is
-            ' cleared instead.
-            If a <> "" Then
-                Clipboard.SetText(a)
+            ' An empty earlier clipboard is cleared again.
+            If old.GetFormats.Length > 0 Then
+                Clipboard.SetDataObject(old, True)
             Else
                 Clipboard.Clear()
             End If
@@ -52,8 +58,8 @@ Public Class toolbar
     Private Sub toolbar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.icon
         Me.Location = New Point(0, 0)
-        ' At load the foreground window is the toolbar itself, and the timer skips it.
-        pro_ID = GetForegroundWindow()
+        ' The form is not shown yet at load, so its own handle is the one the timer skips.
+        pro_ID = Me.Handle
     End Sub
 
     Private Sub B_play_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play.Click

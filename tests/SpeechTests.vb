@@ -134,6 +134,12 @@ Public Class SpeechTests
                                   bar.B_Text.PerformClick()
                                   Clipboard.SetText("nodo copiato")
                                   bar.T_Nodo.PerformClick()
+                                  ' With a window to copy from (Windows), a copy that brings no text
+                                  ' collects nothing, and the earlier text is put back.
+                                  GetType(toolbar).GetField("tmp_ID", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(bar, New IntPtr(1))
+                                  Clipboard.SetText("vecchio")
+                                  bar.B_Text.PerformClick()
+                                  kept = kept AndAlso Clipboard.GetText = "vecchio"
                                   bar.B_max.PerformClick()
                               End Sub
         tick.Start()
