@@ -97,7 +97,7 @@ Public Class Class_theme
         ' icon_tre_gruppi
         icon_T_IRM = tmp_Class_theme.icon_T_IRM
         icon_T_fun = tmp_Class_theme.icon_T_fun
-        icon_T_tabel = tmp_Class_theme.icon_T_fun
+        icon_T_tabel = tmp_Class_theme.icon_T_tabel
         icon_B_Text = tmp_Class_theme.icon_B_Text
         icon_icon_size = tmp_Class_theme.icon_icon_size
         icon_B_img = tmp_Class_theme.icon_B_img
@@ -112,8 +112,6 @@ Public Class Class_theme
         tmp_conf = tmp_Class_theme.tmp_conf
         tmp_index = tmp_Class_theme.tmp_index
         tmp_str = tmp_Class_theme.tmp_str
-        ' CInt throws InvalidCastException if tmp_str is not numeric text.
-        icon_icon_size = CInt(tmp_Class_theme.tmp_str)
     End Sub
 
     ''' <summary>
@@ -125,7 +123,8 @@ Public Class Class_theme
 
 
     ''' <summary>
-    ''' Loads the index and tmp_str from the config. The visibility flags are not read from it.
+    ''' Loads the index, tmp_str and icon size from the config. The visibility flags are not read
+    ''' from it.
     ''' </summary>
     Public Sub New(ByVal conf As class_conf)
         Dim str As String
@@ -152,7 +151,6 @@ Public Class Class_theme
         icon_T_fun = True
         icon_T_tabel = True
         icon_B_Text = True
-        icon_icon_size = 36
         icon_B_img = True
 
         icon_B_map = True

@@ -121,7 +121,7 @@ Public Class class_fonts
         Next
     End Function
 
-    Sub getFont(ByVal ID As String, ByVal p_font As Font)
+    Sub getFont(ByVal ID As String, ByRef p_font As Font)
         p_font = New Font("Arial", 12, FontStyle.Strikeout)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
