@@ -249,7 +249,7 @@ Public Class Cellula
 
     If Left(apri, 2) = ChrW(5) & "t" Then
       Dim l As Long = Mid(apri, 3, 4)
-      text = Mid(apri, 7, l)
+      text = Replace(Mid(apri, 7, l), ChrW(21), If(os = "Unix", vbLf, vbCrLf))
       Ri(apri, 6 + l)
     End If
 

@@ -297,10 +297,13 @@ Public Class Form_Nodo
     End Sub
 
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
-        img_h = tmp_img.nuova_img()
+        Dim h As String = tmp_img.nuova_img()
 
-        ' "-1" from nuova_img means there is no picture to show.
-        If img_h <> "-1" Then img()
+        ' "-1" from nuova_img means the chooser was cancelled, so the picture in use stays.
+        If h <> "-1" Then
+            img_h = h
+            img()
+        End If
     End Sub
 
     ''' <summary>

@@ -144,13 +144,11 @@ Public Class Form_Tabella_obj
     End Sub
     Private img_h As String
     Private Sub B_img_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_img.Click
-        img_h = file_Images.nuova_img()
-        ' nuova_img returns "-1" when no picture was chosen. The path is then cleared rather than
-        ' stored.
-        If img_h <> "-1" Then
+        Dim h As String = file_Images.nuova_img()
+        ' nuova_img returns "-1" when no picture was chosen. The picture in use then stays.
+        If h <> "-1" Then
+            img_h = h
             img()
-        Else
-            img_h = ""
         End If
 
     End Sub

@@ -648,6 +648,8 @@ Public Class widget_Nodo
             End If
         End If
 
+        ' A part left empty is not hit, whatever an earlier selection found in it.
+        box1 = False : box2 = False
         If Titolo_t <> "" Then
             font_tmp1 = New Font(Titolo_f.Name, Titolo_f.Size, Titolo_f.Style, GraphicsUnit.Pixel)
             box1 = SelectTxt(x1, y1, x2, y2, tmp_s, tmp_p, Titolo_t, font_tmp1, Titolo_a, Titolo_z, g)
@@ -1054,8 +1056,8 @@ Public Class widget_Nodo
                 Ri(d, 36)
                 b = True
             End If
-            ' Coordinates are read as exactly four characters, matching Format(..., "0000") in
-            ' salva. Only values from 0 to 9999 survive a save and load unchanged.
+            ' Coordinates are read as exactly four characters, matching Format(..., "0000;-000")
+            ' in salva. Only values from -999 to 9999 survive a save and load unchanged.
             If Left(d, 3) = ChrW(22) & "x1" Then
                 loca_x1 = Mid(d, 4, 4)
                 Ri(d, 8)
@@ -1205,10 +1207,10 @@ Public Class widget_Nodo
         Dim tmp_f As String
         tmp_file = ""
         tmp_file += ChrW(22) & "ID" & ID & ChrW(20)
-        tmp_file += ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file += ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file += ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file += ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file += ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file += ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file += ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file += ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         ' Border width is written as two digits, so Box_z must stay between 0 and 99 for apri to
         ' read it back.
         tmp_file += ChrW(22) & "bs" & Format(Box_z, "00") & ChrW(20)
@@ -1256,10 +1258,10 @@ Public Class widget_Nodo
         Dim tmp_f As String
         tmp_file = ""
         tmp_file += ChrW(22) & "ID" & ID & ChrW(20)
-        tmp_file += ChrW(22) & "x1" & Format(loca_x1, "0000") & ChrW(20)
-        tmp_file += ChrW(22) & "y1" & Format(loca_y1, "0000") & ChrW(20)
-        tmp_file += ChrW(22) & "x2" & Format(loca_x2, "0000") & ChrW(20)
-        tmp_file += ChrW(22) & "y2" & Format(loca_y2, "0000") & ChrW(20)
+        tmp_file += ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
+        tmp_file += ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
+        tmp_file += ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)
+        tmp_file += ChrW(22) & "y2" & Format(loca_y2, "0000;-000") & ChrW(20)
         tmp_file += ChrW(22) & "bs" & Format(Box_z, "00") & ChrW(20)
         tmp_file += ChrW(22) & "bb" & Color2str(Box_b) & ChrW(20)
         tmp_file += ChrW(22) & "bc" & Color2str(Box_s) & ChrW(20)

@@ -254,16 +254,16 @@ Public Class widget_tabella
             Dim rr1 As Long = off_x + (tmp_x * Arr_c(tmp_tag) + loca_x1) * zoom - dif_x
             'coord. cella diminuita dimensione col. precedente
             If tmp_tag = 0 Then
-                lim_1 = off_x + loca_x1
+                lim_1 = off_x + loca_x1 * zoom
                 If Arr_c.Count = 1 Then
-                    lim_2 = off_x + loca_x2
+                    lim_2 = off_x + loca_x2 * zoom
                 Else
                     lim_2 = off_x + (tmp_x * Arr_c(1) + loca_x1) * zoom
                 End If
             Else
                 If tmp_tag + 1 = Arr_c.Count Then
                     lim_1 = off_x + (tmp_x * Arr_c(Arr_c.Count - 2) + loca_x1) * zoom
-                    lim_2 = off_x + loca_x2
+                    lim_2 = off_x + loca_x2 * zoom
                 Else
                     lim_1 = off_x + (tmp_x * Arr_c(tmp_tag - 1) + loca_x1) * zoom
                     lim_2 = off_x + (tmp_x * Arr_c(tmp_tag + 1) + loca_x1) * zoom
@@ -280,16 +280,16 @@ Public Class widget_tabella
             Dim lim_2, lim_1 As Long
             Dim rr1 As Long = off_y + (tmp_y * Arr_r(tmp_tag) + loca_y1) * zoom - dif_y
             If tmp_tag = 0 Then
-                lim_1 = off_y + loca_y1
+                lim_1 = off_y + loca_y1 * zoom
                 If Arr_r.Count = 1 Then
-                    lim_2 = off_y + loca_y2
+                    lim_2 = off_y + loca_y2 * zoom
                 Else
                     lim_2 = off_y + (tmp_y * Arr_r(1) + loca_y1) * zoom
                 End If
             Else
                 If tmp_tag + 1 = Arr_r.Count Then
                     lim_1 = off_y + (tmp_y * Arr_r(Arr_r.Count - 2) + loca_y1) * zoom
-                    lim_2 = off_y + loca_y2
+                    lim_2 = off_y + loca_y2 * zoom
                 Else
                     lim_1 = off_y + (tmp_y * Arr_r(tmp_tag - 1) + loca_y1) * zoom
                     lim_2 = off_y + (tmp_y * Arr_r(tmp_tag + 1) + loca_y1) * zoom
@@ -387,13 +387,13 @@ Public Class widget_tabella
             ' The new fraction is rebuilt from whole units. With width 200 and divider 0.25, li1
             ' is 50; a drag of 10 gives 60 / 200 = 0.3.
             Dim li1 As Long = lu * Arr_c(tmp_tag)
-            Dim li2 As Long = li1 + dif_x
+            Dim li2 As Long = li1 + dif_x * zoom
             Arr_c(tmp_tag) = li2 / lu
         ElseIf 110 <= tag And tag < 210 And bool_z Then
             tmp_tag = tag - 110
             Dim lu As Long = loca_y2 - loca_y1 'lung uni
             Dim li1 As Long = lu * Arr_r(tmp_tag)
-            Dim li2 As Long = li1 + dif_y
+            Dim li2 As Long = li1 + dif_y * zoom
             Arr_r(tmp_tag) = li2 / lu
         End If
         ' Corners are put back in order after every change, as in Nuovo.
@@ -500,8 +500,8 @@ Public Class widget_tabella
                 cx = True
             End If
             If Left(d, 3) = Chr(22) & "x1" Then
-                ' Coordinates are fixed four-digit fields written with "0000", so they read back
-                ' correctly only within 0 to 9999.
+                ' Coordinates are fixed four-character fields written with "0000;-000", so they
+                ' read back correctly only within -999 to 9999.
                 loca_x1 = Mid(d, 4, 4)
                 Ri(d, 8)
                 cx = True
@@ -590,10 +590,10 @@ Public Class widget_tabella
         ' here must also be added there and in apri.
         tmp_file += Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file += Chr(22) & "cb" & Color2str(color_br) & Chr(20)
         tmp_file += Chr(22) & "sb" & Color2str(color_sf) & Chr(20)
@@ -619,10 +619,10 @@ Public Class widget_tabella
         tmp_file = ""
         tmp_file += Chr(22) & "ID" & ID & Chr(20)
 
-        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000") & Chr(20)
-        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000") & Chr(20)
-        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000") & Chr(20)
+        tmp_file += Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y1" & Format(loca_y1, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "x2" & Format(loca_x2, "0000;-000") & Chr(20)
+        tmp_file += Chr(22) & "y2" & Format(loca_y2, "0000;-000") & Chr(20)
 
         tmp_file += Chr(22) & "cb" & Color2str(color_br) & Chr(20)
         tmp_file += Chr(22) & "sb" & Color2str(color_sf) & Chr(20)
@@ -699,9 +699,10 @@ Public Class widget_tabella
             Dim tmp_text As String = Mid(Str, 6, tts_lung)
             Dim ce As New Cellula
 
-            ' Loaded cells get only file_Images here; tts is handed to a cell when it is
-            ' double-clicked.
+            ' Loaded cells get file_Images and their table here; tts is handed to a cell when it
+            ' is double-clicked.
             ce.file_Images = file_Images
+            ce.wtab = Me
             ce.apri(tmp_text)
             Arr.Add(ce)
             Ri(Str, 5 + tts_lung)
@@ -760,9 +761,11 @@ Public Class widget_tabella
         For i As Long = 0 To Arr_obj.Count - 1
             tts_r = Arr_obj(i).ar
             tts_c = Arr_obj(i).ac
+            ' Cells outside the current grid are skipped, as in g.
+            If tts_r > Arr_r.Count Or tts_c > Arr_c.Count Then Continue For
             If tts_c = 0 Then
                 c1 = fx1
-                c2 = zoma_text.Width * Arr_c(0) + fx1
+                c2 = zoma_text.Width * If(Arr_c.Count = 0, 1, Arr_c(0)) + fx1
             Else
                 If tts_c = Arr_c.Count Then
                     c1 = zoma_text.Width * Arr_c(tts_c - 1) + fx1
@@ -774,7 +777,7 @@ Public Class widget_tabella
             End If
             If tts_r = 0 Then
                 r1 = fy1
-                r2 = zoma_text.Height * Arr_r(0) + fy1
+                r2 = zoma_text.Height * If(Arr_r.Count = 0, 1, Arr_r(0)) + fy1
             Else
                 If tts_r = Arr_r.Count Then
                     r1 = zoma_text.Height * Arr_r(tts_r - 1) + fy1
@@ -808,6 +811,8 @@ Public Class widget_tabella
     Public Function tts_select(ByRef g As Graphics, ByVal x1 As Long, ByVal y1 As Long, ByVal x2 As Long, ByVal y2 As Long, _
                           ByRef o As Long, ByRef l As Long, ByRef flag As Long) As Boolean
         'definizione zone stretture
+        ' x1 and y1 are in document units, so the search below measures the table in them too.
+        zoma_text = cartRec(loca_x1, loca_y1, loca_x2, loca_y2)
         Dim cartellaLoca_x1 As Long = x1 - loca_x1
         Dim cartellaLoca_y1 As Long = y1 - loca_y1
 
@@ -857,9 +862,11 @@ Public Class widget_tabella
         For i As Long = 0 To Arr_obj.Count - 1
             tts_r = Arr_obj(i).ar
             tts_c = Arr_obj(i).ac
+            ' Cells outside the current grid are skipped, as in g.
+            If tts_r > Arr_r.Count Or tts_c > Arr_c.Count Then Continue For
             If tts_c = 0 Then
                 c1 = fx1
-                c2 = zoma_text.Width * Arr_c(0) + fx1
+                c2 = zoma_text.Width * If(Arr_c.Count = 0, 1, Arr_c(0)) + fx1
             Else
                 If tts_c = Arr_c.Count Then
                     c1 = zoma_text.Width * Arr_c(tts_c - 1) + fx1
@@ -871,7 +878,7 @@ Public Class widget_tabella
             End If
             If tts_r = 0 Then
                 r1 = fy1
-                r2 = zoma_text.Height * Arr_r(0) + fy1
+                r2 = zoma_text.Height * If(Arr_r.Count = 0, 1, Arr_r(0)) + fy1
             Else
                 If tts_r = Arr_r.Count Then
                     r1 = zoma_text.Height * Arr_r(tts_r - 1) + fy1
@@ -910,7 +917,7 @@ Public Class widget_tabella
             If tts_r <= Arr_r.Count And tts_c <= Arr_c.Count Then
                 If tts_c = 0 Then
                     c1 = loca_x1
-                    c2 = zoma_text.Width * Arr_c(0) + loca_x1
+                    c2 = zoma_text.Width * If(Arr_c.Count = 0, 1, Arr_c(0)) + loca_x1
                 Else
                     If tts_c = Arr_c.Count Then
                         c1 = zoma_text.Width * Arr_c(tts_c - 1) + loca_x1
@@ -922,7 +929,7 @@ Public Class widget_tabella
                 End If
                 If tts_r = 0 Then
                     r1 = loca_y1
-                    r2 = zoma_text.Height * Arr_r(0) + loca_y1
+                    r2 = zoma_text.Height * If(Arr_r.Count = 0, 1, Arr_r(0)) + loca_y1
                 Else
                     If tts_r = Arr_r.Count Then
                         r1 = zoma_text.Height * Arr_r(tts_r - 1) + loca_y1

@@ -39,6 +39,8 @@ Public Class ConfTests
         Dim n As New widget_Nodo With {.tts = tts, .conf = conf, .tmp_Font = fonts, .file_Images = imgs}
         n.Nuovo("Titolo")
         n.Text_t = "Corpo del nodo"
+        ' Dragged past the left edge of the page.
+        n.loca_x1 = -30
         doc.obj_widget.Add(n)
 
         Dim tl As New widget_sub_timeline With {.tts = tts, .conf = conf, .loca_x1 = 100, .loca_y1 = 400, .loca_x2 = 500, .loca_y2 = 410}
@@ -55,6 +57,7 @@ Public Class ConfTests
 
         doc.add_pag()
         Dim tb As New widget_tabella With {.tts = tts, .file_Images = imgs, .color_br = Color.Red, .color_sf = Color.White}
+        tb.setRectangle(New Rectangle(40, -20, 200, 100))
         doc.obj_widget.Add(tb)
         Dim st As New widget_sub_tabella With {.tts = tts, .conf = conf}
         st.Nuovo(50, 60, 0, 0)

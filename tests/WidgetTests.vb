@@ -28,7 +28,7 @@ Public Class WidgetTests
 
     ''' <summary>Mono's file dialog is a form: the name is typed in its name box and Open pressed, a few
     ''' ticks after it shows (pressed while it still draws its thumbnails, Mono's dialog locks up).</summary>
-    Private Shared Sub PickFile(ByVal path As String)
+    Private Shared Sub PickFile(ByVal path As String, Optional ByVal tasto As String = "Open")
         Dim n = 0, tm As New Timer With {.Interval = 100}
         AddHandler tm.Tick, Sub()
                                 Dim d = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.Text = "Open")
@@ -37,7 +37,7 @@ Public Class WidgetTests
                                 If n < 4 Then Return
                                 tm.Stop()
                                 Tutti(d).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                                Tutti(d).OfType(Of Button).First(Function(x) x.Text = "Open").PerformClick()
+                                Tutti(d).OfType(Of Button).First(Function(x) x.Text = tasto).PerformClick()
                             End Sub
         tm.Start()
     End Sub
@@ -222,13 +222,24 @@ Public Class WidgetTests
             Assert.InRange(Inchiostro(f, 25, 85, 95, 115, rosso) * 10000 \ (z * z), 2000, 2200)
             Assert.True(Inchiostro(f, 120, 20, 240, 140, rosso) > 0)
         Next
-        Dim visto As String = ""
+        ' The title is read once, then cleared, with a picture choice cancelled: the picture stays
+        ' and the body is what a later reading finds.
+        Drag(f, 50, 200, 50, 200)
+        Drag(f, 170, 41, 190, 41)
+        Dim visto As String = "", h = n.img_h
         WhenShown(Of Form_Nodo)(Sub(d)
             visto = d.TextBox_Tio.Text
-            d.ToolStripButton12.PerformClick()
+            d.TextBox_Tio.Text = ""
+            PickFile("", "Cancel")
+            d.ToolStripButton4.PerformClick()
+            d.ToolStripButton11.PerformClick()
         End Sub)
         DoubleClick(f, 180, 80)
         Assert.Equal("Titolo", visto)
+        Assert.Equal(h, n.img_h)
+        Drag(f, 50, 200, 50, 200)
+        Drag(f, 172, 51, 188, 51)
+        Assert.Equal("Corpo", n.tts_text(0))
         f.Dispose()
     End Sub
 
@@ -266,19 +277,30 @@ Public Class WidgetTests
         Drag(f, 100, 100, 400, 200)
         Dim t As widget_tabella = Pag(f).obj_widget(0)
         Assert.Equal({3L, 2L}, {t.c, t.r})
+        Dim png = IO.Path.Combine(Cartella(f), "c.png")
+        Using b As New Bitmap(20, 20)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
         For Each z In {100, 200}
             Pag(f).obj_foglio.setZoom(z)
             f.rendering()
             WhenShown(Of Form_Tabella_obj)(Sub(d)
-                d.TextBox.Text = "z" & z
+                d.TextBox.Text = "z" & z & vbLf & "."
+                ' A picture chosen, then a choice cancelled on the next edit.
+                PickFile(If(z = 100, png, ""), If(z = 100, "Open", "Cancel"))
+                d.B_img.PerformClick()
                 d.B_ok.PerformClick()
             End Sub)
             ' Third column, second row: the same cell at both zooms.
             DoubleClick(f, 350, 175)
         Next
         Dim celle = CType(Field(t, "Arr_obj"), ArrayList).Cast(Of Cellula)
-        Assert.Equal({"z200"}, celle.Select(Function(c) c.text))
+        Assert.Equal({"z200" & vbLf & "."}, celle.Select(Function(c) c.text))
         Assert.Equal({2L, 1L}, {celle(0).ac, celle(0).ar})
+        Assert.NotEqual("", celle(0).img_h)
+        ' The last column divider, dragged at zoom 200, lands where it was dropped.
+        Drag(f, 300, 130, 350, 130)
+        Assert.Equal(0.833, CDbl(CType(Field(t, "Arr_c"), ArrayList)(1)), 3)
         ' Moved, undone and redone, the table keeps its dividers and its cell.
         Dim prima = t.salva_srt
         Drag(f, 150, 120, 180, 120)
@@ -288,6 +310,27 @@ Public Class WidgetTests
         Assert.Equal(prima, t.salva_srt)
         f.RedoToolStripMenuItem.PerformClick()
         Assert.Equal(dopo, t.salva_srt)
+        Assert.Equal("z200" & vbLf & ".", celle(0).text)
+        ' Cut to one column from the cell editor, the table leaves that cell out, takes a new cell in
+        ' its second row, reads it at zoom 200 and saves as .pdf.
+        WhenShown(Of Form_Tabella_obj)(Sub(d)
+            WhenShown(Of Form_Tabella)(Sub(d2)
+                d2.UD_c.Value = 1
+                d2.B_ok.PerformClick()
+            End Sub)
+            d.tb_tab.PerformClick()
+        End Sub)
+        DoubleClick(f, 405, 175)
+        WhenShown(Of Form_Tabella_obj)(Sub(d)
+            d.TextBox.Text = "a"
+            d.B_ok.PerformClick()
+        End Sub)
+        DoubleClick(f, 280, 175)
+        Drag(f, 50, 50, 50, 50)
+        Drag(f, 272, 175, 288, 175)
+        Assert.Same(t, Field(f, "tmp_obj_tts"))
+        Assert.Equal(1L, Field(f, "flaf_tts"))
+        Pag(f).salva(IO.Path.Combine(Cartella(f), "t.pdf"))
         f.Dispose()
     End Sub
 
