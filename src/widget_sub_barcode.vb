@@ -344,7 +344,7 @@ Public Class widget_sub_barcode
             If Left(d, 3) = ChrW(22) & "x1" Then 'x1
                 loca_x1 = Mid(d, 4, 4)
                 ' 8 = 3 for the marker and key, 4 for the digits and 1 for the terminator.
-                ' This matches the "0000" format written by salva.
+                ' This matches the "0000;-000" format written by salva.
                 Ri(d, 8)
                 tmp_flag = True
             End If
@@ -418,7 +418,7 @@ Public Class widget_sub_barcode
         tmp_file = ""
         tmp_file &= ChrW(22) & "ID" & ID & ChrW(20)
         ' Coordinates are written as four-digit fields and read back as exactly 4 characters.
-        ' They must stay within 0 to 9999 for the fixed widths to line up.
+        ' They must stay within -999 to 9999 for the fixed widths to line up.
         tmp_file &= ChrW(22) & "x1" & Format(loca_x1, "0000;-000") & ChrW(20)
         tmp_file &= ChrW(22) & "y1" & Format(loca_y1, "0000;-000") & ChrW(20)
         tmp_file &= ChrW(22) & "x2" & Format(loca_x2, "0000;-000") & ChrW(20)

@@ -482,7 +482,7 @@ Public Class widget_sub_timeline
         tmp_file = ""
         ' apri reads exactly 32 characters of ID back.
         tmp_file = tmp_file & Chr(22) & "ID" & ID & Chr(20)
-        ' These widths must match apri. Coordinates and size need 0 to 9999 to fill exactly four
+        ' These widths must match apri. Coordinates need -999 to 9999 and size 0 to 9999 to fill exactly four
         ' digits, the font name needs fewer than 1000 characters, and each pin record needs fewer
         ' than 10000.
         tmp_file = tmp_file & Chr(22) & "x1" & Format(loca_x1, "0000;-000") & Chr(20)
