@@ -4,14 +4,14 @@ Public Class Form_date
     ''' Set while combos are filled or cleared, so newdate and newora do not put default values into
     ''' fields meant to stay blank.
     ''' </summary>
-    Dim lodebool As Boolean
+    Dim bool_load As Boolean
     Public tmp_thumbtack As thumbtack
     Public tmp_new As Boolean = False
     Public tmp_annule As Boolean
 
     Private Sub Form_date_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        lodebool = True
+        bool_load = True
         cb_mesi.Items.Add("")
         cb_mesi.Items.Add("Gennaio")
         cb_mesi.Items.Add("Febbraio")
@@ -46,27 +46,27 @@ Public Class Form_date
             cb_secondo.Items.Add(Format(x, "00"))
         Next
         cb_secondo.SelectedIndex = 0
-        lodebool = False
+        bool_load = False
 
         ' With tmp_new False, tmp_thumbtack must be set before the form loads, because its data
         ' and exUnix are read here.
         If tmp_new = False Then
-            Dim tmpjoock As Short
+            Dim tmp_index As Short
             With tmp_thumbtack.data
 
                 ' The data string holds hour (1-2), minute (3-4), second (5-6), day (7-8), month
                 ' (9-10) and year (11-22). A "**" pair, or a year of all "*", means the part is
                 ' unset.
                 If Mid(tmp_thumbtack.data, 7, 2) <> "**" Then
-                    tmpjoock = CShort(Mid(tmp_thumbtack.data, 7, 2))
+                    tmp_index = CShort(Mid(tmp_thumbtack.data, 7, 2))
                     ' Index 0 is the blank entry, so the day number is also its combo index; the
                     ' same holds for the month.
-                    cb_giorno.SelectedIndex = tmpjoock
+                    cb_giorno.SelectedIndex = tmp_index
                 End If
 
                 If Mid(tmp_thumbtack.data, 9, 2) <> "**" Then
-                    tmpjoock = CShort(Mid(tmp_thumbtack.data, 9, 2))
-                    cb_mesi.SelectedIndex = tmpjoock
+                    tmp_index = CShort(Mid(tmp_thumbtack.data, 9, 2))
+                    cb_mesi.SelectedIndex = tmp_index
                 End If
 
                 If Mid(tmp_thumbtack.data, 11, 12) <> "************" Then
@@ -76,18 +76,18 @@ Public Class Form_date
                 If Mid(tmp_thumbtack.data, 1, 2) <> "**" Then
                     ' Hour, minute and second combos start at 00 after the blank entry, so the
                     ' index is the value plus one. For example, hour "07" is index 8.
-                    tmpjoock = CShort(Mid(tmp_thumbtack.data, 1, 2) + 1)
-                    cb_ora.SelectedIndex = tmpjoock
+                    tmp_index = CShort(Mid(tmp_thumbtack.data, 1, 2) + 1)
+                    cb_ora.SelectedIndex = tmp_index
                 End If
 
                 If Mid(tmp_thumbtack.data, 3, 2) <> "**" Then
-                    tmpjoock = CShort(Mid(tmp_thumbtack.data, 3, 2) + 1)
-                    cb_minuto.SelectedIndex = tmpjoock
+                    tmp_index = CShort(Mid(tmp_thumbtack.data, 3, 2) + 1)
+                    cb_minuto.SelectedIndex = tmp_index
                 End If
 
                 If Mid(tmp_thumbtack.data, 5, 2) <> "**" Then
-                    tmpjoock = CShort(Mid(tmp_thumbtack.data, 5, 2) + 1)
-                    cb_secondo.SelectedIndex = tmpjoock
+                    tmp_index = CShort(Mid(tmp_thumbtack.data, 5, 2) + 1)
+                    cb_secondo.SelectedIndex = tmp_index
                 End If
 
             End With
@@ -120,7 +120,6 @@ Public Class Form_date
         End If
 
         Dim tmp As String = ""
-        Dim tmp_ora As String = ""
 
         'Ore
         If cb_ora.SelectedIndex = 0 Then
@@ -159,10 +158,9 @@ Public Class Form_date
         End If
 
         'Anno
-        Dim thumblock As String = tbAnno.Text
         ' The year is padded with "*" to 12 characters, giving a fixed data string of 22
         ' characters.
-        tmp += thumblock.PadRight(12, "*")
+        tmp += tbAnno.Text.PadRight(12, "*")
 
         'salvataggio
         GenLabel()
@@ -176,10 +174,9 @@ Public Class Form_date
 
     Private Sub tbAnno_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbAnno.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim test As Boolean = KeyAscii <> 45
         ' Only digits, backspace (8), 24 and "-" get through; any other key becomes Chr(0) and is
         ' discarded.
-        If KeyAscii < 48 And KeyAscii <> 24 And KeyAscii <> 8 And test Then
+        If KeyAscii < 48 And KeyAscii <> 24 And KeyAscii <> 8 And KeyAscii <> 45 Then
             KeyAscii = 0 ' getta il tasto convalidato
         ElseIf KeyAscii > 57 Then
             KeyAscii = 0
@@ -217,7 +214,7 @@ Public Class Form_date
     ''' </summary>
     Public Sub newdate()
 
-        If lodebool Then Exit Sub
+        If bool_load Then Exit Sub
         If cb_giorno.SelectedIndex = 0 Then
             cb_giorno.SelectedIndex = 1
         End If
@@ -233,13 +230,13 @@ Public Class Form_date
     Private Sub B_data_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_data.Click
 
         ' Without this flag, clearing one field would trigger newdate and refill the others.
-        lodebool = True
+        bool_load = True
 
         cb_mesi.SelectedIndex = 0
         cb_giorno.SelectedIndex = 0
         tbAnno.Text = ""
 
-        lodebool = False
+        bool_load = False
 
         GenLabel()
 
@@ -265,7 +262,7 @@ Public Class Form_date
     ''' </summary>
     Public Sub newora()
 
-        If lodebool Then Exit Sub
+        If bool_load Then Exit Sub
 
         If cb_minuto.SelectedIndex = 0 Then
             cb_minuto.SelectedIndex = 1
@@ -279,13 +276,13 @@ Public Class Form_date
 
     Private Sub B_ora_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ora.Click
 
-        lodebool = True
+        bool_load = True
 
         cb_minuto.SelectedIndex = 0
         cb_secondo.SelectedIndex = 0
         cb_ora.SelectedIndex = 0
 
-        lodebool = False
+        bool_load = False
 
     End Sub
 
