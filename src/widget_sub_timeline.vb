@@ -27,8 +27,6 @@ Public Class widget_sub_timeline
     Private SelectPen As New Pen(Color.Black, 1)
     Public tts As SintesiVocale          'classe estensione speech api 5.1
     Public conf As class_conf
-    Private bar_str As String
-    Private tmp_dic As Decimal
     Public Arr_thumbtack As ArrayList
 
     Public Sub New(clone As widget_sub_timeline)
@@ -153,13 +151,12 @@ Public Class widget_sub_timeline
         zoma_print = cartRec(off_x + (loca_x1) * zoom, off_y + (loca_y1) * zoom, off_x + (loca_x2) * zoom, off_y + (loca_y2) * zoom)
         ' The pixel font size is scaled by zoom, so labels grow with the page: size 12 at zoom 1.5
         ' draws 18 px.
-        Dim font As New Font(tmp_font, Convert.ToSingle(tmp_size * zoom), FontStyle.Regular, GraphicsUnit.Pixel)
-        bar_str = "°"
+        Dim font As New Font(tmp_font, tmp_size * zoom, FontStyle.Regular, GraphicsUnit.Pixel)
 
         If zoma_print.Height < zoma_print.Width Then
-            Dim zzy As Long = zoma_print.Y + zoma_print.Height / 2
+            Dim line_y As Long = zoma_print.Y + zoma_print.Height / 2
 
-            g.DrawLine(New Pen(tmp_color), zoma_print.X, zzy, zoma_print.X + zoma_print.Width, zzy)
+            g.DrawLine(New Pen(tmp_color), zoma_print.X, line_y, zoma_print.X + zoma_print.Width, line_y)
 
 
             Dim pgx As Long
@@ -174,14 +171,14 @@ Public Class widget_sub_timeline
                 ' flag scales the line length, so 0.5 on a 200-pixel line places the pin 100 px
                 ' from the start, with its label centred on that x below the line.
                 pgx = zoma_print.X + t_ht.flag * zoma_print.Width - dimension.Width / 2
-                pgy = zzy + 5 * zoom
-                g.FillEllipse(Cb, zoma_print.X + t_ht.flag * zoma_print.Width, zzy - 5 * zoom, 10 * zoom, 10 * zoom)
+                pgy = line_y + 5 * zoom
+                g.FillEllipse(Cb, zoma_print.X + t_ht.flag * zoma_print.Width, line_y - 5 * zoom, 10 * zoom, 10 * zoom)
                 g.DrawString(t_ht.label1, font, Cb, pgx, pgy)
             Next
         Else
-            Dim zzx As Long = zoma_print.X + zoma_print.Width / 2
+            Dim line_x As Long = zoma_print.X + zoma_print.Width / 2
 
-            g.DrawLine(New Pen(tmp_color), zzx, zoma_print.Y, zzx, zoma_print.Y + zoma_print.Height)
+            g.DrawLine(New Pen(tmp_color), line_x, zoma_print.Y, line_x, zoma_print.Y + zoma_print.Height)
 
 
             Dim pgx As Long
@@ -193,11 +190,11 @@ Public Class widget_sub_timeline
 
                 t_ht = Arr_thumbtack(t)
                 dimension = g.MeasureString(t_ht.label1, font)
-                pgx = zzx + 5 * zoom
+                pgx = line_x + 5 * zoom
                 ' In the vertical case flag scales the height, and the label sits to the right,
                 ' centred on the pin's y.
                 pgy = zoma_print.Y + t_ht.flag * zoma_print.Height - dimension.Height / 2
-                g.FillEllipse(Cb, zzx - 5 * zoom, zoma_print.Y + t_ht.flag * zoma_print.Height, 10 * zoom, 10 * zoom)
+                g.FillEllipse(Cb, line_x - 5 * zoom, zoma_print.Y + t_ht.flag * zoma_print.Height, 10 * zoom, 10 * zoom)
                 g.DrawString(t_ht.label1, font, Cb, pgx, pgy)
             Next
         End If
@@ -338,18 +335,18 @@ Public Class widget_sub_timeline
         ' A 1x1 bitmap only provides a Graphics for MeasureString. The font is not zoomed because
         ' the PDF works in page units.
         Dim canvas As Graphics = Graphics.FromImage(New Bitmap(1, 1))
-        Dim zzy As Long
-        Dim font As New Font(tmp_font, Convert.ToSingle(tmp_size), FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim tmp_dy As Long
+        Dim font As New Font(tmp_font, tmp_size, FontStyle.Regular, GraphicsUnit.Pixel)
         Dim size As SizeF
 
         ' Orientation comes from zoma_print, which only g and g_move set, so the element must be
         ' drawn before export. The PDF y axis grows upward, hence p.pag_y minus each y.
         If zoma_print.Height < zoma_print.Width Then
-            ' zzy is minus half the height, so this is the midline: y1 = 100, y2 = 110 and pag_y =
-            ' 800 give zzy = -5 and a line at 695.
-            zzy = (loca_y1 - loca_y2) / 2
+            ' tmp_dy is minus half the height, so this is the midline: y1 = 100, y2 = 110 and pag_y =
+            ' 800 give tmp_dy = -5 and a line at 695.
+            tmp_dy = (loca_y1 - loca_y2) / 2
             Dim L As Long = (loca_x2 - loca_x1)
-            pdf.AddLine(loca_x1, p.pag_y - loca_y1 + zzy, loca_x2, p.pag_y - loca_y1 + zzy, tmp_color)
+            pdf.AddLine(loca_x1, p.pag_y - loca_y1 + tmp_dy, loca_x2, p.pag_y - loca_y1 + tmp_dy, tmp_color)
 
             Dim pgx As Long
             Dim pgy As Long
@@ -358,14 +355,14 @@ Public Class widget_sub_timeline
                 tmp_thumbtack = Arr_thumbtack(t)
                 size = canvas.MeasureString(tmp_thumbtack.label1, font)
                 pgx = loca_x1 + (L * tmp_thumbtack.flag)
-                pgy = p.pag_y - loca_y1 + zzy
+                pgy = p.pag_y - loca_y1 + tmp_dy
                 pdf.AddTest(pgx - size.Width / 2, pgy - size.Height, tmp_thumbtack.label1, TYPE1.Arial, tmp_size, tmp_color)
 
                 pdf.AddEllipse(pgx, pgy, pgx + 5, pgy + 5, tmp_color)
             Next
         Else
-            ' Here zzy is minus the full height, so pins move down the page as flag grows.
-            zzy = loca_y1 - loca_y2
+            ' Here tmp_dy is minus the full height, so pins move down the page as flag grows.
+            tmp_dy = loca_y1 - loca_y2
             ' L is minus half the width, so loca_x1 - L is the centre: x1 = 50 and x2 = 60 give L
             ' = -5 and x = 55.
             Dim L As Long = (loca_x1 - loca_x2) / 2
@@ -376,7 +373,7 @@ Public Class widget_sub_timeline
             For t As Long = 0 To Arr_thumbtack.Count - 1
                 tmp_thumbtack = Arr_thumbtack(t)
                 size = canvas.MeasureString(tmp_thumbtack.label1, font)
-                pgy = p.pag_y - loca_y1 + (zzy * tmp_thumbtack.flag)
+                pgy = p.pag_y - loca_y1 + (tmp_dy * tmp_thumbtack.flag)
                 pgx = loca_x1 - L
                 pdf.AddTest(pgx + 10, pgy, tmp_thumbtack.label1, TYPE1.Arial, tmp_size, tmp_color)
                 pdf.AddEllipse(pgx, pgy, pgx + 5, pgy + 5, tmp_color)
@@ -386,14 +383,14 @@ Public Class widget_sub_timeline
     Public Sub DoubleClick(ByVal x As Long, ByVal y As Long)
         ' The dialog edits copies of the pins, made through salva and apri as the clone does, so
         ' Annulla leaves the pins as they were. Pins, font, size and colour are taken only on OK.
-        Dim t_zzz As New ArrayList
+        Dim Arr_copy As New ArrayList
         For Each t As thumbtack In Arr_thumbtack
             tmp_thumbtack = New thumbtack
             tmp_thumbtack.apri(t.salva)
-            t_zzz.Add(tmp_thumbtack)
+            Arr_copy.Add(tmp_thumbtack)
         Next
         Dim A As New Form_linea_del_tempo
-        A.Arr_temp = t_zzz
+        A.Arr_temp = Arr_copy
         A.tmp_font = tmp_font
         A.tmp_size = tmp_size
         A.tmp_color = tmp_color
@@ -402,7 +399,7 @@ Public Class widget_sub_timeline
             tmp_font = A.tmp_font
             tmp_size = A.tmp_size
             tmp_color = A.tmp_color
-            Arr_thumbtack = t_zzz
+            Arr_thumbtack = Arr_copy
         End If
         A.Dispose()
     End Sub
@@ -412,34 +409,34 @@ Public Class widget_sub_timeline
         Dim dim_str As String
         Arr_thumbtack.Clear()
         Do
-            Dim print As Boolean = False
+            Dim tmp_flag As Boolean = False
             ' Each field is Chr(22), a two-character tag and the value. The count passed to Ri
             ' covers those 3 characters, the value and the Chr(20) that salva writes after it, for
             ' example 3 + 32 + 1 = 36 for ID.
             If Left(d, 3) = Chr(22) & "ID" Then
                 ID = Mid(d, 4, 32)
                 Ri(d, 36)
-                print = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "x1" Then
                 loca_x1 = Mid(d, 4, 4)
                 Ri(d, 4 + 4)
-                print = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "y1" Then
                 loca_y1 = Mid(d, 4, 4)
                 Ri(d, 4 + 4)
-                print = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "x2" Then
                 loca_x2 = Mid(d, 4, 4)
                 Ri(d, 4 + 4)
-                print = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "y2" Then
                 loca_y2 = Mid(d, 4, 4)
                 Ri(d, 4 + 4)
-                print = True
+                tmp_flag = True
             End If
 
 
@@ -449,7 +446,7 @@ Public Class widget_sub_timeline
                 ' own text is taken whole and not scanned for tags.
                 Dim s_tmp As String = Mid(d, 4 + 4, dim_str)
                 Ri(d, 4 + 4 + dim_str)
-                print = True
+                tmp_flag = True
                 tmp_thumbtack = New thumbtack
                 tmp_thumbtack.apri(s_tmp)
                 Arr_thumbtack.Add(tmp_thumbtack)
@@ -459,18 +456,18 @@ Public Class widget_sub_timeline
             If Left(d, 3) = Chr(22) & "fs" Then
                 tmp_size = Mid(d, 4, 4)
                 Ri(d, 4 + 4)
-                print = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "ff" Then
                 dim_str = Mid(d, 4, 3)
                 tmp_font = Mid(d, 4 + 3, dim_str)
                 Ri(d, 4 + 3 + dim_str)
-                print = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "fc" Then
                 tmp_color = str2Color(Mid(d, 4, 4 + 4 + 4))
                 Ri(d, 4 + 4 + 4 + 4)
-                print = True
+                tmp_flag = True
             End If
             ' x starts at the record length and drops once per pass, so a tag that nothing
             ' consumes still ends the loop after at most Len(d) passes.
