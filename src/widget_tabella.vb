@@ -307,7 +307,6 @@ Public Class widget_tabella
 
     Private tmp_tag As Long
     Private tmp_x, tmp_y As Long
-    Private tmp_2 As Long
     ''' <summary>
     ''' Set by g_move when the dragged divider stays strictly between its neighbours, and read by
     ''' move.
@@ -489,7 +488,7 @@ Public Class widget_tabella
         Dim misd As Long = Len(d)
         Arr_c.Clear() : Arr_r.Clear() : Arr_obj.Clear() : buff = ""
         Do
-            Dim cx As Boolean = False
+            Dim tmp_flag As Boolean = False
             ' Every pass tests all tags, so records can appear in any order.
             If Left(d, 3) = Chr(22) & "ID" Then
                 ID = Mid(d, 4, 32)
@@ -497,47 +496,47 @@ Public Class widget_tabella
                 ' Chr(20). That is 3 + 32 + 1 = 36 here and 3 + 4 + 1 = 8 for the coordinates. The
                 ' ID is read as exactly 32 characters.
                 Ri(d, 36)
-                cx = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "x1" Then
                 ' Coordinates are fixed four-character fields written with "0000;-000", so they
                 ' read back correctly only within -999 to 9999.
                 loca_x1 = Mid(d, 4, 4)
                 Ri(d, 8)
-                cx = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "y1" Then
                 loca_y1 = Mid(d, 4, 4)
                 Ri(d, 8)
-                cx = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "x2" Then
                 loca_x2 = Mid(d, 4, 4)
                 Ri(d, 8)
-                cx = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "y2" Then
                 loca_y2 = Mid(d, 4, 4)
                 Ri(d, 8)
-                cx = True
+                tmp_flag = True
             End If
 
             If Left(d, 3) = Chr(22) & "cb" Then
                 color_br = str2Color(Mid(d, 4, 12))
                 Ri(d, 16)
-                cx = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "sb" Then
                 color_sf = str2Color(Mid(d, 4, 12))
                 co = New SolidBrush(color_sf)
                 Ri(d, 16)
-                cx = True
+                tmp_flag = True
             End If
 
             If Left(d, 3) = Chr(22) & "cs" Then
                 s = Mid(d, 4, 2)
                 Ri(d, 6)
-                cx = True
+                tmp_flag = True
             End If
 
             Dim lung As Long
@@ -548,14 +547,14 @@ Public Class widget_tabella
                 ' vc and vr carry a three-digit length, so the divider string is at most 999
                 ' characters. c and r are derived back as the divider count + 1.
                 Ri(d, 7 + lung)
-                cx = True
+                tmp_flag = True
             End If
             If Left(d, 3) = Chr(22) & "vr" Then
                 lung = Mid(d, 4, 3)
                 tab_Str2Arr(Mid(d, 7, lung), Arr_r)
                 r = Arr_r.Count + 1
                 Ri(d, 7 + lung)
-                cx = True
+                tmp_flag = True
             End If
 
             If Left(d, 3) = Chr(22) & "dc" Then
@@ -564,12 +563,12 @@ Public Class widget_tabella
                 lung = Mid(d, 4, 5)
                 cel_Str2Arr(Mid(d, 9, lung), Arr_obj)
                 Ri(d, 9 + lung)
-                cx = True
+                tmp_flag = True
             End If
 
             ' An unknown record is copied into buff up to and including its Chr(20). salva writes
             ' it back unchanged, so fields this class does not read survive a save.
-            If Not cx Then
+            If Not tmp_flag Then
                 Dim x As Char
                 Do
                     x = Left(d, 1)
@@ -578,7 +577,7 @@ Public Class widget_tabella
                     If x = Chr(20) Then Exit Do
                 Loop
 
-                cx = True
+                tmp_flag = True
             End If
             ' misd bounds the number of passes by the original length of d.
             misd -= 1
@@ -659,8 +658,8 @@ Public Class widget_tabella
     End Function
     Public Sub tab_Str2Arr(ByVal Str As String, ByRef Arr As ArrayList)
         'lung delle cifre
-        Dim ppp_l As Long = Mid(Str, 1, 1)
-        Dim ppp As Long = 10 ^ ppp_l
+        Dim n_cifre As Long = Mid(Str, 1, 1)
+        Dim scala As Long = 10 ^ n_cifre
         Ri(Str, 1)
         Dim s As String
 
@@ -668,9 +667,9 @@ Public Class widget_tabella
         s = Str
         If Len(s) = 0 Then Exit Sub
         Do
-            provv = Mid(s, 1, ppp_l)
-            Arr.Add(provv / ppp)
-            Ri(s, ppp_l)
+            provv = Mid(s, 1, n_cifre)
+            Arr.Add(provv / scala)
+            Ri(s, n_cifre)
         Loop Until Len(s) = 0
     End Sub
 
@@ -813,8 +812,8 @@ Public Class widget_tabella
         'definizione zone stretture
         ' x1 and y1 are in document units, so the search below measures the table in them too.
         zoma_text = cartRec(loca_x1, loca_y1, loca_x2, loca_y2)
-        Dim cartellaLoca_x1 As Long = x1 - loca_x1
-        Dim cartellaLoca_y1 As Long = y1 - loca_y1
+        Dim rel_x1 As Long = x1 - loca_x1
+        Dim rel_y1 As Long = y1 - loca_y1
 
         Dim x, y As Long 'saperlo dall'interno di me stesso
         Dim sc2 As Long
@@ -829,7 +828,7 @@ Public Class widget_tabella
                 sc2 = zoma_text.Width * Arr_c(i)
             End If
 
-            If ac1 < cartellaLoca_x1 And cartellaLoca_x1 < sc2 Then
+            If ac1 < rel_x1 And rel_x1 < sc2 Then
                 For ii As Long = 0 To Arr_r.Count
                     If ii = Arr_r.Count Then
                         sr2 = zoma_text.Height
@@ -837,7 +836,7 @@ Public Class widget_tabella
                         sr2 = zoma_text.Height * Arr_r(ii)
                     End If
 
-                    If ar1 < cartellaLoca_y1 And cartellaLoca_y1 < sr2 Then
+                    If ar1 < rel_y1 And rel_y1 < sr2 Then
                         x = i
                         y = ii
                         Exit For
