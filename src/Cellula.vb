@@ -129,19 +129,19 @@ Public Class Cellula
       pdf.AddImag(file_Images.get_path(img_h), p.pag_y - by2 + tmp_yoff, bx1 + tmp_xoff, tmp_x, tmp_y)
 
     End If
-    Dim position As TYPE1
+    Dim pdf_font As TYPE1
     If text <> "" Then
       r = cartRec(bx1, by1, bx2, by2)
       r.Y = p.pag_y - r.Y
 
       If TextFont = "Arial" Then
-        position = TYPE1.Arial
+        pdf_font = TYPE1.Arial
       ElseIf TextFont = "Courier New" Then
-        position = TYPE1.CourierNew
+        pdf_font = TYPE1.CourierNew
       ElseIf TextFont = "Times New Roman" Then
-        position = TYPE1.TimesNewRoman
+        pdf_font = TYPE1.TimesNewRoman
       End If
-      pdf.AddTestBox(r, text, position, TextSize, TextColor, TextStyle, string_format)
+      pdf.AddTestBox(r, text, pdf_font, TextSize, TextColor, TextStyle, string_format)
     End If
   End Sub
 

@@ -46,10 +46,7 @@ Public Class Form_Tabella_obj
     Private Sub Form_Tabella_obj_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Icon = My.Resources.icon
         font_Pub = New class_fonts
-        Dim tmp As Object
-        tmp = CB_tts1
-        tts.ComboBoxVoce(tmp)
-        CB_tts1 = tmp
+        tts.ComboBoxVoce(CB_tts1)
         ' Filling the combos raises SelectedIndexChanged. This flag makes those handlers skip
         ' rand_text until loading ends, then rand_text runs once.
         bool_load = True
@@ -174,13 +171,13 @@ Public Class Form_Tabella_obj
             ' drawn 320x160 at (0,58).
             If (tmp_y / ratio) > tmp_x Then
                 tmp_y = (tmp_x * ratio)
-                tmp_yoff = CShort(((tmp_y2 - tmp_y) / 2))
+                tmp_yoff = (tmp_y2 - tmp_y) / 2
             End If
             ' This test uses the height already reduced above. After that branch, tmp_x*ratio
             ' equals tmp_y up to rounding, so normally only one axis shrinks.
             If (tmp_x * ratio) > tmp_y Then
                 tmp_x = (tmp_y / ratio)
-                tmp_xoff = CShort(((tmp_x2 - tmp_x) / 2))
+                tmp_xoff = (tmp_x2 - tmp_x) / 2
             End If
             g.DrawImage(immagine, tmp_xoff, tmp_yoff, tmp_x, tmp_y)
         End Using
