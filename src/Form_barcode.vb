@@ -19,8 +19,6 @@ Public Class Form_barcode
 
     Dim tmp_x As Int16
     Dim tmp_y As Int16
-    Dim tmp_s As Int16
-    Dim the_font As New Font("Times New Roman", 12, System.Drawing.FontStyle.Regular, GraphicsUnit.Pixel)
 
     Private Sub Form_barcode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -67,7 +65,7 @@ Public Class Form_barcode
             If (IsNumeric(TB_code.Text) = False) Or TB_code.Text Like "*[!0-9]*" Then
                 Exit Sub
             End If
-            If Len(TB_code.Text.ToString) < 13 Then
+            If Len(TB_code.Text) < 13 Then
                 Dim tmp_barcode As String = TB_code.Text
                 Dim tmp_integer As Int64 = CLng(tmp_barcode)
                 ' Leading zeros are lost by the Int64 conversion and restored here to 12 digits
@@ -76,7 +74,7 @@ Public Class Form_barcode
                 tmp_barcode = tmpCodeBar.EAN13_CalculateCheckSum(tmp_barcode)
                 TB_code.Text = tmp_barcode
 
-            ElseIf Len(TB_code.Text.ToString) = 13 Then
+            ElseIf Len(TB_code.Text) = 13 Then
                 ' The check digit worked out from the first 12 typed digits is appended to them and
                 ' compared with the typed code; Yes takes the right one.
                 Dim tmp_barcode As String = Mid(TB_code.Text, 1, 12)
@@ -91,7 +89,7 @@ Public Class Form_barcode
 
         ElseIf (cb_code.Text = "Code 39") Then
             ' A True result leaves the preview undrawn.
-            If tmpCodeBar.Code39_getBar(CStr(TB_code.Text), tmp_gui) Then
+            If tmpCodeBar.Code39_getBar(TB_code.Text, tmp_gui) Then
                 MessageBox.Show("Dot Net Perls is awesome.")
                 Exit Sub
             End If
@@ -103,7 +101,6 @@ Public Class Form_barcode
 
         tmp_x = PictureBox.Width
         tmp_y = PictureBox.Height
-        tmp_s = 10
 
         bmpFolgio = New Bitmap(tmp_x, tmp_y)
 
