@@ -105,30 +105,30 @@ Public Class widget_sub_barcode
 
         If setSelect Then
 
-            fx1 = CLng(CDec(off_x) + (CDec(loca_x1) * zoom))
-            fy1 = CLng(CDec(off_y) + (CDec(loca_y1) * zoom))
+            fx1 = off_x + loca_x1 * zoom
+            fy1 = off_y + loca_y1 * zoom
 
-            fx2 = CLng(CDec(off_x) + (CDec(loca_x2) * zoom))
-            fy2 = CLng(CDec(off_y) + (CDec(loca_y2) * zoom))
+            fx2 = off_x + loca_x2 * zoom
+            fy2 = off_y + loca_y2 * zoom
 
             ' The dashed frame sits 4 pixels outside the barcode. The 8-pixel handles sit just
             ' outside each corner.
             zoma_text = cartRec(fx1 - 4, fy1 - 4, fx2 + 4, fy2 + 4)
 
             g.DrawRectangle(SelectPen, zoma_text)
-            g.FillRectangle(Brushes.White, CSng(fx1 - 8), CSng(fy1 - 8), 8, 8) 'X1Y1
-            g.DrawRectangle(Pens.Black, CSng(fx1 - 8), CSng(fy1 - 8), 8, 8)
-            g.FillRectangle(Brushes.White, CSng(fx1 - 8), CSng(fy2), 8, 8) 'X1Y2
-            g.DrawRectangle(Pens.Black, CSng(fx1 - 8), CSng(fy2), 8, 8)
-            g.FillRectangle(Brushes.White, CSng(fx2), CSng(fy1 - 8), 8, 8) 'X2Y1
-            g.DrawRectangle(Pens.Black, CSng(fx2), CSng(fy1 - 8), 8, 8)
-            g.FillRectangle(Brushes.White, CSng(fx2), CSng(fy2), 8, 8) 'X2Y2
-            g.DrawRectangle(Pens.Black, CSng(fx2), CSng(fy2), 8, 8)
+            g.FillRectangle(Brushes.White, fx1 - 8, fy1 - 8, 8, 8) 'X1Y1
+            g.DrawRectangle(Pens.Black, fx1 - 8, fy1 - 8, 8, 8)
+            g.FillRectangle(Brushes.White, fx1 - 8, fy2, 8, 8) 'X1Y2
+            g.DrawRectangle(Pens.Black, fx1 - 8, fy2, 8, 8)
+            g.FillRectangle(Brushes.White, fx2, fy1 - 8, 8, 8) 'X2Y1
+            g.DrawRectangle(Pens.Black, fx2, fy1 - 8, 8, 8)
+            g.FillRectangle(Brushes.White, fx2, fy2, 8, 8) 'X2Y2
+            g.DrawRectangle(Pens.Black, fx2, fy2, 8, 8)
 
         End If
 
-        zoma_text = cartRec(CLng(CDec(off_x) + (CDec(loca_x1) * zoom)), CLng(CDec(off_y) + (CDec(loca_y1) * zoom)), _
-                         CLng(CDec(off_x) + (CDec(loca_x2) * zoom)), CLng(CDec(off_y) + (CDec(loca_y2) * zoom)))
+        zoma_text = cartRec(off_x + loca_x1 * zoom, off_y + loca_y1 * zoom, _
+                         off_x + loca_x2 * zoom, off_y + loca_y2 * zoom)
 
         If Len(tmp_gui) Then
 
@@ -157,7 +157,7 @@ Public Class widget_sub_barcode
         End If
 
         ' The font size follows zoom. At zoom 0.5 the text is 6 points.
-        Dim bar_font As New Font("Courier New", CSng(CDec(12) * zoom), FontStyle.Regular)
+        Dim bar_font As New Font("Courier New", 12 * zoom, FontStyle.Regular)
 
         g.DrawString(bar_str, bar_font, Brushes.Black, zoma_text, string_format)
 
@@ -168,23 +168,23 @@ Public Class widget_sub_barcode
         If tag = 1 Then
             ' This only draws the outline during a drag. The stored coordinates change only
             ' when move is called.
-            zoma_text = cartRec(CLng(CDec(off_x) + (CDec(loca_x1) * zoom) - dif_x), CLng(CDec(off_y) + (CDec(loca_y1) * zoom) - dif_y), _
-                         CLng(CDec(off_x) + (CDec(loca_x2) * zoom) - dif_x), CLng(CDec(off_y) + (CDec(loca_y2) * zoom) - dif_y))
+            zoma_text = cartRec(off_x + loca_x1 * zoom - dif_x, off_y + loca_y1 * zoom - dif_y, _
+                         off_x + loca_x2 * zoom - dif_x, off_y + loca_y2 * zoom - dif_y)
 
         ElseIf tag = 2 Then
-            zoma_text = cartRec(CLng(CDec(off_x) + (CDec(loca_x1) * zoom) - dif_x), CLng(CDec(off_y) + (CDec(loca_y1) * zoom) - dif_y), _
-                         CLng(CDec(off_x) + (CDec(loca_x2) * zoom)), CLng(CDec(off_y) + (CDec(loca_y2) * zoom)))
+            zoma_text = cartRec(off_x + loca_x1 * zoom - dif_x, off_y + loca_y1 * zoom - dif_y, _
+                         off_x + loca_x2 * zoom, off_y + loca_y2 * zoom)
 
         ElseIf tag = 3 Then
-            zoma_text = cartRec(CLng(CDec(off_x) + (CDec(loca_x1) * zoom)), CLng(CDec(off_y) + (CDec(loca_y1) * zoom) - dif_y), _
-                         CLng(CDec(off_x) + (CDec(loca_x2) * zoom) - dif_x), CLng(CDec(off_y) + (CDec(loca_y2) * zoom)))
+            zoma_text = cartRec(off_x + loca_x1 * zoom, off_y + loca_y1 * zoom - dif_y, _
+                         off_x + loca_x2 * zoom - dif_x, off_y + loca_y2 * zoom)
 
         ElseIf tag = 4 Then
-            zoma_text = cartRec(CLng(CDec(off_x) + (CDec(loca_x1) * zoom) - dif_x), CLng(CDec(off_y) + (CDec(loca_y1) * zoom)), _
-                         CLng(CDec(off_x) + (CDec(loca_x2) * zoom)), CLng(CDec(off_y) + (CDec(loca_y2) * zoom) - dif_y))
+            zoma_text = cartRec(off_x + loca_x1 * zoom - dif_x, off_y + loca_y1 * zoom, _
+                         off_x + loca_x2 * zoom, off_y + loca_y2 * zoom - dif_y)
         ElseIf tag = 5 Then
-            zoma_text = cartRec(CLng(CDec(off_x) + (CDec(loca_x1) * zoom)), CLng(CDec(off_y) + (CDec(loca_y1) * zoom)), _
-                         CLng(CDec(off_x) + (CDec(loca_x2) * zoom) - dif_x), CLng(CDec(off_y) + (CDec(loca_y2) * zoom) - dif_y))
+            zoma_text = cartRec(off_x + loca_x1 * zoom, off_y + loca_y1 * zoom, _
+                         off_x + loca_x2 * zoom - dif_x, off_y + loca_y2 * zoom - dif_y)
 
         End If
 
@@ -233,23 +233,23 @@ Public Class widget_sub_barcode
 
         If tag = 1 Then
             ' Mouse deltas are scaled by zoom before they are added to document coordinates.
-            loca_x1 = CLng(CDec(loca_x1) + (CDec(dif_x) * zoom))
-            loca_y1 = CLng(CDec(loca_y1) + (CDec(dif_y) * zoom))
-            loca_x2 = CLng(CDec(loca_x2) + (CDec(dif_x) * zoom))
-            loca_y2 = CLng(CDec(loca_y2) + (CDec(dif_y) * zoom))
+            loca_x1 = loca_x1 + dif_x * zoom
+            loca_y1 = loca_y1 + dif_y * zoom
+            loca_x2 = loca_x2 + dif_x * zoom
+            loca_y2 = loca_y2 + dif_y * zoom
         ElseIf tag = 2 Then
-            loca_x1 = CLng(CDec(loca_x1) + (CDec(dif_x) * zoom))
-            loca_y1 = CLng(CDec(loca_y1) + (CDec(dif_y) * zoom))
+            loca_x1 = loca_x1 + dif_x * zoom
+            loca_y1 = loca_y1 + dif_y * zoom
         ElseIf tag = 3 Then
-            loca_y1 = CLng(CDec(loca_y1) + (CDec(dif_y) * zoom))
-            loca_x2 = CLng(CDec(loca_x2) + (CDec(dif_x) * zoom))
+            loca_y1 = loca_y1 + dif_y * zoom
+            loca_x2 = loca_x2 + dif_x * zoom
         ElseIf tag = 4 Then
-            loca_x1 = CLng(CDec(loca_x1) + (CDec(dif_x) * zoom))
-            loca_y2 = CLng(CDec(loca_y2) + (CDec(dif_y) * zoom))
+            loca_x1 = loca_x1 + dif_x * zoom
+            loca_y2 = loca_y2 + dif_y * zoom
 
         ElseIf tag = 5 Then
-            loca_x2 = CLng(CDec(loca_x2) + (CDec(dif_x) * zoom))
-            loca_y2 = CLng(CDec(loca_y2) + (CDec(dif_y) * zoom))
+            loca_x2 = loca_x2 + dif_x * zoom
+            loca_y2 = loca_y2 + dif_y * zoom
 
         End If
 
@@ -294,9 +294,9 @@ Public Class widget_sub_barcode
                 If Mid(tmp_gui, x, 1) = "1" Then
                     ' PDF places its origin at the bottom left, so y is flipped against the
                     ' page height. The +20 keeps the same text band as on screen.
-                    pdf.AddRettangolo(CLng(tmp_x1), (p.pag_y - loca_y1), CLng(tmp_x1 + tmp_passo), (p.pag_y - loca_y2) + 20, Color.Black)
+                    pdf.AddRettangolo(tmp_x1, (p.pag_y - loca_y1), tmp_x1 + tmp_passo, (p.pag_y - loca_y2) + 20, Color.Black)
                 Else
-                    pdf.AddRettangolo(CLng(tmp_x1), (p.pag_y - loca_y1), CLng(tmp_x1 + tmp_passo), (p.pag_y - loca_y2) + 20, Color.White)
+                    pdf.AddRettangolo(tmp_x1, (p.pag_y - loca_y1), tmp_x1 + tmp_passo, (p.pag_y - loca_y2) + 20, Color.White)
                 End If
                 tmp_x1 = tmp_x1 + tmp_passo
 
