@@ -16,8 +16,6 @@ Public Class Form_linea_del_tempo
     Public tmp_color As Color
 
 
-    Private tmp_dic As Decimal
-
 #Region "          Bottoni							                                                                   1.0"
 
     Private Sub B_ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_ok.Click
@@ -139,21 +137,21 @@ Public Class Form_linea_del_tempo
 
     Public Sub cam()
 
-        Dim tmp_index As Short
-        Dim tmp_pcz As Decimal
+        Dim tmp_count As Short
+        Dim tmp_passo As Decimal
 
-        tmp_index = Me.Arr_temp.Count()
+        tmp_count = Me.Arr_temp.Count()
 
         ' A single entry sits in the middle, which also avoids dividing by zero.
-        If tmp_index = 1 Then
+        If tmp_count = 1 Then
             Arr_temp.Item(0).flag = 0.5
         Else
 
             ' Entries spread evenly from 0 to 1, e.g. 3 entries give 0, 0.5 and 1.
-            tmp_pcz = 1 / (tmp_index - 1)
+            tmp_passo = 1 / (tmp_count - 1)
 
             For I As Long = 0 To Arr_temp.Count - 1
-                Arr_temp.Item(I).flag = I * tmp_pcz
+                Arr_temp.Item(I).flag = I * tmp_passo
             Next
 
         End If

@@ -3,8 +3,6 @@ Public Class thumbtack
 	Dim tmpcif As New Class_Cifrario
 	Public id As String = Mid(RandomMD5(), 2, 4)
 	Dim tmp As String
-	Dim tmp2 As String
-  Dim tmpDec As Decimal
 	Public data As String = "**********************"
 	Public label1 As String = ""
 	Public label2 As String = ""
