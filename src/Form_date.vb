@@ -52,45 +52,41 @@ Public Class Form_date
         ' and exUnix are read here.
         If tmp_new = False Then
             Dim tmp_index As Short
-            With tmp_thumbtack.data
+            ' The data string holds hour (1-2), minute (3-4), second (5-6), day (7-8), month
+            ' (9-10) and year (11-22). A "**" pair, or a year of all "*", means the part is
+            ' unset.
+            If Mid(tmp_thumbtack.data, 7, 2) <> "**" Then
+                tmp_index = CShort(Mid(tmp_thumbtack.data, 7, 2))
+                ' Index 0 is the blank entry, so the day number is also its combo index; the
+                ' same holds for the month.
+                cb_giorno.SelectedIndex = tmp_index
+            End If
 
-                ' The data string holds hour (1-2), minute (3-4), second (5-6), day (7-8), month
-                ' (9-10) and year (11-22). A "**" pair, or a year of all "*", means the part is
-                ' unset.
-                If Mid(tmp_thumbtack.data, 7, 2) <> "**" Then
-                    tmp_index = CShort(Mid(tmp_thumbtack.data, 7, 2))
-                    ' Index 0 is the blank entry, so the day number is also its combo index; the
-                    ' same holds for the month.
-                    cb_giorno.SelectedIndex = tmp_index
-                End If
+            If Mid(tmp_thumbtack.data, 9, 2) <> "**" Then
+                tmp_index = CShort(Mid(tmp_thumbtack.data, 9, 2))
+                cb_mesi.SelectedIndex = tmp_index
+            End If
 
-                If Mid(tmp_thumbtack.data, 9, 2) <> "**" Then
-                    tmp_index = CShort(Mid(tmp_thumbtack.data, 9, 2))
-                    cb_mesi.SelectedIndex = tmp_index
-                End If
+            If Mid(tmp_thumbtack.data, 11, 12) <> "************" Then
+                tbAnno.Text = CInt(Mid(tmp_thumbtack.data, 11, 12).Replace("*", ""))
+            End If
 
-                If Mid(tmp_thumbtack.data, 11, 12) <> "************" Then
-                    tbAnno.Text = CInt(Mid(tmp_thumbtack.data, 11, 12).Replace("*", ""))
-                End If
+            If Mid(tmp_thumbtack.data, 1, 2) <> "**" Then
+                ' Hour, minute and second combos start at 00 after the blank entry, so the
+                ' index is the value plus one. For example, hour "07" is index 8.
+                tmp_index = CShort(Mid(tmp_thumbtack.data, 1, 2) + 1)
+                cb_ora.SelectedIndex = tmp_index
+            End If
 
-                If Mid(tmp_thumbtack.data, 1, 2) <> "**" Then
-                    ' Hour, minute and second combos start at 00 after the blank entry, so the
-                    ' index is the value plus one. For example, hour "07" is index 8.
-                    tmp_index = CShort(Mid(tmp_thumbtack.data, 1, 2) + 1)
-                    cb_ora.SelectedIndex = tmp_index
-                End If
+            If Mid(tmp_thumbtack.data, 3, 2) <> "**" Then
+                tmp_index = CShort(Mid(tmp_thumbtack.data, 3, 2) + 1)
+                cb_minuto.SelectedIndex = tmp_index
+            End If
 
-                If Mid(tmp_thumbtack.data, 3, 2) <> "**" Then
-                    tmp_index = CShort(Mid(tmp_thumbtack.data, 3, 2) + 1)
-                    cb_minuto.SelectedIndex = tmp_index
-                End If
-
-                If Mid(tmp_thumbtack.data, 5, 2) <> "**" Then
-                    tmp_index = CShort(Mid(tmp_thumbtack.data, 5, 2) + 1)
-                    cb_secondo.SelectedIndex = tmp_index
-                End If
-
-            End With
+            If Mid(tmp_thumbtack.data, 5, 2) <> "**" Then
+                tmp_index = CShort(Mid(tmp_thumbtack.data, 5, 2) + 1)
+                cb_secondo.SelectedIndex = tmp_index
+            End If
             exUnix.Text = tmp_thumbtack.exUnix
         Else
             tmp_thumbtack = New thumbtack
