@@ -141,7 +141,7 @@ Public Class Cellula
       ElseIf TextFont = "Times New Roman" Then
         position = TYPE1.TimesNewRoman
       End If
-      pdf.AddTestBox(r, text, position, TextSize, TextColor, TextStyle, string_format)
+      pdf.AddTextBox(r, text, position, TextSize, TextColor, TextStyle, string_format)
     End If
   End Sub
 

@@ -201,7 +201,7 @@ Public Class ClassPDF
         ArrFile.Add(New EleFile(path, destinazione, sec))
     End Sub
 
-    Public Sub AddTestBox(ByVal box As Rectangle, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal all As StringFormat)
+    Public Sub AddTextBox(ByVal box As Rectangle, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal all As StringFormat)
         Dim dt As New PDF_widget_Text
         dt.setBox(box)
         dt.setSty(all)
@@ -210,7 +210,7 @@ Public Class ClassPDF
         dt.setFont(AddFont(font))
         tmp_widget.Add(dt)
     End Sub
-    Public Sub AddTestBox(ByVal box As Rectangle, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal s As FontStyle, ByVal all As StringFormat)
+    Public Sub AddTextBox(ByVal box As Rectangle, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal s As FontStyle, ByVal all As StringFormat)
         Dim dt As New PDF_widget_Text
         dt.setBox(box)
         dt.setSty(all)
@@ -220,7 +220,7 @@ Public Class ClassPDF
         tmp_widget.Add(dt)
     End Sub
 
-    Public Sub AddTestBox(ByVal box As Rectangle, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal c As Color, ByVal all As StringFormat)
+    Public Sub AddTextBox(ByVal box As Rectangle, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal c As Color, ByVal all As StringFormat)
         Dim dt As New PDF_widget_Text
         dt.setBox(box)
         dt.setSty(all)
@@ -230,7 +230,7 @@ Public Class ClassPDF
         dt.setFont(AddFont(font))
         tmp_widget.Add(dt)
     End Sub
-    Public Sub AddTestBox(ByVal box As Rectangle, ByVal text As String, ByVal font As String, ByVal size As Long, ByVal c As Color, ByVal s As FontStyle, ByVal all As StringFormat)
+    Public Sub AddTextBox(ByVal box As Rectangle, ByVal text As String, ByVal font As String, ByVal size As Long, ByVal c As Color, ByVal s As FontStyle, ByVal all As StringFormat)
         Dim dt As New PDF_widget_Text
         dt.setBox(box)
         dt.setSty(all)
@@ -240,7 +240,7 @@ Public Class ClassPDF
         dt.setFont(AddFont([Enum].Parse(GetType(TYPE1), Replace(font, " ", "")), s))
         tmp_widget.Add(dt)
     End Sub
-    Public Sub AddTest(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long)
+    Public Sub AddText(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long)
         Dim dt As New PDF_widget_Text
         dt.setCordi(x, y)
         dt.setText(text)
@@ -248,7 +248,7 @@ Public Class ClassPDF
         dt.setFont(AddFont(font))
         tmp_widget.Add(dt)
     End Sub
-    Public Sub AddTest(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal s As FontStyle)
+    Public Sub AddText(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal s As FontStyle)
         Dim dt As New PDF_widget_Text
         dt.setCordi(x, y)
         dt.setText(text)
@@ -256,7 +256,7 @@ Public Class ClassPDF
         dt.setFont(AddFont(font, s))
         tmp_widget.Add(dt)
     End Sub
-    Public Sub AddTest(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal c As Color, ByVal s As FontStyle)
+    Public Sub AddText(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal c As Color, ByVal s As FontStyle)
         Dim dt As New PDF_widget_Text
         dt.setCordi(x, y)
         dt.setText(text)
@@ -265,7 +265,7 @@ Public Class ClassPDF
         dt.setFont(AddFont(font, s))
         tmp_widget.Add(dt)
     End Sub
-    Public Sub AddTest(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal c As Color)
+    Public Sub AddText(ByVal x As Long, ByVal y As Short, ByVal text As String, ByVal font As TYPE1, ByVal size As Long, ByVal c As Color)
         Dim dt As New PDF_widget_Text
         dt.setCordi(x, y)
         dt.setText(text)

@@ -190,7 +190,7 @@ Public Class Greco_r
         ' Converts y into a position measured from the page bottom, as in Latino_r.PDFout.
         rect.Y = p.pag_y - rect.Y
 
-        pdf.AddTest(rect.X, rect.Y - (textArea.Height / 2), m, TYPE1.Symbol, d_txt.s, d_txt.c, FontStyle.Regular)
+        pdf.AddText(rect.X, rect.Y - (textArea.Height / 2), m, TYPE1.Symbol, d_txt.s, d_txt.c, FontStyle.Regular)
 
         x = CType(x + textArea.Width, Int64)
 

@@ -164,7 +164,7 @@ Public Class Latino_r
         yt = rect.Y - (textArea.Height / 2)
 
         'x , y , testo, pdf.?, size,colore, style
-        pdf.AddTest(rect.X, yt, m, TYPE1.TimesNewRoman, d_txt.s, d_txt.c, FontStyle.Regular)
+        pdf.AddText(rect.X, yt, m, TYPE1.TimesNewRoman, d_txt.s, d_txt.c, FontStyle.Regular)
 
         x = CType(x + textArea.Width, Int64)
 

@@ -155,6 +155,6 @@ Public Class Pedice_r
         Loop Until Len(tmp) = 0
     End Sub
     Public Sub PDFout(ByRef pdf As ClassPDF, ByVal p As foglio)
-        pdf.AddTest(50, 50, "math", TYPE1.Arial, 12)
+        pdf.AddText(50, 50, "math", TYPE1.Arial, 12)
     End Sub
 End Class

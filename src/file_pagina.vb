@@ -491,7 +491,7 @@ Public Class file_pagina
                 Next
                 ' The page number is drawn only when "numeropag" is "0".
                 If conf.getConf("numeropag") = "0" Then
-                    pdf_doc.AddTest(15, 15, i + 1, TYPE1.CourierNew, 8)
+                    pdf_doc.AddText(15, 15, i + 1, TYPE1.CourierNew, 8)
                 End If
             Next
             g.Dispose()

@@ -872,7 +872,7 @@ Public Class widget_Link
 
             pdf.AddRettangolo(text_x, p.pag_y - text_y, text_x + t_w, p.pag_y - text_y - t_h, Color.White)
 
-            pdf.AddTestBox(New Rectangle(text_x, p.pag_y - text_y, t_w + 10, t_h), text, TYPE1.Arial, CLng(t.Size), text_c, sf)
+            pdf.AddTextBox(New Rectangle(text_x, p.pag_y - text_y, t_w + 10, t_h), text, TYPE1.Arial, CLng(t.Size), text_c, sf)
         End If
 
         If flag_n1 = 1 Then

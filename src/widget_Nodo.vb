@@ -1005,11 +1005,11 @@ Public Class widget_Nodo
             If Titolo_t <> "" Then
                 ' Only Y is mirrored, and this overwrites Titolo_z. The next g call recomputes it.
                 Titolo_z.Y = CInt(p.pag_y - Titolo_z.Y)
-                pdf.AddTestBox(Titolo_z, Titolo_t, font2styl(font_tmp1), font_tmp1.Size, Titolo_c, Titolo_a)
+                pdf.AddTextBox(Titolo_z, Titolo_t, font2styl(font_tmp1), font_tmp1.Size, Titolo_c, Titolo_a)
             End If
             If Text_t <> "" Then
                 Text_z.Y = CInt(p.pag_y - Text_z.Y)
-                pdf.AddTestBox(Text_z, Text_t, font2styl(font_tmp2), font_tmp2.Size, Text_c, Text_a)
+                pdf.AddTextBox(Text_z, Text_t, font2styl(font_tmp2), font_tmp2.Size, Text_c, Text_a)
             End If
         End If
     End Sub

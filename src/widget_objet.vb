@@ -179,7 +179,7 @@ Public Class widget_objet
     'Aggiunge un oggetto al pdf
     Public Sub PDFout(ByRef pdf As ClassPDF, p As foglio)
         ' The marker is always written at 50,50, whatever the element's position.
-        pdf.AddTest(50, 50, "obg", TYPE1.Arial, 12)
+        pdf.AddText(50, 50, "obg", TYPE1.Arial, 12)
     End Sub
 
     Public Sub DoubleClick(x As Long, y As Long)

@@ -187,7 +187,7 @@ Public Class widget_sub_tabella
 
     Private buff As String
     Public Sub PDFout(ByRef pdf As ClassPDF, ByVal p As foglio)
-        pdf.AddTest(50, 50, "obg", TYPE1.Arial, 12)
+        pdf.AddText(50, 50, "obg", TYPE1.Arial, 12)
     End Sub
 
     Public Sub DoubleClick(ByVal x As Long, ByVal y As Long)

@@ -359,7 +359,7 @@ Public Class widget_sub_timeline
                 size = canvas.MeasureString(tmp_thumbtack.label1, font)
                 pgx = loca_x1 + (L * tmp_thumbtack.flag)
                 pgy = p.pag_y - loca_y1 + zzy
-                pdf.AddTest(pgx - size.Width / 2, pgy - size.Height, tmp_thumbtack.label1, TYPE1.Arial, tmp_size, tmp_color)
+                pdf.AddText(pgx - size.Width / 2, pgy - size.Height, tmp_thumbtack.label1, TYPE1.Arial, tmp_size, tmp_color)
 
                 pdf.AddEllipse(pgx, pgy, pgx + 5, pgy + 5, tmp_color)
             Next
@@ -378,7 +378,7 @@ Public Class widget_sub_timeline
                 size = canvas.MeasureString(tmp_thumbtack.label1, font)
                 pgy = p.pag_y - loca_y1 + (zzy * tmp_thumbtack.flag)
                 pgx = loca_x1 - L
-                pdf.AddTest(pgx + 10, pgy, tmp_thumbtack.label1, TYPE1.Arial, tmp_size, tmp_color)
+                pdf.AddText(pgx + 10, pgy, tmp_thumbtack.label1, TYPE1.Arial, tmp_size, tmp_color)
                 pdf.AddEllipse(pgx, pgy, pgx + 5, pgy + 5, tmp_color)
             Next
         End If

@@ -360,7 +360,7 @@ Public Class widget_text
             kid = TYPE1.TimesNewRoman
         End If
 
-        pdf.AddTestBox(zoma_text, text, CInt(kid), font_c.getFont(text_hash).Size, font_c.getColor(text_hash), font_c.getFont(text_hash).Style, font_c.getAlimentoD(text_hash))
+        pdf.AddTextBox(zoma_text, text, CInt(kid), font_c.getFont(text_hash).Size, font_c.getColor(text_hash), font_c.getFont(text_hash).Style, font_c.getAlimentoD(text_hash))
 
     End Sub
 
