@@ -470,16 +470,16 @@ Public Class ClassPDF
 #End Region
 
 #Region "_Data"
-    Public Sub getTitle(ByVal s As String)
+    Public Sub setTitle(ByVal s As String)
         srt_Tit = s
     End Sub
-    Public Sub getAuthor(ByVal s As String)
+    Public Sub setAuthor(ByVal s As String)
         srt_Aut = s
     End Sub
-    Public Sub getCreator(ByVal s As String)
+    Public Sub setCreator(ByVal s As String)
         srt_Cre = s
     End Sub
-    Public Sub getData(ByVal s As String)
+    Public Sub setData(ByVal s As String)
         srt_data = s
     End Sub
 #End Region

@@ -478,8 +478,8 @@ Public Class file_pagina
             pdf_doc.conf = conf
             pdf_doc.path_file = path_file
             pdf_doc.NewPDF()
-            pdf_doc.getAuthor(conf.getConf("PDF_Autore"))
-            pdf_doc.getCreator(SoftName + " " + SoftVer)
+            pdf_doc.setAuthor(conf.getConf("PDF_Autore"))
+            pdf_doc.setCreator(SoftName + " " + SoftVer)
             Dim bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
             For i = 0 To totale_pagine - 1
                 pdf_doc.AddPage(ArrPagina.Item(i).obj_foglio.fog_ver, ArrPagina.Item(i).obj_foglio.fog_dim)
@@ -498,7 +498,7 @@ Public Class file_pagina
             bmp.Dispose()
 
             ' Embeds the encoded text so that apri can read it back through PDFex.getData.
-            pdf_doc.getData(tmp_str)
+            pdf_doc.setData(tmp_str)
             pdf_doc.OutPDF(path)
         End If
 
