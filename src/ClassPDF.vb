@@ -18,11 +18,11 @@ Public Class ClassPDF
     Private obj_reso As Long
     Private CROSS_TABLE As Long
     Private num_pag As Long
-    Private srt_Tit As String
-    Private srt_Aut As String
-    Private srt_Cre As String
+    Private str_Tit As String
+    Private str_Aut As String
+    Private str_Cre As String
     Private tmp_imag As String
-    Private srt_data As String
+    Private str_data As String
     Private n_obj As Long
 
     Private ArrFont As ArrayList
@@ -40,7 +40,7 @@ Public Class ClassPDF
     ''' Keyed by page number from 1 with no gaps, because OutPDF walks keys 1 to Count.
     ''' </summary>
     Private PAGE As New Dictionary(Of Long, Pag)
-    Private fomat As New Dictionary(Of String, Size)
+    Private formati As New Dictionary(Of String, Size)
     Private ArrFile As New ArrayList
     Private ArrStr As String
     Private tmp_font As String
@@ -48,9 +48,9 @@ Public Class ClassPDF
 #Region "_Init"
     Sub New()
         ' Page sizes, width by height, in the units written to the MediaBox.
-        fomat.Add("A3", New Size(841, 1190))
-        fomat.Add("A4", New Size(595, 841))
-        fomat.Add("A5", New Size(420, 595))
+        formati.Add("A3", New Size(841, 1190))
+        formati.Add("A4", New Size(595, 841))
+        formati.Add("A5", New Size(420, 595))
     End Sub
 
     Public Sub NewPDF()
@@ -59,7 +59,7 @@ Public Class ClassPDF
 
     Public Sub NewPDF(ByVal o As Char, ByVal s As String)
         ' Only counters, the cross-reference map, pages, images and fonts are reset. ArrFile,
-        ' metadata and srt_data carry into the next document. o and s give the page tree's box.
+        ' metadata and str_data carry into the next document. o and s give the page tree's box.
         def_o = str_for(o, s, 0, 0)
         CROSS_TABLE = 0
         num_pag = 0
@@ -102,10 +102,10 @@ Public Class ClassPDF
         ' Unknown sizes fall back to A4 after Err, and unknown orientations fall back to "v". For
         ' example, "o" with "A4" returns "841 595" with x 841 and y 595.
         If s = "A5" Or s = "A4" Or s = "A3" Then
-            f = fomat(s)
+            f = formati(s)
         Else
             Err("Formato Foglio", "C"c)
-            f = fomat("A4")
+            f = formati("A4")
         End If
         If o = "v" Then
             tmp_S = f.Width & " " & f.Height
@@ -471,16 +471,16 @@ Public Class ClassPDF
 
 #Region "_Data"
     Public Sub setTitle(ByVal s As String)
-        srt_Tit = s
+        str_Tit = s
     End Sub
     Public Sub setAuthor(ByVal s As String)
-        srt_Aut = s
+        str_Aut = s
     End Sub
     Public Sub setCreator(ByVal s As String)
-        srt_Cre = s
+        str_Cre = s
     End Sub
     Public Sub setData(ByVal s As String)
-        srt_data = s
+        str_data = s
     End Sub
 #End Region
 
@@ -531,8 +531,8 @@ Public Class ClassPDF
         Next
         tmp_str += "FILEEND" & ControlChars.CrLf
         tmp_str += "DATA" & ControlChars.CrLf
-        ' srt_data goes in unframed, so it must not contain a line reading DATAEND.
-        tmp_str += srt_data & ControlChars.CrLf
+        ' str_data goes in unframed, so it must not contain a line reading DATAEND.
+        tmp_str += str_data & ControlChars.CrLf
         tmp_str += "DATAEND" & ControlChars.CrLf
         Return tmp_str
     End Function
@@ -849,9 +849,9 @@ Public Class ClassPDF
         ' The zone suffix is fixed at +01'00' and is not taken from the local clock.
         tmp_str = tmp_str & "    /CreationDate (D:" & Date.Now.ToString("yyyyMMddHHmmss") & "+01'00')" & ControlChars.CrLf
         ' Unset or empty values leave the key out. Text goes between the parentheses as given.
-        If srt_Tit <> "" Then tmp_str = tmp_str & "    /Title (" & srt_Tit & ")" & ControlChars.CrLf
-        If srt_Aut <> "" Then tmp_str = tmp_str & "    /Author (" & srt_Aut & ")" & ControlChars.CrLf
-        If srt_Cre <> "" Then tmp_str = tmp_str & "    /Creator (" & srt_Cre & ")" & ControlChars.CrLf
+        If str_Tit <> "" Then tmp_str = tmp_str & "    /Title (" & str_Tit & ")" & ControlChars.CrLf
+        If str_Aut <> "" Then tmp_str = tmp_str & "    /Author (" & str_Aut & ")" & ControlChars.CrLf
+        If str_Cre <> "" Then tmp_str = tmp_str & "    /Creator (" & str_Cre & ")" & ControlChars.CrLf
         tmp_str = tmp_str & ">>" & ControlChars.CrLf
         tmp_str = tmp_str & "endobj" & ControlChars.CrLf & ControlChars.CrLf
         CROSS.Add(n_obj, CROSS_TABLE)
