@@ -541,15 +541,12 @@ Public Class ClassPDF
         Try
             ' Latin-1 writes one byte a character, so the character counts below are the offsets.
             Dim tmp_file As New StreamWriter(path, False, System.Text.Encoding.GetEncoding(28591))
-            Dim tmp_n_p As Long
             Dim tmp_s As String
             Dim Tmp_Write As Long
 
             tmp_imag = ""
             ArrStr = ""
-            tmp_imag = ""
             tmp_font = ""
-            tmp_n_p = 0
 
             CROSS_TABLE = Write("%PDF-1.4" & ControlChars.CrLf, tmp_file)
 
