@@ -13,7 +13,7 @@ Public Class PDF_widget_Text
     Private col As String
     Private text As String
     Private font As String
-    Private polic As String
+    Private font_family As String
     Private tx1 As Long
     Private ty1 As Long
     Private tx2 As Long
@@ -22,12 +22,12 @@ Public Class PDF_widget_Text
 
     Private Rect As Rectangle
     Private st As StringFormat
-    Private tor As String
+    Private box_text As String
     ''' <summary>
     ''' True draws the text as one line at tx1, ty1. setBox sets it to False to wrap inside Rect,
     ''' and nothing sets it back to True.
     ''' </summary>
-    Private bool_box As Boolean = True
+    Private one_line As Boolean = True
 
 
     ''' <summary>
@@ -38,7 +38,7 @@ Public Class PDF_widget_Text
         tx1 = box.X
         ty1 = box.Y
         Rect = box
-        bool_box = False
+        one_line = False
     End Sub
 
     ''' <summary>
@@ -58,9 +58,9 @@ Public Class PDF_widget_Text
     ''' <param name="t">String del testo</param>
     Public Sub setText(ByVal t As String)
         text = t
-        ' text feeds the single-line form and tor feeds the wrapped form. Both get the same string
+        ' text feeds the single-line form and box_text feeds the wrapped form. Both get the same string
         ' here.
-        tor = t
+        box_text = t
     End Sub
 
     Public Sub setSty(ByVal s As StringFormat)
@@ -85,7 +85,7 @@ Public Class PDF_widget_Text
         ' label is the name written after "/" in Tf. Nome is the family used to build the
         ' measuring Font.
         font = f.label
-        polic = f.Nome
+        font_family = f.Nome
     End Sub
 
     ''' <summary>
@@ -109,7 +109,7 @@ Public Class PDF_widget_Text
         Dim letx As Long
         Dim row As String
 
-        If bool_box = True Then
+        If one_line = True Then
             ' q and Q save and restore the graphics state, so the colour stays inside this object.
             ' Without setColor, col is Nothing and adds nothing, leaving the current fill colour.
             tmp_riga = "q" & vbCrLf
@@ -134,7 +134,7 @@ Public Class PDF_widget_Text
 
             ' Each row returned by BoxText becomes its own BT/ET block with an absolute position.
             ' An empty list yields an empty string.
-            reg = ClassPDFtext.BoxText(tor, Rect, New System.Drawing.Font(polic, dimText, FontStyle.Regular, GraphicsUnit.Pixel), st)
+            reg = ClassPDFtext.BoxText(box_text, Rect, New System.Drawing.Font(font_family, dimText, FontStyle.Regular, GraphicsUnit.Pixel), st)
 
             tmp_riga = ""
             tmp_y = ty1
