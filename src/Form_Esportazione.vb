@@ -14,7 +14,7 @@ Public Class Form_Esportazione
     Public flag_ssc As Boolean
     Public root_pag As file_pagina
     Public pag As Long
-    Public muti As Decimal
+    Public zoom As Decimal
 
     Private Sub Form_Esportazione_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.icon
@@ -31,7 +31,7 @@ Public Class Form_Esportazione
         CB_Ris.Items.Add("150 dpi")
         CB_Ris.Items.Add("300 dpi")
         CB_Ris.Items.Add("600 dpi")
-        ' The default of 100 dpi gives muti 1.0.
+        ' The default of 100 dpi gives zoom 1.0.
         CB_Ris.SelectedIndex = 1
 
         For i As Long = 1 To pag Step 1
@@ -76,16 +76,16 @@ Public Class Form_Esportazione
         End If
 
         If CB_Ris.SelectedIndex = 0 Then
-            ' muti is dpi / 100; for example, 300 dpi gives 3.0 and 72 dpi gives 0.72.
-            muti = 0.72
+            ' zoom is dpi / 100; for example, 300 dpi gives 3.0 and 72 dpi gives 0.72.
+            zoom = 0.72
         ElseIf CB_Ris.SelectedIndex = 1 Then
-            muti = 1.0
+            zoom = 1.0
         ElseIf CB_Ris.SelectedIndex = 2 Then
-            muti = 1.5
+            zoom = 1.5
         ElseIf CB_Ris.SelectedIndex = 3 Then
-            muti = 3.0
+            zoom = 3.0
         ElseIf CB_Ris.SelectedIndex = 4 Then
-            muti = 6.0
+            zoom = 6.0
         End If
 
         ' For example, "PNG files (*.png)|*.png".
@@ -98,7 +98,7 @@ Public Class Form_Esportazione
             tip_path = saveFile.FileName
 
         Else
-            ' On cancel, the pages, format and muti stay set, but flag_ok is False.
+            ' On cancel, the pages, format and zoom stay set, but flag_ok is False.
             flag_ok = False
         End If
 

@@ -34,11 +34,11 @@ Public Class class_Esportazione
             Dim pg As pagina = root_pag.ArrPagina(CLng(p) - 1)
             Dim file As String = nome & "." & f.tip_file
             If f.Arr_pag.Count > 1 Then file = nome & "_" & p & "." & f.tip_file
-            Using bit As New Bitmap(CInt(pg.obj_foglio.pag_x * f.muti), CInt(pg.obj_foglio.pag_y * f.muti))
+            Using bit As New Bitmap(CInt(pg.obj_foglio.pag_x * f.zoom), CInt(pg.obj_foglio.pag_y * f.zoom))
                 Using g As Graphics = Graphics.FromImage(bit)
                     g.Clear(Color.White)
                     For i As Long = 0 To pg.obj.Count - 1
-                        pg.obj.Item(i).g(g, 0, 0, f.muti)
+                        pg.obj.Item(i).g(g, 0, 0, f.zoom)
                     Next
                 End Using
                 bit.Save(IO.Path.Combine(cartella, file), formato)

@@ -46,7 +46,7 @@ Public Class ExportPrintTests
         Dim esp As New class_Esportazione With {.root_pag = Documento(2)}
         ' What B_ok hands back after the save dialog: page 2, PNG, 100 dpi.
         Esporta(esp, Sub(f)
-                         f.Arr_pag.Add("2") : f.tip_file = "png" : f.muti = 1
+                         f.Arr_pag.Add("2") : f.tip_file = "png" : f.zoom = 1
                          f.tip_path = Path.Combine(dir, "p.png") : f.flag_ok = True
                          f.Close()
                      End Sub)
@@ -96,7 +96,7 @@ Public Class ExportPrintTests
         f.B_pag_Add.PerformClick()
         Dim file As String = Path.Combine(Path.GetTempPath, RandomStr(6, "sel") & ".png")
         WidgetTests.WhenShown(Of Form_Esportazione)(Sub(d)
-                                         d.Arr_pag.Add("1") : d.tip_file = "png" : d.muti = 1
+                                         d.Arr_pag.Add("1") : d.tip_file = "png" : d.zoom = 1
                                          d.tip_path = file : d.flag_ok = True
                                          d.Close()
                                      End Sub)
