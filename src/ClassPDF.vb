@@ -440,7 +440,6 @@ Public Class ClassPDF
                     new_x = path_file.path_tmp & System.IO.Path.GetFileNameWithoutExtension(path_i) & RandomStr(6) & ".jpg"
                     tmp_temp.Save(new_x, Imaging.ImageFormat.Jpeg)
                 End Using
-                tmp_temp.Clone()
             End Using
             path_i = new_x
         Else
