@@ -13,7 +13,7 @@ Public Class Form_Nodo
     Public flag_open As Boolean
 
 
-    Dim bool_lood As Boolean
+    Dim bool_load As Boolean
 
     Dim tmp_Font_str As String
     Dim colbor As Color
@@ -41,7 +41,7 @@ Public Class Form_Nodo
         Dim indexCount As Long
 
 
-        bool_lood = True
+        bool_load = True
         
         tmp_styl_1 = tmp_Nodo.Titolo_s
         tmp_Font_1 = tmp_Nodo.Titolo_f
@@ -93,7 +93,7 @@ Public Class Form_Nodo
 
         tts.ComboBoxVoce(CB_tts1, conf.getConf("VociBoxNodo"))
 
-        bool_lood = False
+        bool_load = False
         ' Runs once the guard is cleared, so the title font is rebuilt from the combo values.
         ref()
     End Sub
@@ -101,25 +101,25 @@ Public Class Form_Nodo
     Private Sub TextBox_Tio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_Tio.Click
         ' The guard is raised before the combos are refilled and tmp_Font_str is switched last.
         ' Otherwise the selection events would build the title's font from the body's values.
-        bool_lood = True
+        bool_load = True
         TB_Tie_S.Items.Clear()
 
         tmp_Font.get_SizeComboBox(TB_Tie_S, tmp_Font_1.Size)
         TB_Tie_F.Items.Clear()
         tmp_Font.get_FontComboBox(TB_Tie_F, tmp_Font_1.Name)
         tmp_Font_str = "tit"
-        bool_lood = False
+        bool_load = False
     End Sub
 
     Private Sub TextBox_txt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_txt.Click
-        bool_lood = True
+        bool_load = True
         TB_Tie_S.Items.Clear()
 
         tmp_Font.get_SizeComboBox(TB_Tie_S, tmp_Font_2.Size)
         TB_Tie_F.Items.Clear()
         tmp_Font.get_FontComboBox(TB_Tie_F, tmp_Font_2.Name)
         tmp_Font_str = "txt"
-        bool_lood = False
+        bool_load = False
     End Sub
 
     Private Sub TB_Tie_F_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Tie_F.SelectedIndexChanged
@@ -247,7 +247,7 @@ Public Class Form_Nodo
     ''' Both boxes are then reassigned so the other part keeps its own font.
     ''' </summary>
     Public Sub ref()
-        If bool_lood = True Then Exit Sub
+        If bool_load = True Then Exit Sub
 
         If tmp_Font_str = "tit" Then
             tmp_Font_1 = New Font(TB_Tie_F.Text, TB_Tie_S.Text, tmp_styl_1, GraphicsUnit.Pixel)
@@ -416,7 +416,7 @@ Public Class Form_Nodo
 
     Private Sub CB_tts1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_tts1.SelectedIndexChanged
         ' Skipped during load so the voice just read from the configuration is not written back.
-        If bool_lood = True Then Exit Sub
+        If bool_load = True Then Exit Sub
         conf.setConf("VociBoxNodo", CB_tts1.Text)
     End Sub
 
