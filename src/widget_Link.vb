@@ -153,10 +153,10 @@ Public Class widget_Link
     ''' restored.
     ''' </summary>
     Public Sub g_preview(ByRef g As Graphics, ByVal off_x As Int64, ByVal off_y As Int64, ByVal zoom As Decimal)
-        Dim vv As Boolean = setSelect
+        Dim tmp_sel As Boolean = setSelect
         setSelect = False
         Me.g(g, off_x, off_y, zoom)
-        setSelect = vv
+        setSelect = tmp_sel
     End Sub
 
     Private tmpindex1 As String
@@ -650,12 +650,12 @@ Public Class widget_Link
     ''' Opens the link editor modally; the call returns only after the dialog closes.
     ''' </summary>
     Public Sub DoubleClick(ByVal x As Int64, ByVal y As Int64)
-        Dim fwf As New Form_Link
-        fwf.tts = tts
-        fwf.conf = conf
-        fwf.tmp_wl = Me
-        fwf.ShowDialog()
-        fwf.Dispose()
+        Dim tmp_Form As New Form_Link
+        tmp_Form.tts = tts
+        tmp_Form.conf = conf
+        tmp_Form.tmp_wl = Me
+        tmp_Form.ShowDialog()
+        tmp_Form.Dispose()
     End Sub
 
     Public Function tts_text(ByRef flag As Int64) As String
