@@ -680,7 +680,7 @@ Public Class widget_Nodo
     ''' </summary>
     Public Sub tts_wort(ByVal p As Long, ByVal l As Long, ByVal flag As Long, ByRef g As Graphics, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal)
         Dim i As Long
-        Dim nessuno As New List(Of CharacterRange)
+        Dim char_ranges As New List(Of CharacterRange)
 
         'differenzio gli spazi da utilizzare
         tmp_q = 0
@@ -826,9 +826,9 @@ Public Class widget_Nodo
                 ' ranges per StringFormat. The fill comes before DrawString so the text stays
                 ' visible over the highlight.
                 For i = 0 To l - 1
-                    nessuno.Clear()
-                    nessuno.Add(New CharacterRange(i + p, 1))
-                    sf.SetMeasurableCharacterRanges(nessuno.ToArray)
+                    char_ranges.Clear()
+                    char_ranges.Add(New CharacterRange(i + p, 1))
+                    sf.SetMeasurableCharacterRanges(char_ranges.ToArray)
                     rangeLocal = g.MeasureCharacterRanges(Titolo_t, font_tmp1, CType(Titolo_z, RectangleF), sf)
                     tmp_rect = Rectangle.Round(rangeLocal(0).GetBounds(g))
                     g.FillRectangle(New SolidBrush(Color_Select), tmp_rect)
@@ -843,9 +843,9 @@ Public Class widget_Nodo
                 ' sf is Text_a itself, so the ranges set here stay on the body's format.
                 Dim sf As StringFormat = Text_a
                 For i = 0 To l - 1
-                    nessuno.Clear()
-                    nessuno.Add(New CharacterRange(i + p, 1))
-                    sf.SetMeasurableCharacterRanges(nessuno.ToArray)
+                    char_ranges.Clear()
+                    char_ranges.Add(New CharacterRange(i + p, 1))
+                    sf.SetMeasurableCharacterRanges(char_ranges.ToArray)
                     rangeLocal = g.MeasureCharacterRanges(Text_t, font_tmp2, CType(Text_z, RectangleF), sf)
                     tmp_rect = Rectangle.Round(rangeLocal(0).GetBounds(g))
                     g.FillRectangle(New SolidBrush(Color_Select), tmp_rect)
