@@ -289,7 +289,7 @@ Public Class widget_text
         Dim itta As Long
         Dim tts_list_rec As New List(Of CharacterRange)
         Dim tts_list_res() As Region
-        Dim tmp_aling As StringFormat = font_c.getAlimentoD(text_hash)
+        Dim tmp_align As StringFormat = font_c.getAlimentoD(text_hash)
         Dim tts_l As Rectangle
         Dim tmp_tts_l As Rectangle
         Dim tmp_c_r As CharacterRange
@@ -306,11 +306,11 @@ Public Class widget_text
                 tts_list_rec.Clear()
                 tmp_c_r = New CharacterRange(itta + p, 1)
                 tts_list_rec.Add(tmp_c_r)
-                tmp_aling.SetMeasurableCharacterRanges(tts_list_rec.ToArray())
+                tmp_align.SetMeasurableCharacterRanges(tts_list_rec.ToArray())
                 ' Measuring uses tmp_font and zoma_text as left by the last call to g, so tts_wort
                 ' must follow g at the same zoom and offsets. g_move overwrites zoma_text and
                 ' g_preview overwrites tmp_font.
-                tts_list_res = g.MeasureCharacterRanges(text, tmp_font, zoma_text, tmp_aling)
+                tts_list_res = g.MeasureCharacterRanges(text, tmp_font, zoma_text, tmp_align)
                 tts_l = Rectangle.Round(tts_list_res(0).GetBounds(g))
 
                 g.FillRectangle(New SolidBrush(Color_Select), tts_l)
@@ -322,8 +322,8 @@ Public Class widget_text
                 tts_list_rec.Add(tmp_c_r)
             Next
 
-            tmp_aling.SetMeasurableCharacterRanges(tts_list_rec.ToArray())
-            tts_list_res = g.MeasureCharacterRanges(text, tmp_font, zoma_text, tmp_aling)
+            tmp_align.SetMeasurableCharacterRanges(tts_list_rec.ToArray())
+            tts_list_res = g.MeasureCharacterRanges(text, tmp_font, zoma_text, tmp_align)
 
             For itta = 0 To tts_list_rec.Count - 1
                 tmp_tts_l = Rectangle.Round(tts_list_res(itta).GetBounds(g))
@@ -333,10 +333,10 @@ Public Class widget_text
 
 
         tmp_font = New Font(font_c.getFont(text_hash).Name, font_c.getFont(text_hash).Size * zoom, font_c.getFont(text_hash).Style, GraphicsUnit.Pixel)
-        tmp_aling.Alignment = font_c.getAlimento(text_hash)
+        tmp_align.Alignment = font_c.getAlimento(text_hash)
         ' The text is drawn again over the filled highlight so the characters stay visible on top
         ' of Color_Select.
-        g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text, tmp_aling)
+        g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text, tmp_align)
     End Sub
 
     Public Sub tts_end()
