@@ -7,8 +7,6 @@ Public Class Form_Nodo
     Dim tmp_Font_2 As Font
     Dim tmp_styl_1 As Short
     Dim tmp_styl_2 As Short
-    Dim tmp_al_1 As Short
-    Dim tmp_al_2 As Short
     Public flag_ok As Boolean
     Public flag_open As Boolean
 
@@ -33,7 +31,6 @@ Public Class Form_Nodo
     Dim img_h As String
     Dim immagine As Image
     Dim bmpImg As Bitmap
-    Dim tmp_TextStyle As FontStyle
 
     Private Sub Form_Nodo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.icon

@@ -32,7 +32,6 @@ Public Class widget_Link
     Public text_s As Int64
     Public text_c As Color
     Public text_f As String
-    Private zoma_text As Rectangle
     ''' <summary>
     ''' A value of 1 draws an arrowhead at that end; each flag is saved as one digit in "ff".
     ''' </summary>

@@ -56,9 +56,6 @@ Public Class widget_Nodo
     Private textArea1 As SizeF
     Private textArea2 As SizeF
     Private textArea3 As SizeF
-    Private tb1 As Short
-    Private tb2 As Short
-    Private tb3 As Short
     Private tmp_y As Long
     Private tmp_x As Long
     Private tmp_x2 As Short
@@ -135,7 +132,6 @@ Public Class widget_Nodo
     ''' pp_x reaches 450, a new row starts at x = 50, 170 below the previous row start.
     ''' </summary>
     Public Function Nuovo(ByVal s As String) As Boolean
-        Dim d As New class_fonts
         pp_x += 50
         pp_y += 50
         If pp_x >= 450 Then
@@ -290,7 +286,6 @@ Public Class widget_Nodo
             ' A part shorter than the equal share tmp_div gives its spare (share - height - 4) to
             ' tmp_q. A taller part is counted in tmp_sca and marked with -1.
             tmp_div = (zoma_text.Height / tmp_n)
-            ' These local Longs shadow the Short fields of the same names.
             Dim tb1, tb2, tb3 As Long
             tmp_sca = 0
             tmp_q = 0

@@ -15,8 +15,6 @@ Public Class widget_text
 
     Public font_c As class_fonts
 
-    Private font_tmp As New Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel)
-
     'localizzazione
 
     Public loca_x1 As Long 'non viene mai modificato dallo zoom, tiene solo della posizione (spostamento dipende dallo zoom)
@@ -67,7 +65,6 @@ Public Class widget_text
 
     'funzione di creazione widget
     Public Function Nuovo(ByVal s As String) As Boolean
-        Dim tmp_font_c As New class_fonts
         'main
         'variabili per il posizionamento
         pp_x += 50 : pp_y += 50
