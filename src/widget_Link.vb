@@ -1163,13 +1163,13 @@ Public Class widget_Link
 
 
             ' Any field whose tag is not recognised is copied character by character into
-            ' buff, up to and including its Chr(&H14) terminator. salva and salva_srt append
+            ' buff, up to and including its Chr(20) terminator. salva and salva_srt append
             ' buff unchanged, so fields this class does not read survive a load and save.
             If tmp_f = False Then
                 Do
-                    tmp_char = CChar(Left(d, 1)) : Ri(d, 1)
+                    tmp_char = Left(d, 1) : Ri(d, 1)
                     buff &= tmp_char
-                Loop While tmp_char <> Chr(&H14)
+                Loop While tmp_char <> Chr(20)
                 tmp_f = True
             End If
             ' so starts at the record length and drops by one per pass, so the loop ends after

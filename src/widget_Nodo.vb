@@ -824,7 +824,7 @@ Public Class widget_Nodo
                     char_ranges.Clear()
                     char_ranges.Add(New CharacterRange(i + p, 1))
                     sf.SetMeasurableCharacterRanges(char_ranges.ToArray)
-                    rangeLocal = g.MeasureCharacterRanges(Titolo_t, font_tmp1, CType(Titolo_z, RectangleF), sf)
+                    rangeLocal = g.MeasureCharacterRanges(Titolo_t, font_tmp1, Titolo_z, sf)
                     tmp_rect = Rectangle.Round(rangeLocal(0).GetBounds(g))
                     g.FillRectangle(New SolidBrush(Color_Select), tmp_rect)
                 Next
@@ -841,7 +841,7 @@ Public Class widget_Nodo
                     char_ranges.Clear()
                     char_ranges.Add(New CharacterRange(i + p, 1))
                     sf.SetMeasurableCharacterRanges(char_ranges.ToArray)
-                    rangeLocal = g.MeasureCharacterRanges(Text_t, font_tmp2, CType(Text_z, RectangleF), sf)
+                    rangeLocal = g.MeasureCharacterRanges(Text_t, font_tmp2, Text_z, sf)
                     tmp_rect = Rectangle.Round(rangeLocal(0).GetBounds(g))
                     g.FillRectangle(New SolidBrush(Color_Select), tmp_rect)
                 Next
@@ -1101,14 +1101,14 @@ Public Class widget_Nodo
                 Else
                     Titolo_t = Replace(tmp_text, ChrW(21), vbCrLf)
                 End If
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "Tf" Then
                 t = Mid(d, 4, 4)
                 tmp_text = Mid(d, 8, t)
                 Titolo_f = str2font(tmp_text)
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "Tc" Then
@@ -1135,14 +1135,14 @@ Public Class widget_Nodo
                 Else
                     Text_t = Replace(tmp_text, ChrW(21), vbCrLf)
                 End If
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "xf" Then
                 t = Mid(d, 4, 4)
                 tmp_text = Mid(d, 8, t)
                 Text_f = str2font(tmp_text)
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "xc" Then
@@ -1181,7 +1181,7 @@ Public Class widget_Nodo
             ' back unchanged.
             If b = False Then
                 Do
-                    tmp_char = CChar(Left(d, 1))
+                    tmp_char = Left(d, 1)
                     Ri(d, 1)
                     buff += tmp_char
                 Loop Until tmp_char = ChrW(20)
