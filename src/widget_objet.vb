@@ -263,13 +263,13 @@ Public Class widget_objet
     End Sub
 
     Public Function getRectangle() As Rectangle
-        Dim x1, x2, y1, y2 As Long
+        Dim x1, width, y1, height As Long
         x1 = loca_x1
         y1 = loca_y1
-        x2 = loca_x2 - loca_x1
-        y2 = loca_y2 - loca_y1
+        width = loca_x2 - loca_x1
+        height = loca_y2 - loca_y1
         ' CInt throws an OverflowException if a value is outside the Int32 range.
-        getRectangle = New Rectangle(CInt(x1), CInt(y1), CInt(x2), CInt(y2))
+        getRectangle = New Rectangle(CInt(x1), CInt(y1), CInt(width), CInt(height))
     End Function
 
 
