@@ -32,7 +32,6 @@ Public Class widget_Link
     Public text_s As Int64
     Public text_c As Color
     Public text_f As String
-    Private zoma_text As Rectangle
     ''' <summary>
     ''' A value of 1 draws an arrowhead at that end; each flag is saved as one digit in "ff".
     ''' </summary>
@@ -153,10 +152,10 @@ Public Class widget_Link
     ''' restored.
     ''' </summary>
     Public Sub g_preview(ByRef g As Graphics, ByVal off_x As Int64, ByVal off_y As Int64, ByVal zoom As Decimal)
-        Dim vv As Boolean = setSelect
+        Dim tmp_sel As Boolean = setSelect
         setSelect = False
         Me.g(g, off_x, off_y, zoom)
-        setSelect = vv
+        setSelect = tmp_sel
     End Sub
 
     Private tmpindex1 As String
@@ -650,12 +649,12 @@ Public Class widget_Link
     ''' Opens the link editor modally; the call returns only after the dialog closes.
     ''' </summary>
     Public Sub DoubleClick(ByVal x As Int64, ByVal y As Int64)
-        Dim fwf As New Form_Link
-        fwf.tts = tts
-        fwf.conf = conf
-        fwf.tmp_wl = Me
-        fwf.ShowDialog()
-        fwf.Dispose()
+        Dim tmp_Form As New Form_Link
+        tmp_Form.tts = tts
+        tmp_Form.conf = conf
+        tmp_Form.tmp_wl = Me
+        tmp_Form.ShowDialog()
+        tmp_Form.Dispose()
     End Sub
 
     Public Function tts_text(ByRef flag As Int64) As String
@@ -1164,13 +1163,13 @@ Public Class widget_Link
 
 
             ' Any field whose tag is not recognised is copied character by character into
-            ' buff, up to and including its Chr(&H14) terminator. salva and salva_srt append
+            ' buff, up to and including its Chr(20) terminator. salva and salva_srt append
             ' buff unchanged, so fields this class does not read survive a load and save.
             If tmp_f = False Then
                 Do
-                    tmp_char = CChar(Left(d, 1)) : Ri(d, 1)
+                    tmp_char = Left(d, 1) : Ri(d, 1)
                     buff &= tmp_char
-                Loop While tmp_char <> Chr(&H14)
+                Loop While tmp_char <> Chr(20)
                 tmp_f = True
             End If
             ' so starts at the record length and drops by one per pass, so the loop ends after

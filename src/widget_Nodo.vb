@@ -56,9 +56,6 @@ Public Class widget_Nodo
     Private textArea1 As SizeF
     Private textArea2 As SizeF
     Private textArea3 As SizeF
-    Private tb1 As Short
-    Private tb2 As Short
-    Private tb3 As Short
     Private tmp_y As Long
     Private tmp_x As Long
     Private tmp_x2 As Short
@@ -135,7 +132,6 @@ Public Class widget_Nodo
     ''' pp_x reaches 450, a new row starts at x = 50, 170 below the previous row start.
     ''' </summary>
     Public Function Nuovo(ByVal s As String) As Boolean
-        Dim d As New class_fonts
         pp_x += 50
         pp_y += 50
         If pp_x >= 450 Then
@@ -290,7 +286,6 @@ Public Class widget_Nodo
             ' A part shorter than the equal share tmp_div gives its spare (share - height - 4) to
             ' tmp_q. A taller part is counted in tmp_sca and marked with -1.
             tmp_div = (zoma_text.Height / tmp_n)
-            ' These local Longs shadow the Short fields of the same names.
             Dim tb1, tb2, tb3 As Long
             tmp_sca = 0
             tmp_q = 0
@@ -680,7 +675,7 @@ Public Class widget_Nodo
     ''' </summary>
     Public Sub tts_wort(ByVal p As Long, ByVal l As Long, ByVal flag As Long, ByRef g As Graphics, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal)
         Dim i As Long
-        Dim nessuno As New List(Of CharacterRange)
+        Dim char_ranges As New List(Of CharacterRange)
 
         'differenzio gli spazi da utilizzare
         tmp_q = 0
@@ -826,10 +821,10 @@ Public Class widget_Nodo
                 ' ranges per StringFormat. The fill comes before DrawString so the text stays
                 ' visible over the highlight.
                 For i = 0 To l - 1
-                    nessuno.Clear()
-                    nessuno.Add(New CharacterRange(i + p, 1))
-                    sf.SetMeasurableCharacterRanges(nessuno.ToArray)
-                    rangeLocal = g.MeasureCharacterRanges(Titolo_t, font_tmp1, CType(Titolo_z, RectangleF), sf)
+                    char_ranges.Clear()
+                    char_ranges.Add(New CharacterRange(i + p, 1))
+                    sf.SetMeasurableCharacterRanges(char_ranges.ToArray)
+                    rangeLocal = g.MeasureCharacterRanges(Titolo_t, font_tmp1, Titolo_z, sf)
                     tmp_rect = Rectangle.Round(rangeLocal(0).GetBounds(g))
                     g.FillRectangle(New SolidBrush(Color_Select), tmp_rect)
                 Next
@@ -843,10 +838,10 @@ Public Class widget_Nodo
                 ' sf is Text_a itself, so the ranges set here stay on the body's format.
                 Dim sf As StringFormat = Text_a
                 For i = 0 To l - 1
-                    nessuno.Clear()
-                    nessuno.Add(New CharacterRange(i + p, 1))
-                    sf.SetMeasurableCharacterRanges(nessuno.ToArray)
-                    rangeLocal = g.MeasureCharacterRanges(Text_t, font_tmp2, CType(Text_z, RectangleF), sf)
+                    char_ranges.Clear()
+                    char_ranges.Add(New CharacterRange(i + p, 1))
+                    sf.SetMeasurableCharacterRanges(char_ranges.ToArray)
+                    rangeLocal = g.MeasureCharacterRanges(Text_t, font_tmp2, Text_z, sf)
                     tmp_rect = Rectangle.Round(rangeLocal(0).GetBounds(g))
                     g.FillRectangle(New SolidBrush(Color_Select), tmp_rect)
                 Next
@@ -1106,14 +1101,14 @@ Public Class widget_Nodo
                 Else
                     Titolo_t = Replace(tmp_text, ChrW(21), vbCrLf)
                 End If
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "Tf" Then
                 t = Mid(d, 4, 4)
                 tmp_text = Mid(d, 8, t)
                 Titolo_f = str2font(tmp_text)
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "Tc" Then
@@ -1140,14 +1135,14 @@ Public Class widget_Nodo
                 Else
                     Text_t = Replace(tmp_text, ChrW(21), vbCrLf)
                 End If
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "xf" Then
                 t = Mid(d, 4, 4)
                 tmp_text = Mid(d, 8, t)
                 Text_f = str2font(tmp_text)
-                Ri(d, CShort(8 + t))
+                Ri(d, 8 + t)
                 b = True
             End If
             If Left(d, 3) = ChrW(22) & "xc" Then
@@ -1186,7 +1181,7 @@ Public Class widget_Nodo
             ' back unchanged.
             If b = False Then
                 Do
-                    tmp_char = CChar(Left(d, 1))
+                    tmp_char = Left(d, 1)
                     Ri(d, 1)
                     buff += tmp_char
                 Loop Until tmp_char = ChrW(20)
