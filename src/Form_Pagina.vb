@@ -72,8 +72,8 @@ Public Class Form_Pagina
     ''' them.
     ''' </summary>
     Private Sub B_del_pag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_del_pag.Click
-        For Each tmp_sesetezione As Object In LB_pag.SelectedItems
-            Dim tmp_str As ArrayList
+        For Each tmp_selezione As Object In LB_pag.SelectedItems
+            Dim tmp_arr As ArrayList
             ' The last remaining page is never removed; the loop stops here.
             If Arr.Count = 1 Then
                 MsgBox("")
@@ -83,13 +83,13 @@ Public Class Form_Pagina
                 refrech()
                 Exit Sub
             End If
-            tmp_str = New ArrayList
+            tmp_arr = New ArrayList
             For ii As Long = 0 To Arr.Count - 1
-                If Not Arr(ii).label = tmp_sesetezione.ToString Then
-                    tmp_str.Add(Arr(ii))
+                If Not Arr(ii).label = tmp_selezione.ToString Then
+                    tmp_arr.Add(Arr(ii))
                 End If
             Next
-            Arr = tmp_str
+            Arr = tmp_arr
             For tmp_int As Long = 0 To Arr.Count - 1
                 Arr(tmp_int).Items = tmp_int
             Next
@@ -105,19 +105,19 @@ Public Class Form_Pagina
     ''' </summary>
     Private Sub B_pag_Add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_pag_Add.Click
         Dim trovato As Boolean = True
-        For Each tmp_sesetezione As Object In LB_pag.SelectedItems
-            Dim tmp_str As New ArrayList
+        For Each tmp_selezione As Object In LB_pag.SelectedItems
+            Dim tmp_arr As New ArrayList
             For ii As Long = 0 To Arr.Count - 1
-                tmp_str.Add(Arr(ii))
-                If Arr(ii).label = tmp_sesetezione.ToString Then
+                tmp_arr.Add(Arr(ii))
+                If Arr(ii).label = tmp_selezione.ToString Then
                     tmp_max_pag = tmp_max_pag + 1
                     tmp_pag = New Pagina(tmp_max_pag)
                     tmp_pag.pag_new = True
-                    tmp_str.Add(tmp_pag)
+                    tmp_arr.Add(tmp_pag)
                     trovato = False
                 End If
             Next
-            Arr = tmp_str
+            Arr = tmp_arr
             For tmp_int As Long = 0 To Arr.Count - 1
                 Arr(tmp_int).Items = tmp_int
             Next
@@ -137,17 +137,17 @@ Public Class Form_Pagina
         Dim sw As Boolean = False
         Dim tmp1 As Long
         Dim tmp2 As Long
-        For Each tmp_sesetezione As Object In LB_pag.SelectedItems
+        For Each tmp_selezione As Object In LB_pag.SelectedItems
             If sw = True Then
                 For i As Long = 0 To Arr.Count - 1
-                    If Arr(i).label = tmp_sesetezione.ToString Then
+                    If Arr(i).label = tmp_selezione.ToString Then
                         tmp1 = i
                         Exit For
                     End If
                 Next
             Else
                 For i As Long = 0 To Arr.Count - 1
-                    If Arr(i).label = tmp_sesetezione.ToString Then
+                    If Arr(i).label = tmp_selezione.ToString Then
                         tmp2 = i
                         Exit For
                     End If
@@ -177,10 +177,10 @@ Public Class Form_Pagina
     Private Sub pag_don_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pag_don.Click
         Dim tmp1 As Long
         Dim tmp2 As Long
-        For Each tmp_sesetezione As Object In LB_pag.SelectedItems
+        For Each tmp_selezione As Object In LB_pag.SelectedItems
             For i As Long = 0 To Arr.Count - 1
                 ' Index 0 is skipped because there is no earlier page to swap with.
-                If Arr(i).label = tmp_sesetezione.ToString And Not 0 = i Then
+                If Arr(i).label = tmp_selezione.ToString And Not 0 = i Then
                     tmp1 = i
                     tmp2 = i - 1
 
@@ -207,9 +207,9 @@ Public Class Form_Pagina
     Private Sub pag_up_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pag_up.Click
         Dim tmp1 As Long
         Dim tmp2 As Long
-        For Each tmp_sesetezione As Object In LB_pag.SelectedItems
+        For Each tmp_selezione As Object In LB_pag.SelectedItems
             For i As Long = 0 To Arr.Count - 1
-                If (Arr.Count - 1) <> i AndAlso Arr(i).label = tmp_sesetezione.ToString Then
+                If (Arr.Count - 1) <> i AndAlso Arr(i).label = tmp_selezione.ToString Then
                     tmp1 = i
                     tmp2 = i + 1
 
@@ -279,22 +279,22 @@ Public Class Form_Pagina
 #Region "aggiungi Pagina di Magliettea"
 
     Private Sub B_pag_add_mag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_pag_add_mag.Click
-        For Each tmp_sesetezione As Object In LB_pag.SelectedItems
-            Dim tmp_str As New ArrayList
+        For Each tmp_selezione As Object In LB_pag.SelectedItems
+            Dim tmp_arr As New ArrayList
             For ii As Long = 0 To Arr.Count - 1
-                tmp_str.Add(Arr(ii))
-                If Arr(ii).label = tmp_sesetezione.ToString Then
+                tmp_arr.Add(Arr(ii))
+                If Arr(ii).label = tmp_selezione.ToString Then
                     tmp_max_pag = tmp_max_pag + 1
                     tmp_pag = New Pagina(tmp_max_pag)
                     tmp_pag.pag_new = True
                     ' "F" is the marker B_ok_Click checks to call add_asc(True).
                     tmp_pag.pag_f = "F"c
 
-                    tmp_str.Add(tmp_pag)
+                    tmp_arr.Add(tmp_pag)
 
                 End If
             Next
-            Arr = tmp_str
+            Arr = tmp_arr
             For tmp_int As Long = 0 To Arr.Count - 1
                 Arr(tmp_int).Items = tmp_int
             Next
