@@ -34,7 +34,7 @@ Partial Class Form_Pagina
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
         Me.B_del_pag = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
-        Me.pag_don = New System.Windows.Forms.ToolStripButton
+        Me.pag_down = New System.Windows.Forms.ToolStripButton
         Me.B_Xcg = New System.Windows.Forms.ToolStripButton
         Me.pag_up = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
@@ -48,7 +48,7 @@ Partial Class Form_Pagina
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_ok, Me.B_A, Me.B_pag_Add, Me.B_pag_add_mag, Me.B_pag_add_in, Me.ToolStripSeparator3, Me.B_exp, Me.ToolStripSeparator1, Me.B_del_pag, Me.ToolStripSeparator2, Me.pag_don, Me.B_Xcg, Me.pag_up, Me.ToolStripSeparator4})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_ok, Me.B_A, Me.B_pag_Add, Me.B_pag_add_mag, Me.B_pag_add_in, Me.ToolStripSeparator3, Me.B_exp, Me.ToolStripSeparator1, Me.B_del_pag, Me.ToolStripSeparator2, Me.pag_down, Me.B_Xcg, Me.pag_up, Me.ToolStripSeparator4})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(469, 25)
@@ -135,14 +135,14 @@ Partial Class Form_Pagina
         Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
         Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 25)
         '
-        'pag_don
+        'pag_down
         '
-        Me.pag_don.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.pag_don.Image = CType(resources.GetObject("pag_don.Image"), System.Drawing.Image)
-        Me.pag_don.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.pag_don.Name = "pag_don"
-        Me.pag_don.Size = New System.Drawing.Size(23, 22)
-        Me.pag_don.Text = "ToolStripButton6"
+        Me.pag_down.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.pag_down.Image = CType(resources.GetObject("pag_down.Image"), System.Drawing.Image)
+        Me.pag_down.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.pag_down.Name = "pag_down"
+        Me.pag_down.Size = New System.Drawing.Size(23, 22)
+        Me.pag_down.Text = "ToolStripButton6"
         '
         'B_Xcg
         '
@@ -237,7 +237,7 @@ Partial Class Form_Pagina
     Friend WithEvents B_exp As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents pag_don As System.Windows.Forms.ToolStripButton
+    Friend WithEvents pag_down As System.Windows.Forms.ToolStripButton
     Friend WithEvents pag_up As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents B_Xcg As System.Windows.Forms.ToolStripButton

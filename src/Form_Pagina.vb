@@ -174,7 +174,7 @@ Public Class Form_Pagina
     End Sub
 
 #Region "Pagina Giù"
-    Private Sub pag_don_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pag_don.Click
+    Private Sub pag_down_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pag_down.Click
         Dim tmp1 As Long
         Dim tmp2 As Long
         For Each tmp_selezione As Object In LB_pag.SelectedItems

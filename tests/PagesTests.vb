@@ -85,7 +85,7 @@ Public Class PagesTests
     Public Sub GestionePagineLaMagliettaSegueScambioESpostamenti()
         ' A shirt page (landscape), added after page 1, is swapped with page 2 or moved one place
         ' either way; OK makes it where it went, without an empty message box.
-        For Each caso As String In {"Xcg vvo", "don ovv", "up vvo"}
+        For Each caso As String In {"Xcg vvo", "down ovv", "up vvo"}
             Dim p As New file_pagina
             p.add_pag()
             Dim fp As New Form_Pagina With {.root_pag = p}
@@ -94,7 +94,7 @@ Public Class PagesTests
             fp.B_pag_add_mag.PerformClick()
             fp.LB_pag.SelectedIndex = 1
             If caso.StartsWith("Xcg") Then fp.LB_pag.SelectedIndices.Add(2) : fp.B_Xcg.PerformClick()
-            If caso.StartsWith("don") Then fp.pag_don.PerformClick()
+            If caso.StartsWith("down") Then fp.pag_down.PerformClick()
             If caso.StartsWith("up") Then fp.pag_up.PerformClick()
             Assert.False(ConMessaggio(Sub() fp.B_ok.PerformClick()))
             Assert.Equal(caso.Split(" "c)(1), String.Concat(p.ArrPagina.Cast(Of pagina).Select(Function(x) x.obj_foglio.fog_ver)))
