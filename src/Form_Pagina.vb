@@ -1,7 +1,7 @@
 Public Class Form_Pagina
 
     Public storico As Class_Storico
-    Dim bmpFolgio As Bitmap
+    Dim bmpFoglio As Bitmap
     Dim bmpSfondo As Bitmap
     Dim bmpCorrente As Bitmap
     Public root_pag As file_pagina
