@@ -31,7 +31,7 @@ Public Class foglio
 
 
     Public Sub New()
-        lodoZoom()
+        loadZoom()
         pag_x = 595 : pag_y = 841
         off_x = 25 : off_y = 25
         fog_dim = "A4" : fog_ver = "v"
@@ -39,7 +39,7 @@ Public Class foglio
     End Sub
 
     Public Sub New(ByVal foglio As Boolean)
-        lodoZoom()
+        loadZoom()
         pag_x = 841 : pag_y = 595
         off_x = 25 : off_y = 25
         fog_dim = "A4" : fog_ver = "o"
@@ -48,7 +48,7 @@ Public Class foglio
 
     Public Sub New(ByVal foglio As String, ByVal v As Char)
 
-        lodoZoom()
+        loadZoom()
         'verso
         If v = "o" Then
             pag_x = 841 : pag_y = 595 : fog_ver = "o"
@@ -93,13 +93,13 @@ Public Class foglio
     ''' <summary>
     ''' Offsets and scroll limits depend on page size, so they are recomputed here.
     ''' </summary>
-    Public Sub set_silz_foglio(ByVal x As Long, ByVal y As Long)
+    Public Sub set_size_foglio(ByVal x As Long, ByVal y As Long)
         pag_x = x : pag_y = y
         calcoloH()
         calcoloV()
     End Sub
 
-    Public Sub set_silz_PB(ByVal x As Long, ByVal y As Long)
+    Public Sub set_size_PB(ByVal x As Long, ByVal y As Long)
         box_x = x : box_y = y
         calcoloH()
         calcoloV()
@@ -152,7 +152,7 @@ Public Class foglio
 
 
     'ZOOM
-    Public Sub lodoZoom()
+    Public Sub loadZoom()
         ArrZoom = New ArrayList
         ArrZoom.Add(25) : ArrZoom.Add(50) : ArrZoom.Add(75) : ArrZoom.Add(100) : ArrZoom.Add(125)
         ArrZoom.Add(150) : ArrZoom.Add(200) : ArrZoom.Add(250) : ArrZoom.Add(300) : ArrZoom.Add(350)

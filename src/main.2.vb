@@ -208,7 +208,7 @@ Partial Public Class main
 
         root_pag.obj_foglio.ComboBoxZoom(CB_zoom)
 
-        root_pag.obj_foglio.set_silz_PB(Width, Height)
+        root_pag.obj_foglio.set_size_PB(Width, Height)
 
         root_pag.obj_foglio.setScroll_H(HScrollBar.Value)
         root_pag.obj_foglio.setScroll_V(VScrollBar.Value)
