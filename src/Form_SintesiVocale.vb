@@ -30,7 +30,7 @@ Public Class Form_SintesiVocale
         ComboBox1.SelectedIndex = 0
 
         ' The labels show 0 until now, because Scroll fires only on user moves.
-        lodeValue()
+        loadValue()
     End Sub
 
     ''' <summary>
@@ -47,7 +47,7 @@ Public Class Form_SintesiVocale
     Private Sub B_A_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_A.Click
         Me.Close()
     End Sub
-    Sub lodeValue()
+    Sub loadValue()
         LabelVol.Text = TB_vol.Value
         LabelVel.Text = TB_vel.Value
         LabelTon.Text = TB_ton.Value
@@ -55,14 +55,14 @@ Public Class Form_SintesiVocale
     End Sub
 
     Private Sub TB_vol_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_vol.Scroll
-        lodeValue()
+        loadValue()
     End Sub
 
     Private Sub TB_vel_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_vel.Scroll
-        lodeValue()
+        loadValue()
     End Sub
 
     Private Sub TB_ton_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_ton.Scroll
-        lodeValue()
+        loadValue()
     End Sub
 End Class
