@@ -146,7 +146,7 @@ Public Class class_fonts
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             If Arr_fonts(i).ID = CStr(ID) Then
-                Return Arr_fonts.Item(i).getSilz()
+                Return Arr_fonts.Item(i).getSize()
             End If
         Next
         Return 12
@@ -453,7 +453,7 @@ Public Class class_fonts
             ' The size is in pixels, like every font built in this class.
             in_font = New Font(in_font.FontFamily, size, in_font.Style, GraphicsUnit.Pixel)
         End Sub
-        Function getSilz() As Long
+        Function getSize() As Long
             ' The Single size is rounded to a Long, so 12.5 becomes 12.
             Return in_font.Size
         End Function
