@@ -44,7 +44,7 @@ Public Class B_Col
         ' goes back to the caller through getText.
         If (hash = "") Then hash = font_Images.NewFont("Arial", 12)
 
-        TextBox.TextAlign = font_Images.getAlimento(hash)
+        TextBox.TextAlign = font_Images.getAllineamento(hash)
 
         TextBox.Font = font_Images.getFont(hash)
         TextBox.ForeColor = font_Images.getColor(hash)
@@ -142,18 +142,18 @@ Public Class B_Col
     End Sub
 
     Private Sub B_AG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_AG.Click
-        font_Images.setAlinmeto(hash, "L"c)
-        TextBox.TextAlign = font_Images.getAlimento(hash)
+        font_Images.setAllineamento(hash, "L"c)
+        TextBox.TextAlign = font_Images.getAllineamento(hash)
     End Sub
 
     Private Sub B_C_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_C.Click
-        font_Images.setAlinmeto(hash, "C"c)
-        TextBox.TextAlign = font_Images.getAlimento(hash)
+        font_Images.setAllineamento(hash, "C"c)
+        TextBox.TextAlign = font_Images.getAllineamento(hash)
     End Sub
 
     Private Sub B_AD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_AD.Click
-        font_Images.setAlinmeto(hash, "R"c)
-        TextBox.TextAlign = font_Images.getAlimento(hash)
+        font_Images.setAllineamento(hash, "R"c)
+        TextBox.TextAlign = font_Images.getAllineamento(hash)
     End Sub
 
     Private Sub B_colr_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_colr.Click

@@ -234,47 +234,47 @@ Public Class class_fonts
         Next
     End Function
 
-    'set Alimeto font
-    Sub setAlinmeto(ByVal ID As String, ByVal x As Char)
+    'set Allineamento font
+    Sub setAllineamento(ByVal ID As String, ByVal x As Char)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             ' This does not stop at the first match, so every style with this ID is updated.
             If Arr_fonts(i).ID = CStr(ID) Then
-                Arr_fonts(i).setAlinmeto(x)
+                Arr_fonts(i).setAllineamento(x)
             End If
         Next
     End Sub
 
-    Function getAlimento(ByVal ID As String) As HorizontalAlignment
+    Function getAllineamento(ByVal ID As String) As HorizontalAlignment
         ' With no match this returns Left, the zero value of HorizontalAlignment.
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             If Arr_fonts(i).ID = CStr(ID) Then
-                Return Arr_fonts.Item(i).getAlimento
+                Return Arr_fonts.Item(i).getAllineamento
             End If
         Next
     End Function
 
-    Sub getAlimento(ByVal ID As String, ByVal p As StringFormat)
+    Sub getAllineamento(ByVal ID As String, ByVal p As StringFormat)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             If Arr_fonts(i).ID = CStr(ID) Then
-                Arr_fonts.Item(i).getAlimento(p)
+                Arr_fonts.Item(i).getAllineamento(p)
             End If
         Next
     End Sub
 
     ''' <summary>
-    ''' Only horizontal alignment is set here, while elementi.getAlimento(p) also centres
+    ''' Only horizontal alignment is set here, while elementi.getAllineamento(p) also centres
     ''' vertically. Any code other than "C" or "R", including "L", gives Near.
     ''' </summary>
-    Function getAlimentoD(ByVal ID As String) As StringFormat
+    Function getAllineamentoD(ByVal ID As String) As StringFormat
         Dim p As New StringFormat
         Dim i As Long
         Dim c As Char
         For i = 0 To Arr_fonts.Count - 1
             If Arr_fonts(i).ID = CStr(ID) Then
-                c = Arr_fonts(i).getAlimento_char
+                c = Arr_fonts(i).getAllineamento_char
                 If CStr(c) = "C" Then
                     p.Alignment = StringAlignment.Center
                     Return p
@@ -292,7 +292,7 @@ Public Class class_fonts
     Sub setColor(ByVal ID As String, ByVal Color_val As Color)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            ' Like setAlinmeto, this updates every style with this ID.
+            ' Like setAllineamento, this updates every style with this ID.
             If Arr_fonts(i).ID = CStr(ID) Then
                 Arr_fonts(i).setColor(Color_val)
             End If
@@ -341,36 +341,36 @@ Public Class class_fonts
         'Sottolineato
         Private bar As Boolean
         'barra Verticale
-        Private Alinmeto As Char
-        'Alimento =  'L' = Left,  'C' = Center,  R = Rigth,
+        Private Allineamento As Char
+        'Allineamento =  'L' = Left,  'C' = Center,  R = Rigth,
         Private Color_m As Color
         'colore Default e Nero
         Private tmp_a As HorizontalAlignment
 
-        'set Alinmeto font
-        Sub setAlinmeto(ByVal x As Char)
-            Alinmeto = x
+        'set Allineamento font
+        Sub setAllineamento(ByVal x As Char)
+            Allineamento = x
         End Sub
-        'set Alinmeto font
-        Function getAlimento_char() As Char
-            Return Alinmeto
+        'set Allineamento font
+        Function getAllineamento_char() As Char
+            Return Allineamento
         End Function
-        'get Alinmeto
-        Function getAlimento() As HorizontalAlignment
-            If CStr(Alinmeto) = "C" Then
+        'get Allineamento
+        Function getAllineamento() As HorizontalAlignment
+            If CStr(Allineamento) = "C" Then
                 Return HorizontalAlignment.Center
-            ElseIf CStr(Alinmeto) = "R" Then
+            ElseIf CStr(Allineamento) = "R" Then
                 Return HorizontalAlignment.Right
             Else
                 Return HorizontalAlignment.Left
             End If
         End Function
 
-        Sub getAlimento(ByRef p As StringFormat)
+        Sub getAllineamento(ByRef p As StringFormat)
             p.LineAlignment = StringAlignment.Center
-            If CStr(Alinmeto) = "C" Then
+            If CStr(Allineamento) = "C" Then
                 p.Alignment = StringAlignment.Center
-            ElseIf CStr(Alinmeto) = "R" Then
+            ElseIf CStr(Allineamento) = "R" Then
                 p.Alignment = StringAlignment.Far
             Else
                 p.Alignment = StringAlignment.Near
@@ -463,14 +463,14 @@ Public Class class_fonts
             ' The ID is always 5 characters long, and apri reads exactly 5 characters after the
             ' "ID" tag.
             ID = Mid(RandomMD5, 1, 5)
-            Alinmeto = "L"
+            Allineamento = "L"
             Color_m = Color.Black
         End Sub
 
         Sub New(ByVal font As String, ByVal size As Long)
             in_font = New Font(font, size, FontStyle.Regular, GraphicsUnit.Pixel)
             ID = Mid(RandomMD5, 1, 5)
-            Alinmeto = "L"
+            Allineamento = "L"
             tmp_sty = FontStyle.Regular
             Color_m = Color.Black
         End Sub
@@ -516,7 +516,7 @@ Public Class class_fonts
                 End If
                 If Left(d, 3) = Chr(22) + "sa" Then
                     ' 5 is 3 for the tag, 1 alignment character and 1 separator.
-                    Alinmeto = CChar(Mid(d, 4, 1))
+                    Allineamento = CChar(Mid(d, 4, 1))
                     Ri(d, 5)
                     te = True
                 End If
@@ -556,7 +556,7 @@ Public Class class_fonts
             d += Chr(22) & "sf" & Format(Len(in_font.Name), "000") & in_font.Name & Chr(20)
             d += Chr(22) & "sn" & Format(in_font.Size, "000") & Chr(20)
             d += Chr(22) & "sy" & sy() & Chr(20)
-            d += Chr(22) & "sa" & Alinmeto & Chr(20)
+            d += Chr(22) & "sa" & Allineamento & Chr(20)
             l = Len(d)
             Return 1
         End Function

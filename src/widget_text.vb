@@ -136,7 +136,7 @@ Public Class widget_text
         ' Font size is scaled by zoom and given in pixels, so the text grows with the box. For
         ' example, a 12-pixel font at zoom 1.5 draws at 18 pixels.
         tmp_font = New Font(font_c.getFont(text_hash).Name, font_c.getFont(text_hash).Size * zoom, font_c.getFont(text_hash).Style, GraphicsUnit.Pixel)
-        g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text, font_c.getAlimentoD(text_hash))
+        g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text, font_c.getAllineamentoD(text_hash))
     End Sub
 
     Public Sub g_move(ByRef g As Graphics, ByVal dif_x As Long, ByVal dif_y As Long, ByVal off_x As Long, ByVal off_y As Long, ByVal zoom As Decimal, ByVal tag As Long)
@@ -274,7 +274,7 @@ Public Class widget_text
         Dim tmp_font As New Font(font_c.getFont(text_hash).Name, font_c.getFont(text_hash).Size, font_c.getFont(text_hash).Style, GraphicsUnit.Pixel)
         ' The selection is measured at zoom 1 against the stored rectangle, in absolute
         ' coordinates.
-        tt = SelectTxt(x1, y1, x2, y2, o, l, text, tmp_font, font_c.getAlimentoD(text_hash), cartRec(loca_x1, loca_y1, loca_x2, loca_y2), g)
+        tt = SelectTxt(x1, y1, x2, y2, o, l, text, tmp_font, font_c.getAllineamentoD(text_hash), cartRec(loca_x1, loca_y1, loca_x2, loca_y2), g)
         Return tt
     End Function
 
@@ -289,7 +289,7 @@ Public Class widget_text
         Dim itta As Long
         Dim tts_list_rec As New List(Of CharacterRange)
         Dim tts_list_res() As Region
-        Dim tmp_aling As StringFormat = font_c.getAlimentoD(text_hash)
+        Dim tmp_aling As StringFormat = font_c.getAllineamentoD(text_hash)
         Dim tts_l As Rectangle
         Dim tmp_tts_l As Rectangle
         Dim tmp_c_r As CharacterRange
@@ -333,7 +333,7 @@ Public Class widget_text
 
 
         tmp_font = New Font(font_c.getFont(text_hash).Name, font_c.getFont(text_hash).Size * zoom, font_c.getFont(text_hash).Style, GraphicsUnit.Pixel)
-        tmp_aling.Alignment = font_c.getAlimento(text_hash)
+        tmp_aling.Alignment = font_c.getAllineamento(text_hash)
         ' The text is drawn again over the filled highlight so the characters stay visible on top
         ' of Color_Select.
         g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text, tmp_aling)
@@ -360,7 +360,7 @@ Public Class widget_text
             kid = TYPE1.TimesNewRoman
         End If
 
-        pdf.AddTestBox(zoma_text, text, CInt(kid), font_c.getFont(text_hash).Size, font_c.getColor(text_hash), font_c.getFont(text_hash).Style, font_c.getAlimentoD(text_hash))
+        pdf.AddTestBox(zoma_text, text, CInt(kid), font_c.getFont(text_hash).Size, font_c.getColor(text_hash), font_c.getFont(text_hash).Style, font_c.getAllineamentoD(text_hash))
 
     End Sub
 
@@ -573,7 +573,7 @@ Public Class widget_text
         ' Drawing into zoma_text2 leaves the zoma_text used by tts_wort intact, but tmp_font is
         ' replaced.
         tmp_font = New Font(font_c.getFont(text_hash).Name, font_c.getFont(text_hash).Size * zoom, font_c.getFont(text_hash).Style, GraphicsUnit.Pixel)
-        g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text2, font_c.getAlimentoD(text_hash))
+        g.DrawString(text, tmp_font, New SolidBrush(font_c.getColor(text_hash)), zoma_text2, font_c.getAllineamentoD(text_hash))
 
     End Sub
 End Class

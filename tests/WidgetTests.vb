@@ -174,7 +174,7 @@ Public Class WidgetTests
         Dim w As widget_text = Pag(f).obj_widget(0)
         Assert.Equal("Ciao mondo.", w.text)
         Assert.True(w.font_c.getFont(w.text_hash).Bold)
-        Assert.Equal(HorizontalAlignment.Center, w.font_c.getAlimento(w.text_hash))
+        Assert.Equal(HorizontalAlignment.Center, w.font_c.getAllineamento(w.text_hash))
         Assert.True(Inchiostro(f, 100, 100, 300, 130, Function(c) c.R < 100) > 20)
         Dim visto As String = ""
         WhenShown(Of B_Col)(Sub(d)
