@@ -6,7 +6,7 @@
 Public Class class_fonts
     Public Arr_fonts As New ArrayList
     Private tmp As elementi
-    Private fonte_defull As Font
+    Private font_default As Font
     Private ArrEle As New ArrayList
     Private ArrFonts As New ArrayList
     Private ArrSize As New ArrayList
@@ -30,7 +30,7 @@ Public Class class_fonts
         ArrSize.Add(36)
         ArrSize.Add(40)
 
-        fonte_defull = New Font("Arial", 12, FontStyle.Strikeout, GraphicsUnit.Pixel)
+        font_default = New Font("Arial", 12, FontStyle.Strikeout, GraphicsUnit.Pixel)
     End Sub
 
     Sub get_SizeComboBox(ByRef CB As Object)
