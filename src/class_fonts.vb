@@ -135,7 +135,7 @@ Public Class class_fonts
     Sub setSize(ByVal ID As String, ByVal size As Long)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setSize(size)
                 Exit Sub
             End If
@@ -145,7 +145,7 @@ Public Class class_fonts
     Function getSize(ByVal ID As String) As Long
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getSize()
             End If
         Next
@@ -156,7 +156,7 @@ Public Class class_fonts
     Sub setPolice(ByVal ID As String, ByVal Nome As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setPolice(Nome)
                 Exit Sub
             End If
@@ -165,7 +165,7 @@ Public Class class_fonts
     Function getPolice(ByVal ID As String) As String
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getPolice
             End If
         Next
@@ -176,7 +176,7 @@ Public Class class_fonts
     Sub setGrasseto(ByVal ID As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setGrasseto()
                 Exit Sub
             End If
@@ -189,7 +189,7 @@ Public Class class_fonts
     Function getGrasseto(ByVal ID As String) As Boolean
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getGrasseto
             End If
         Next
@@ -198,7 +198,7 @@ Public Class class_fonts
     Sub setCorsivo(ByVal ID As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setItalique()
                 Exit Sub
             End If
@@ -208,7 +208,7 @@ Public Class class_fonts
     Function getCorsivo(ByVal ID As String) As Boolean
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getItalique
             End If
         Next
@@ -218,7 +218,7 @@ Public Class class_fonts
     Sub setSoulignage(ByVal ID As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setSoulignage()
                 Exit Sub
             End If
@@ -228,7 +228,7 @@ Public Class class_fonts
     Function getSoulignage(ByVal ID As String) As Boolean
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getSoulignage
             End If
         Next
@@ -239,7 +239,7 @@ Public Class class_fonts
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             ' This does not stop at the first match, so every style with this ID is updated.
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setAllineamento(x)
             End If
         Next
@@ -249,7 +249,7 @@ Public Class class_fonts
         ' With no match this returns Left, the zero value of HorizontalAlignment.
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getAllineamento
             End If
         Next
@@ -258,7 +258,7 @@ Public Class class_fonts
     Sub getAllineamento(ByVal ID As String, ByVal p As StringFormat)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts.Item(i).getAllineamento(p)
             End If
         Next
@@ -273,7 +273,7 @@ Public Class class_fonts
         Dim i As Long
         Dim c As Char
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 c = Arr_fonts(i).getAllineamento_char
                 If CStr(c) = "C" Then
                     p.Alignment = StringAlignment.Center
@@ -293,7 +293,7 @@ Public Class class_fonts
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             ' Like setAllineamento, this updates every style with this ID.
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setColor(Color_val)
             End If
         Next
@@ -305,7 +305,7 @@ Public Class class_fonts
     Function getColor(ByVal ID As String) As Color
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Dim tmp As Object = Arr_fonts(i).getColor
                 If tmp Is Nothing Then
                     Return getColor
@@ -498,7 +498,7 @@ Public Class class_fonts
                     ' "005Arial" + Chr(20), which is 7 + 5 = 12 characters.
                     Dim l_sf As Long = CLng(Mid(d, 4, 3))
                     nomeF = Mid(d, 7, l_sf)
-                    Ri(d, CShort(7 + l_sf))
+                    Ri(d, 7 + l_sf)
                 End If
                 If Left(d, 3) = Chr(22) + "sn" Then
                     ' 7 is 3 for the tag, 3 digits and 1 separator. A size of 12 is stored as
@@ -521,7 +521,7 @@ Public Class class_fonts
                     te = True
                 End If
             Loop Until Len(d) = 0
-            in_font = New Font(nomeF, CSng(dimF), tmp_sty, GraphicsUnit.Pixel)
+            in_font = New Font(nomeF, dimF, tmp_sty, GraphicsUnit.Pixel)
         End Function
 
         ''' <summary>
