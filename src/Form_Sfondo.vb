@@ -45,7 +45,7 @@ Public Class Form_Sfondo
         Dim MyColor As New ColorDialog
         MyColor.Color = tmp_color
         ' CustomColors takes BGR integers, so ToOle turns 206,231,255 into &HFFE7CE.
-        MyColor.CustomColors = New Integer() {ColorTranslator.ToOle((Color.FromArgb(CInt(60), CInt(60), CInt(60)))), ColorTranslator.ToOle((Color.FromArgb(CInt(206), CInt(231), CInt(255)))), ColorTranslator.ToOle((Color.FromArgb(CInt(245), CInt(245), CInt(245))))}
+        MyColor.CustomColors = New Integer() {ColorTranslator.ToOle(Color.FromArgb(60, 60, 60)), ColorTranslator.ToOle(Color.FromArgb(206, 231, 255)), ColorTranslator.ToOle(Color.FromArgb(245, 245, 245))}
         If MyColor.ShowDialog = Windows.Forms.DialogResult.OK Then
             Return MyColor.Color
         Else 'Annulla
