@@ -11,8 +11,8 @@ Public Class Class_theme
     Public icon_icon_size As Integer
     ' il bottone play e pay TT2S (maniglione)
     Public mani_tb_tts As Boolean
-    Public mani_tb_paly1 As Boolean
-    Public mani_tb_paly2 As Boolean
+    Public mani_tb_play1 As Boolean
+    Public mani_tb_play2 As Boolean
     ' icon_tre_gruppi
     Public icon_T_IRM As Boolean
     Public icon_T_fun As Boolean
@@ -39,8 +39,8 @@ Public Class Class_theme
         If tmp_index = 0 Then
             ' il bottone play e pay TT2S (maniglione)
             mani_tb_tts = True
-            mani_tb_paly1 = True
-            mani_tb_paly2 = True
+            mani_tb_play1 = True
+            mani_tb_play2 = True
             ' icon_tre_gruppi
             icon_T_IRM = True
             icon_T_fun = True
@@ -54,8 +54,8 @@ Public Class Class_theme
         ElseIf tmp_index = 1 Then
             ' il bottone play e pay TT2S (maniglione)
             mani_tb_tts = True
-            mani_tb_paly1 = True
-            mani_tb_paly2 = False
+            mani_tb_play1 = True
+            mani_tb_play2 = False
             ' icon_tre_gruppi
             icon_T_IRM = False
             icon_T_fun = False
@@ -92,8 +92,8 @@ Public Class Class_theme
     Public Sub New(ByVal tmp_Class_theme As Class_theme)
 
         mani_tb_tts = tmp_Class_theme.mani_tb_tts
-        mani_tb_paly1 = tmp_Class_theme.mani_tb_paly1
-        mani_tb_paly2 = tmp_Class_theme.mani_tb_paly2
+        mani_tb_play1 = tmp_Class_theme.mani_tb_play1
+        mani_tb_play2 = tmp_Class_theme.mani_tb_play2
         ' icon_tre_gruppi
         icon_T_IRM = tmp_Class_theme.icon_T_IRM
         icon_T_fun = tmp_Class_theme.icon_T_fun
@@ -134,9 +134,9 @@ Public Class Class_theme
         ' A kid.txt file next to the executable changes only the default theme to 1. A stored
         ' "theme_index" still takes precedence.
         If (System.IO.File.Exists(str)) Then
-            tmp_index = CInt(tmp_conf.getConf_deuf("theme_index", CStr(1)))
+            tmp_index = CInt(tmp_conf.getConf_deuf("theme_index", "1"))
         Else
-            tmp_index = CInt(tmp_conf.getConf_deuf("theme_index", CStr(0)))
+            tmp_index = CInt(tmp_conf.getConf_deuf("theme_index", "0"))
         End If
         tmp_str = tmp_conf.getConf_deuf("theme_m", "00000000000000000000000000000000")
 
@@ -144,8 +144,8 @@ Public Class Class_theme
 
         ' il bottone play e pay TT2S (maniglione)
         mani_tb_tts = True
-        mani_tb_paly1 = True
-        mani_tb_paly2 = True
+        mani_tb_play1 = True
+        mani_tb_play2 = True
         ' icon_tre_gruppi
         icon_T_IRM = True
         icon_T_fun = True
