@@ -12,7 +12,7 @@ Public Class Class_File
 
     Public Function apri() As String
         Dim OFD As New OpenFileDialog
-        OFD.Filter = tipo_file_filet
+        OFD.Filter = tipo_file_filter
         If OFD.ShowDialog() <> DialogResult.OK Then Return "-1"
         path = OFD.FileName
         Return path
@@ -25,7 +25,7 @@ Public Class Class_File
 
     Public Function salvaConNome() As String
         Dim SFD As New SaveFileDialog
-        SFD.Filter = tipo_file_filet
+        SFD.Filter = tipo_file_filter
         If SFD.ShowDialog() <> DialogResult.OK Then Return "-1"
         Dim ext As String = System.IO.Path.GetExtension(SFD.FileName).ToLower
         If ext <> ".txt" And ext <> ".pdf" Then ext = If(SFD.FilterIndex = 2, ".pdf", ".txt")

@@ -17,7 +17,7 @@ Module Module_info
     ''' <summary>
     ''' Label|pattern pairs: FilterIndex 1 selects txt, 2 selects pdf.
     ''' </summary>
-    Public tipo_file_filet As String = "Cotton Candy txt (*.txt)|*.txt|Cotton Candy PDF (*.pdf)|*.pdf|Cotton Candy (*.*)|*.*"
+    Public tipo_file_filter As String = "Cotton Candy txt (*.txt)|*.txt|Cotton Candy PDF (*.pdf)|*.pdf|Cotton Candy (*.*)|*.*"
     Public url As String = "https://www.mathpad.example"
     Public pp_x As Long = 0, pp_y As Long = 0, pp_y_off As Long = 0
 
