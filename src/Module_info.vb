@@ -24,6 +24,6 @@ Module Module_info
     Public tipo_file_img As String = "Bitmap Image|*.bmp|Gif Image|*.gif |JPG Image|*.jpeg;*.jpg |Png Image|*.png|File Image (*.bmp, *.jpg, *.png *.gif)|*.bmp;*.jpg;*.png;*.gif|Image (*.*)|*.*"
     Public Color_Select As System.Drawing.Color = System.Drawing.Color.Violet
 
-    Public sesione, tmp_path, rand_str As String
+    Public sessione, tmp_path, rand_str As String
 
 End Module
