@@ -259,9 +259,9 @@ Public Class SintesiVocale
 
         ' The defaults are volume 75, rate 0 and pitch 0. The stored strings are converted to
         ' Short.
-        Volume = conf.getConf_deuf("Volu", "75")
-        Velocita = conf.getConf_deuf("Velo", "0")
-        Tono = conf.getConf_deuf("Tono", "0")
+        Volume = conf.getConf_default("Volu", "75")
+        Velocita = conf.getConf_default("Velo", "0")
+        Tono = conf.getConf_default("Tono", "0")
     End Sub
     Public Sub setVoce(ByVal Valore As String)
         coretVoce = Valore

@@ -134,13 +134,13 @@ Public Class Class_theme
         ' A kid.txt file next to the executable changes only the default theme to 1. A stored
         ' "theme_index" still takes precedence.
         If (System.IO.File.Exists(str)) Then
-            tmp_index = CInt(tmp_conf.getConf_deuf("theme_index", "1"))
+            tmp_index = CInt(tmp_conf.getConf_default("theme_index", "1"))
         Else
-            tmp_index = CInt(tmp_conf.getConf_deuf("theme_index", "0"))
+            tmp_index = CInt(tmp_conf.getConf_default("theme_index", "0"))
         End If
-        tmp_str = tmp_conf.getConf_deuf("theme_m", "00000000000000000000000000000000")
+        tmp_str = tmp_conf.getConf_default("theme_m", "00000000000000000000000000000000")
 
-        icon_icon_size = CInt(tmp_conf.getConf_deuf("icon_size", "36"))
+        icon_icon_size = CInt(tmp_conf.getConf_default("icon_size", "36"))
 
         ' il bottone play e pay TT2S (maniglione)
         mani_tb_tts = True

@@ -18,12 +18,12 @@ Public Class class_conf
     End Sub
 
     Public Function getConf(ByVal key As String) As String
-        Return getConf_deuf(key, "")
+        Return getConf_default(key, "")
     End Function
 
-    Public Function getConf_deuf(ByVal key As String, ByVal deuf As String) As String
+    Public Function getConf_default(ByVal key As String, ByVal def As String) As String
         ' A key with no value yet keeps the default, so later readers (Form_Opzioni) see it.
-        If Not values.ContainsKey(key) Then values(key) = deuf
+        If Not values.ContainsKey(key) Then values(key) = def
         Return values(key)
     End Function
 

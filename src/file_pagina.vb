@@ -52,7 +52,7 @@ Public Class file_pagina
 
     Public Sub getConf(ByRef p As class_conf)
         conf = p
-        Me.Autore = conf.getConf_deuf("PDF_Autore", "John Doe")
+        Me.Autore = conf.getConf_default("PDF_Autore", "John Doe")
 
     End Sub
 

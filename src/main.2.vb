@@ -36,7 +36,7 @@ Partial Public Class main
         path_file = New class_path
         conf = New class_conf(path_file)
         ' The site's address can be pointed elsewhere (e.g. a stand-in on this machine) by the setting url.
-        url = conf.getConf_deuf("url", url)
+        url = conf.getConf_default("url", url)
         tmp_sta = New Class_versioning(conf)
 
         storico = New Class_Storico()
@@ -45,7 +45,7 @@ Partial Public Class main
 
         ' pagtool chooses the preview panel width; a width of 0 hides it in main_SizeChanged.
         tool_pag_h = 0
-        If conf.getConf_deuf("pagtool", "false") = "true" Then
+        If conf.getConf_default("pagtool", "false") = "true" Then
             tool_pag_w = 180
             tool_pag_b = True
 
@@ -58,12 +58,12 @@ Partial Public Class main
 
         ' The returned values are discarded; the calls keep the sizes Small, Medium and Big use in conf,
         ' so Form_Opzioni shows them.
-        conf.getConf_deuf("mws", "100")
-        conf.getConf_deuf("mhs", "30")
-        conf.getConf_deuf("mwm", "120")
-        conf.getConf_deuf("mhm", "40")
-        conf.getConf_deuf("mwb", "160")
-        conf.getConf_deuf("mhb", "40")
+        conf.getConf_default("mws", "100")
+        conf.getConf_default("mhs", "30")
+        conf.getConf_default("mwm", "120")
+        conf.getConf_default("mhm", "40")
+        conf.getConf_default("mwb", "160")
+        conf.getConf_default("mhb", "40")
 
         Me.InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
@@ -131,7 +131,7 @@ Partial Public Class main
 
         rand_icon(Tool1.Location.X, Tool1.Location.Y + Tool1.Size.Height)
 
-        If conf.getConf_deuf("logo", "on") = "on" Then
+        If conf.getConf_default("logo", "on") = "on" Then
             Dim logo As New logo
             logo.txt = "main"
             logo.ShowDialog()
@@ -147,7 +147,7 @@ Partial Public Class main
             preview()
         End If
 
-        If conf.getConf_deuf("versioning", "true") = "true" Then
+        If conf.getConf_default("versioning", "true") = "true" Then
             tmp_sta.run()
         End If
 

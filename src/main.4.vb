@@ -144,7 +144,7 @@ Partial Public Class main
 
             If flag_muose = "math" Then
                 ' The logo dialog appears at most once while logoB stays True.
-                If conf.getConf_deuf("logo", "on") = "on" And logoB = False Then
+                If conf.getConf_default("logo", "on") = "on" And logoB = False Then
                     logoB = True
                     logo_funt = New logo_math()
                     logo_funt.ShowDialog()

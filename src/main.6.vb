@@ -91,8 +91,8 @@ Partial Public Class main
 
     Private Sub SmallToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SmallToolStripMenuItem.Click
         Dim tmp_h As Long, tmp_w As Long
-        tmp_w = valT(conf.getConf_deuf("mws", "100"))
-        tmp_h = valT(conf.getConf_deuf("mhs", "30"))
+        tmp_w = valT(conf.getConf_default("mws", "100"))
+        tmp_h = valT(conf.getConf_default("mhs", "30"))
         ArrRendering(tmp_h, tmp_w)
         Me.Visible = True
         rendering()
@@ -100,8 +100,8 @@ Partial Public Class main
 
     Private Sub MediumToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MediumToolStripMenuItem.Click
         Dim tmp_h As Long, tmp_w As Long
-        tmp_w = valT(conf.getConf_deuf("mwm", "120"))
-        tmp_h = valT(conf.getConf_deuf("mhm", "40"))
+        tmp_w = valT(conf.getConf_default("mwm", "120"))
+        tmp_h = valT(conf.getConf_default("mhm", "40"))
         ArrRendering(tmp_h, tmp_w)
         Me.Visible = True
         rendering()
@@ -109,8 +109,8 @@ Partial Public Class main
 
     Private Sub BigToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BigToolStripMenuItem.Click
         Dim tmp_h As Long, tmp_w As Long
-        tmp_w = valT(conf.getConf_deuf("mwb", "160"))
-        tmp_h = valT(conf.getConf_deuf("mhb", "40"))
+        tmp_w = valT(conf.getConf_default("mwb", "160"))
+        tmp_h = valT(conf.getConf_default("mhb", "40"))
         ArrRendering(tmp_h, tmp_w)
         Me.Visible = True
         rendering()

@@ -132,7 +132,7 @@ Public Class ConfTests
         conf.setConf("mws", "77")
         Dim conf2 As New class_conf(p)
         Assert.Equal("off", conf2.getConf("logo"))
-        Assert.Equal("77", conf2.getConf_deuf("mws", "100"))
+        Assert.Equal("77", conf2.getConf_default("mws", "100"))
         Assert.Equal("", conf2.getConf("nessuna"))
         Assert.Contains("logo=off", conf2.ListConf)
     End Sub
