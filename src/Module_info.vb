@@ -17,13 +17,13 @@ Module Module_info
     ''' <summary>
     ''' Label|pattern pairs: FilterIndex 1 selects txt, 2 selects pdf.
     ''' </summary>
-    Public tipo_file_filet As String = "Cotton Candy txt (*.txt)|*.txt|Cotton Candy PDF (*.pdf)|*.pdf|Cotton Candy (*.*)|*.*"
+    Public tipo_file_filter As String = "Cotton Candy txt (*.txt)|*.txt|Cotton Candy PDF (*.pdf)|*.pdf|Cotton Candy (*.*)|*.*"
     Public url As String = "https://www.mathpad.example"
     Public pp_x As Long = 0, pp_y As Long = 0, pp_y_off As Long = 0
 
     Public tipo_file_img As String = "Bitmap Image|*.bmp|Gif Image|*.gif |JPG Image|*.jpeg;*.jpg |Png Image|*.png|File Image (*.bmp, *.jpg, *.png *.gif)|*.bmp;*.jpg;*.png;*.gif|Image (*.*)|*.*"
     Public Color_Select As System.Drawing.Color = System.Drawing.Color.Violet
 
-    Public sesione, tmp_path, rand_str As String
+    Public sessione, tmp_path, rand_str As String
 
 End Module

@@ -6,7 +6,7 @@
 Public Class class_fonts
     Public Arr_fonts As New ArrayList
     Private tmp As elementi
-    Private fonte_defull As Font
+    Private font_default As Font
     Private ArrEle As New ArrayList
     Private ArrFonts As New ArrayList
     Private ArrSize As New ArrayList
@@ -30,7 +30,7 @@ Public Class class_fonts
         ArrSize.Add(36)
         ArrSize.Add(40)
 
-        fonte_defull = New Font("Arial", 12, FontStyle.Strikeout, GraphicsUnit.Pixel)
+        font_default = New Font("Arial", 12, FontStyle.Strikeout, GraphicsUnit.Pixel)
     End Sub
 
     Sub get_SizeComboBox(ByRef CB As Object)
@@ -135,7 +135,7 @@ Public Class class_fonts
     Sub setSize(ByVal ID As String, ByVal size As Long)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setSize(size)
                 Exit Sub
             End If
@@ -145,8 +145,8 @@ Public Class class_fonts
     Function getSize(ByVal ID As String) As Long
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
-                Return Arr_fonts.Item(i).getSilz()
+            If Arr_fonts(i).ID = ID Then
+                Return Arr_fonts.Item(i).getSize()
             End If
         Next
         Return 12
@@ -156,7 +156,7 @@ Public Class class_fonts
     Sub setPolice(ByVal ID As String, ByVal Nome As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setPolice(Nome)
                 Exit Sub
             End If
@@ -165,7 +165,7 @@ Public Class class_fonts
     Function getPolice(ByVal ID As String) As String
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getPolice
             End If
         Next
@@ -176,7 +176,7 @@ Public Class class_fonts
     Sub setGrasseto(ByVal ID As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setGrasseto()
                 Exit Sub
             End If
@@ -189,7 +189,7 @@ Public Class class_fonts
     Function getGrasseto(ByVal ID As String) As Boolean
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getGrasseto
             End If
         Next
@@ -198,7 +198,7 @@ Public Class class_fonts
     Sub setCorsivo(ByVal ID As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setItalique()
                 Exit Sub
             End If
@@ -208,7 +208,7 @@ Public Class class_fonts
     Function getCorsivo(ByVal ID As String) As Boolean
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getItalique
             End If
         Next
@@ -218,7 +218,7 @@ Public Class class_fonts
     Sub setSoulignage(ByVal ID As String)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setSoulignage()
                 Exit Sub
             End If
@@ -228,53 +228,53 @@ Public Class class_fonts
     Function getSoulignage(ByVal ID As String) As Boolean
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Return Arr_fonts.Item(i).getSoulignage
             End If
         Next
     End Function
 
-    'set Alimeto font
-    Sub setAlinmeto(ByVal ID As String, ByVal x As Char)
+    'set Allineamento font
+    Sub setAllineamento(ByVal ID As String, ByVal x As Char)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
             ' This does not stop at the first match, so every style with this ID is updated.
-            If Arr_fonts(i).ID = CStr(ID) Then
-                Arr_fonts(i).setAlinmeto(x)
+            If Arr_fonts(i).ID = ID Then
+                Arr_fonts(i).setAllineamento(x)
             End If
         Next
     End Sub
 
-    Function getAlimento(ByVal ID As String) As HorizontalAlignment
+    Function getAllineamento(ByVal ID As String) As HorizontalAlignment
         ' With no match this returns Left, the zero value of HorizontalAlignment.
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
-                Return Arr_fonts.Item(i).getAlimento
+            If Arr_fonts(i).ID = ID Then
+                Return Arr_fonts.Item(i).getAllineamento
             End If
         Next
     End Function
 
-    Sub getAlimento(ByVal ID As String, ByVal p As StringFormat)
+    Sub getAllineamento(ByVal ID As String, ByVal p As StringFormat)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
-                Arr_fonts.Item(i).getAlimento(p)
+            If Arr_fonts(i).ID = ID Then
+                Arr_fonts.Item(i).getAllineamento(p)
             End If
         Next
     End Sub
 
     ''' <summary>
-    ''' Only horizontal alignment is set here, while elementi.getAlimento(p) also centres
+    ''' Only horizontal alignment is set here, while elementi.getAllineamento(p) also centres
     ''' vertically. Any code other than "C" or "R", including "L", gives Near.
     ''' </summary>
-    Function getAlimentoD(ByVal ID As String) As StringFormat
+    Function getAllineamentoD(ByVal ID As String) As StringFormat
         Dim p As New StringFormat
         Dim i As Long
         Dim c As Char
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
-                c = Arr_fonts(i).getAlimento_char
+            If Arr_fonts(i).ID = ID Then
+                c = Arr_fonts(i).getAllineamento_char
                 If CStr(c) = "C" Then
                     p.Alignment = StringAlignment.Center
                     Return p
@@ -292,8 +292,8 @@ Public Class class_fonts
     Sub setColor(ByVal ID As String, ByVal Color_val As Color)
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            ' Like setAlinmeto, this updates every style with this ID.
-            If Arr_fonts(i).ID = CStr(ID) Then
+            ' Like setAllineamento, this updates every style with this ID.
+            If Arr_fonts(i).ID = ID Then
                 Arr_fonts(i).setColor(Color_val)
             End If
         Next
@@ -305,7 +305,7 @@ Public Class class_fonts
     Function getColor(ByVal ID As String) As Color
         Dim i As Long
         For i = 0 To Arr_fonts.Count - 1
-            If Arr_fonts(i).ID = CStr(ID) Then
+            If Arr_fonts(i).ID = ID Then
                 Dim tmp As Object = Arr_fonts(i).getColor
                 If tmp Is Nothing Then
                     Return getColor
@@ -341,36 +341,36 @@ Public Class class_fonts
         'Sottolineato
         Private bar As Boolean
         'barra Verticale
-        Private Alinmeto As Char
-        'Alimento =  'L' = Left,  'C' = Center,  R = Rigth,
+        Private Allineamento As Char
+        'Allineamento =  'L' = Left,  'C' = Center,  R = Rigth,
         Private Color_m As Color
         'colore Default e Nero
         Private tmp_a As HorizontalAlignment
 
-        'set Alinmeto font
-        Sub setAlinmeto(ByVal x As Char)
-            Alinmeto = x
+        'set Allineamento font
+        Sub setAllineamento(ByVal x As Char)
+            Allineamento = x
         End Sub
-        'set Alinmeto font
-        Function getAlimento_char() As Char
-            Return Alinmeto
+        'set Allineamento font
+        Function getAllineamento_char() As Char
+            Return Allineamento
         End Function
-        'get Alinmeto
-        Function getAlimento() As HorizontalAlignment
-            If CStr(Alinmeto) = "C" Then
+        'get Allineamento
+        Function getAllineamento() As HorizontalAlignment
+            If CStr(Allineamento) = "C" Then
                 Return HorizontalAlignment.Center
-            ElseIf CStr(Alinmeto) = "R" Then
+            ElseIf CStr(Allineamento) = "R" Then
                 Return HorizontalAlignment.Right
             Else
                 Return HorizontalAlignment.Left
             End If
         End Function
 
-        Sub getAlimento(ByRef p As StringFormat)
+        Sub getAllineamento(ByRef p As StringFormat)
             p.LineAlignment = StringAlignment.Center
-            If CStr(Alinmeto) = "C" Then
+            If CStr(Allineamento) = "C" Then
                 p.Alignment = StringAlignment.Center
-            ElseIf CStr(Alinmeto) = "R" Then
+            ElseIf CStr(Allineamento) = "R" Then
                 p.Alignment = StringAlignment.Far
             Else
                 p.Alignment = StringAlignment.Near
@@ -453,7 +453,7 @@ Public Class class_fonts
             ' The size is in pixels, like every font built in this class.
             in_font = New Font(in_font.FontFamily, size, in_font.Style, GraphicsUnit.Pixel)
         End Sub
-        Function getSilz() As Long
+        Function getSize() As Long
             ' The Single size is rounded to a Long, so 12.5 becomes 12.
             Return in_font.Size
         End Function
@@ -463,14 +463,14 @@ Public Class class_fonts
             ' The ID is always 5 characters long, and apri reads exactly 5 characters after the
             ' "ID" tag.
             ID = Mid(RandomMD5, 1, 5)
-            Alinmeto = "L"
+            Allineamento = "L"
             Color_m = Color.Black
         End Sub
 
         Sub New(ByVal font As String, ByVal size As Long)
             in_font = New Font(font, size, FontStyle.Regular, GraphicsUnit.Pixel)
             ID = Mid(RandomMD5, 1, 5)
-            Alinmeto = "L"
+            Allineamento = "L"
             tmp_sty = FontStyle.Regular
             Color_m = Color.Black
         End Sub
@@ -498,7 +498,7 @@ Public Class class_fonts
                     ' "005Arial" + Chr(20), which is 7 + 5 = 12 characters.
                     Dim l_sf As Long = CLng(Mid(d, 4, 3))
                     nomeF = Mid(d, 7, l_sf)
-                    Ri(d, CShort(7 + l_sf))
+                    Ri(d, 7 + l_sf)
                 End If
                 If Left(d, 3) = Chr(22) + "sn" Then
                     ' 7 is 3 for the tag, 3 digits and 1 separator. A size of 12 is stored as
@@ -516,12 +516,12 @@ Public Class class_fonts
                 End If
                 If Left(d, 3) = Chr(22) + "sa" Then
                     ' 5 is 3 for the tag, 1 alignment character and 1 separator.
-                    Alinmeto = CChar(Mid(d, 4, 1))
+                    Allineamento = CChar(Mid(d, 4, 1))
                     Ri(d, 5)
                     te = True
                 End If
             Loop Until Len(d) = 0
-            in_font = New Font(nomeF, CSng(dimF), tmp_sty, GraphicsUnit.Pixel)
+            in_font = New Font(nomeF, dimF, tmp_sty, GraphicsUnit.Pixel)
         End Function
 
         ''' <summary>
@@ -556,7 +556,7 @@ Public Class class_fonts
             d += Chr(22) & "sf" & Format(Len(in_font.Name), "000") & in_font.Name & Chr(20)
             d += Chr(22) & "sn" & Format(in_font.Size, "000") & Chr(20)
             d += Chr(22) & "sy" & sy() & Chr(20)
-            d += Chr(22) & "sa" & Alinmeto & Chr(20)
+            d += Chr(22) & "sa" & Allineamento & Chr(20)
             l = Len(d)
             Return 1
         End Function
