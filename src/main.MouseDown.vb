@@ -77,13 +77,13 @@ Partial Public Class main
         start = DateTime.Now
         ' "null" means no creation tool. A plain click deselects every item, while Ctrl keeps the
         ' current selection.
-        If flag_muose = "null" And bool_Ctrl = False Then
+        If flag_mouse = "null" And bool_Ctrl = False Then
             Dim i As Long
             For i = 0 To root_pag.obj_widget.Count - 1
                 root_pag.obj_widget(i).setSelect = False
             Next
             flagNuovo = False
-        ElseIf flag_muose = "text" Then
+        ElseIf flag_mouse = "text" Then
             ' Each item kind gets only the shared services it uses. flagNuovo marks that tmp_obj
             ' is a new item still being placed.
             tmp_obj = New widget_text()
@@ -92,12 +92,12 @@ Partial Public Class main
             tmp_obj.font_c = font_Images
             flag_sava = True
             flagNuovo = True
-        ElseIf flag_muose = "img" Then
+        ElseIf flag_mouse = "img" Then
             tmp_obj = New widget_Images
             tmp_obj.file_Images = file_Images
             flag_sava = True
             flagNuovo = True
-        ElseIf flag_muose = "nodo" Then
+        ElseIf flag_mouse = "nodo" Then
             tmp_obj = New widget_Nodo
             tmp_obj.tts = tts
             tmp_obj.conf = conf
@@ -105,7 +105,7 @@ Partial Public Class main
             tmp_obj.file_Images = file_Images
             flag_sava = True
             flagNuovo = True
-        ElseIf flag_muose = "link" Then
+        ElseIf flag_mouse = "link" Then
             tmp_obj = New widget_Link
             tmp_obj.tts = tts
             tmp_obj.conf = conf
@@ -113,32 +113,32 @@ Partial Public Class main
             tmp_obj.obj_widget = root_pag.obj_widget
             flag_sava = True
             flagNuovo = True
-        ElseIf flag_muose = "tabel" Then
+        ElseIf flag_mouse = "tabel" Then
             tmp_obj = New widget_tabella
             tmp_obj.tts = tts
             tmp_obj.file_Images = file_Images
             flag_sava = True
             flagNuovo = True
 
-        ElseIf flag_muose = "math" Then
+        ElseIf flag_mouse = "math" Then
             tmp_obj = New widget_math()
             tmp_obj.tts = tts
             tmp_obj.conf = conf
             flag_sava = True
             flagNuovo = True
-        ElseIf flag_muose = "obj" Then
+        ElseIf flag_mouse = "obj" Then
             tmp_obj = New widget_objet
             flagNuovo = True
             flag_sava = True
-        ElseIf flag_muose = "objcb" Then
+        ElseIf flag_mouse = "objcb" Then
             tmp_obj = New widget_sub_barcode
             flagNuovo = True
             flag_sava = True
-        ElseIf flag_muose = "objsm" Then
+        ElseIf flag_mouse = "objsm" Then
             tmp_obj = New widget_sub_tabella
             flagNuovo = True
             flag_sava = True
-        ElseIf flag_muose = "objtl" Then
+        ElseIf flag_mouse = "objtl" Then
             tmp_obj = New widget_sub_timeline
             flagNuovo = True
             flag_sava = True

@@ -138,11 +138,11 @@ Partial Public Class main
                 Next X
             End If
 
-        ElseIf flag_muose = "tabel" Or flag_muose = "math" Or flag_muose = "objcb" Or flag_muose = "objsm" Or flag_muose = "obj" Or flag_muose = "text" Or flag_muose = "img" Or flag_muose = "link" Or flag_muose = "nodo2" Or flag_muose = "nodo" Or flag_muose = "objtl" And flagNuovo = True Then
+        ElseIf flag_mouse = "tabel" Or flag_mouse = "math" Or flag_mouse = "objcb" Or flag_mouse = "objsm" Or flag_mouse = "obj" Or flag_mouse = "text" Or flag_mouse = "img" Or flag_mouse = "link" Or flag_mouse = "nodo2" Or flag_mouse = "nodo" Or flag_mouse = "objtl" And flagNuovo = True Then
 
             Dim logo_funt As logo_math
 
-            If flag_muose = "math" Then
+            If flag_mouse = "math" Then
                 ' The logo dialog appears at most once while logoB stays True.
                 If conf.getConf_deuf("logo", "on") = "on" And logoB = False Then
                     logoB = True
@@ -225,7 +225,7 @@ Partial Public Class main
         End If
 
         ' The tool mode is reset after every left release, so each tool places one object.
-        flag_muose = "null"
+        flag_mouse = "null"
         flagNuovo = False
         ' The reading path skips the redraw done below.
         If tts_se = True Then
@@ -296,30 +296,30 @@ Partial Public Class main
     End Sub
 
     Private Sub T_Modi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Modi.Click
-        flag_muose = "null"
+        flag_mouse = "null"
         flag = True
     End Sub
     Private Sub B_Text_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_Text.Click
-        flag_muose = "text"
+        flag_mouse = "text"
     End Sub
     Private Sub T_img_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_img.Click
-        flag_muose = "img"
+        flag_mouse = "img"
     End Sub
 
     Private Sub T_B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_B.Click
-        flag_muose = "nodo"
+        flag_mouse = "nodo"
     End Sub
 
     Private Sub T_Lince_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Lince.Click
-        flag_muose = "link"
+        flag_mouse = "link"
     End Sub
 
     Private Sub T_tabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_tabel.Click
-        flag_muose = "tabel"
+        flag_mouse = "tabel"
     End Sub
 
     Private Sub T_fun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_fun.Click
-        flag_muose = "math"
+        flag_mouse = "math"
     End Sub
 
     Private Sub T_IRM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_IRM.Click
@@ -329,9 +329,9 @@ Partial Public Class main
 
         ' Cancelling the dialog returns to select mode.
         If finestradi.flag_s = True Then
-            flag_muose = finestradi.obj_tipo
+            flag_mouse = finestradi.obj_tipo
         Else
-            flag_muose = "null"
+            flag_mouse = "null"
             flag = True
         End If
 

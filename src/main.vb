@@ -164,7 +164,7 @@ Partial Public Class main
     Dim tts_se As Boolean
     Dim tmp_Rectangle As Rectangle
 
-    Dim flag_muose As String
+    Dim flag_mouse As String
     Dim bool_key As Boolean
     Dim bool_Ctrl As Boolean
     Dim bool_copy As Boolean
