@@ -70,7 +70,7 @@ Partial Public Class main
                 ' rebuild it from salva_srt and ver.
                 storico.input(ArrSelect(i).salva_srt, ArrSelect(i).ver, root_pag.corrente_pagine, "E"c, ArrSelect(i).t_obj)
                 root_pag.obj_widget.Remove(ArrSelect(i))
-                flag_sava = True
+                flag_salva = True
                 i = i + 1
             Loop
         Else
@@ -115,7 +115,7 @@ Partial Public Class main
         If tmp_obj.GetType.Name <> "Boolean" Then
             root_pag.obj_widget.Add(tmp_obj)
             storico.input(tmp_obj.salva_srt, tmp_obj.ver, root_pag.corrente_pagine, "A"c, tmp_obj.t_obj)
-            flag_sava = True
+            flag_salva = True
         End If
         rendering()
     End Sub
@@ -146,7 +146,7 @@ Partial Public Class main
 
         ' This empties the temp folder, which also removes any PDF preview written by TBpdf.
         del_tmp()
-        If flag_sava = True Then
+        If flag_salva = True Then
             Dim i_msg As MsgBoxResult = MsgBox("Vuoi salvare? ", MsgBoxStyle.YesNo)
 
             If i_msg = MsgBoxResult.Yes Then
@@ -170,7 +170,7 @@ Partial Public Class main
                 font_Images.Arr_fonts.AddRange(tmp_fonts)
                 rendering()
             Else
-                flag_sava = False
+                flag_salva = False
                 tmp_file = tmp_f
                 Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
 
@@ -198,7 +198,7 @@ Partial Public Class main
                 Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
                 rendering()
                 ' The unsaved-changes mark is cleared only when a path was actually chosen.
-                flag_sava = False
+                flag_salva = False
             End If
 
             flag = True
@@ -222,7 +222,7 @@ Partial Public Class main
                 Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
 
                 rendering()
-                flag_sava = False
+                flag_salva = False
             End If
             flag = True
         End If
@@ -243,7 +243,7 @@ Partial Public Class main
 
             ' The save prompt comes before the document is replaced. Answering No discards the
             ' changes.
-            If flag_sava = True Then
+            If flag_salva = True Then
                 Dim i_msg As MsgBoxResult = MsgBox("Vuoi salvare?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, SoftName)
                 If i_msg = MsgBoxResult.Yes Then
                     ' salva works only while flag is True, and nuovo has just lowered it.
@@ -258,7 +258,7 @@ Partial Public Class main
             Me.Text = SoftName & " " & SoftVer & " - " & tmp_file.getFile
 
             NuovoFoglio()
-            flag_sava = False
+            flag_salva = False
 
             rendering()
 
@@ -281,7 +281,7 @@ Partial Public Class main
         pag_modo.storico = storico
         pag_modo.root_pag = root_pag
 
-        If pag_modo.ShowDialog() = DialogResult.OK Then flag_sava = True
+        If pag_modo.ShowDialog() = DialogResult.OK Then flag_salva = True
 
         ' After the page-format dialog, the view goes back to page 1 so it matches the edited
         ' format.
@@ -312,36 +312,36 @@ Partial Public Class main
     Private Sub TB_pro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_pro.Click
         Dim pro As New Form_Proprieta()
         pro.root_pag = root_pag
-        If pro.ShowDialog() = DialogResult.OK Then flag_sava = True
+        If pro.ShowDialog() = DialogResult.OK Then flag_salva = True
     End Sub
 
 #Region "AddPage"
     Private Sub A4ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A4ToolStripMenuItem.Click
         root_pag.add_pag()
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
     End Sub
     Private Sub A3ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A3ToolStripMenuItem.Click
         root_pag.add_pag("A3", "v"c)
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
     End Sub
     Private Sub A4ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A4ToolStripMenuItem1.Click
         root_pag.add_pag("A4", "o"c)
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
     End Sub
 
     Private Sub A3PaysageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A3PaysageToolStripMenuItem.Click
         root_pag.add_pag("A3", "o"c)
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
     End Sub
 
 
     Private Sub AltroFormatoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AltroFormatoToolStripMenuItem.Click
         root_pag.add_pag(True)
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
     End Sub
 #End Region
@@ -552,7 +552,7 @@ Partial Public Class main
 
 
     Private Sub main_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        If flag_sava = True Then
+        If flag_salva = True Then
             Dim i_msg As MsgBoxResult = MsgBox("Prima di uscire, Vuoi salvare?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, SoftName)
             If i_msg = MsgBoxResult.Yes Then
                 salva()
@@ -590,7 +590,7 @@ Partial Public Class main
 #Region "storico"
     Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoToolStripMenuItem.Click
         storico.indietro(root_pag)
-        flag_sava = True
+        flag_salva = True
         rendering()
     End Sub
 
@@ -601,7 +601,7 @@ Partial Public Class main
 
     Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoToolStripMenuItem.Click
         storico.avanti(root_pag)
-        flag_sava = True
+        flag_salva = True
         rendering()
     End Sub
 #End Region
@@ -611,7 +611,7 @@ Partial Public Class main
         ' A deleted page is recorded with version 0 and type "**", which marks it as a whole page
         ' rather than a widget. The only page is kept, del_pag then gives "" and nothing is recorded.
         Dim s As String = root_pag.del_pag(CB_pag.Text)
-        If s <> "" Then storico.input(s, 0, CB_pag.Text, "E"c, "**") : flag_sava = True
+        If s <> "" Then storico.input(s, 0, CB_pag.Text, "E"c, "**") : flag_salva = True
         rendering_pag()
     End Sub
 #End Region

@@ -38,7 +38,7 @@ Partial Public Class main
             root_pag.obj_widget.Add(widget)
 
             ' Marks the document as having unsaved changes.
-            flag_sava = True
+            flag_salva = True
         Next
 
 
@@ -60,7 +60,7 @@ Partial Public Class main
             storico.input(widget.salva_srt, widget.ver, root_pag.corrente_pagine, "A"c, widget.t_obj)
             root_pag.obj_widget.Add(widget)
 
-            flag_sava = True
+            flag_salva = True
 
         Next
 
@@ -148,7 +148,7 @@ Partial Public Class main
             End If
 
         Next
-        flag_sava = True
+        flag_salva = True
     End Sub
 
 #End Region
@@ -169,7 +169,7 @@ Partial Public Class main
             temp_w.Width = temp_h.Width
             ArrSelect(index).setRectangle(temp_w)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -192,7 +192,7 @@ Partial Public Class main
                 ArrSelect(index).setRectangle(s)
             End If
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -218,7 +218,7 @@ Partial Public Class main
                 ArrSelect(index).setRectangle(s)
             End If
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -234,7 +234,7 @@ Partial Public Class main
             temp_w.Y = temp_h.Y
             ArrSelect(index).setRectangle(temp_w)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -248,7 +248,7 @@ Partial Public Class main
             temp_w.X = temp_h.X
             ArrSelect(index).setRectangle(temp_w)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class main
             s.X = x - s.Width
             ArrSelect(index).setRectangle(s)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -287,7 +287,7 @@ Partial Public Class main
             s.Y = x - s.Height
             ArrSelect(index).setRectangle(s)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -308,7 +308,7 @@ Partial Public Class main
             s.X = x - s.Width / 2
             ArrSelect(index).setRectangle(s)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub

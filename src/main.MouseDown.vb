@@ -67,7 +67,7 @@ Partial Public Class main
                         ' Runs after storico.input so the history holds the item's state from
                         ' before the edit.
                         ArrSelect.Item(i).DoubleClick(t2x, t2y)
-                        flag_sava = True
+                        flag_salva = True
                     End If
                 Next
             End If
@@ -90,12 +90,12 @@ Partial Public Class main
             tmp_obj.tts = tts
             tmp_obj.conf = conf
             tmp_obj.font_c = font_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
         ElseIf flag_mouse = "img" Then
             tmp_obj = New widget_Images
             tmp_obj.file_Images = file_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
         ElseIf flag_mouse = "nodo" Then
             tmp_obj = New widget_Nodo
@@ -103,7 +103,7 @@ Partial Public Class main
             tmp_obj.conf = conf
             tmp_obj.tmp_Font = font_Images
             tmp_obj.file_Images = file_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
         ElseIf flag_mouse = "link" Then
             tmp_obj = New widget_Link
@@ -111,37 +111,37 @@ Partial Public Class main
             tmp_obj.conf = conf
             ' The link gets the page's own item list.
             tmp_obj.obj_widget = root_pag.obj_widget
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
         ElseIf flag_mouse = "tabel" Then
             tmp_obj = New widget_tabella
             tmp_obj.tts = tts
             tmp_obj.file_Images = file_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
 
         ElseIf flag_mouse = "math" Then
             tmp_obj = New widget_math()
             tmp_obj.tts = tts
             tmp_obj.conf = conf
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
         ElseIf flag_mouse = "obj" Then
             tmp_obj = New widget_objet
             flagNuovo = True
-            flag_sava = True
+            flag_salva = True
         ElseIf flag_mouse = "objcb" Then
             tmp_obj = New widget_sub_barcode
             flagNuovo = True
-            flag_sava = True
+            flag_salva = True
         ElseIf flag_mouse = "objsm" Then
             tmp_obj = New widget_sub_tabella
             flagNuovo = True
-            flag_sava = True
+            flag_salva = True
         ElseIf flag_mouse = "objtl" Then
             tmp_obj = New widget_sub_timeline
             flagNuovo = True
-            flag_sava = True
+            flag_salva = True
         Else
             ' An unknown tool value prepares no new item.
             flagNuovo = False

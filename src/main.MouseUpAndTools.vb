@@ -174,7 +174,7 @@ Partial Public Class main
 
                     tmpl = ArrSelect.Item(X).ver
                     storico.input(tmpS, ArrSelect.Item(X).ver, root_pag.corrente_pagine, "M"c, ArrSelect.Item(X).t_obj)
-                    flag_sava = True
+                    flag_salva = True
                 Next
 
             End If

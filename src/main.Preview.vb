@@ -25,7 +25,7 @@ Partial Public Class main
             ArrSelect.Item(k).setRectangle(ts2)
         Next
 
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
 
@@ -266,7 +266,7 @@ Partial Public Class main
     ''' </summary>
     Private Sub add_tool_preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles add_tool_preview.Click
         root_pag.add_preview(buff_peg)
-        flag_sava = True
+        flag_salva = True
 
         rendering_pag()
         Me.PictureBox.Select()
@@ -280,7 +280,7 @@ Partial Public Class main
     Private Sub del_tool_preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles del_tool_preview.Click
 
         root_pag.del_pag(buff_peg)
-        flag_sava = True
+        flag_salva = True
 
         rendering_pag()
         Me.PictureBox.Select()

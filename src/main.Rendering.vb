@@ -433,7 +433,7 @@ Partial Public Class main
         root_pag.add_pag()
         ' The added page is recorded in the history before it is drawn.
         storico.input(root_pag.corrente_pagine, 0, root_pag.corrente_pagine, "A", "**")
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
         preview()
     End Sub

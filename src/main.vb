@@ -111,7 +111,7 @@ Partial Public Class main
     Dim root_pag As file_pagina
     Dim boot_rendering As Boolean
     Dim boot_load As Boolean
-    Dim flag_sava As Boolean
+    Dim flag_salva As Boolean
     Dim tmp_sta As Class_versioning
     Dim Select_tag As Long
     Dim tmp_file As Class_File

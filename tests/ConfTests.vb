@@ -227,9 +227,9 @@ Public Class ConfTests
             {"Proprieta", Sub() Rispondendo(Of Form_Proprieta)(Sub(d) d.B_ok.PerformClick(), Sub() f.TB_pro.PerformClick())}}
         For Each p In passi
             f.All()
-            Campo("flag_sava").SetValue(f, False)
+            Campo("flag_salva").SetValue(f, False)
             p.Value.Invoke()
-            Assert.True(Campo("flag_sava").GetValue(f), p.Key)
+            Assert.True(Campo("flag_salva").GetValue(f), p.Key)
         Next
 
         Dim file = Path.Combine(Path.GetTempPath(), "conf_nuovo.txt")
@@ -240,10 +240,10 @@ Public Class ConfTests
         ' Answered at once, well within the second nuovo's Timer1 takes.
         nuovo("Yes")
         Assert.Contains(ChrW(22) & "W", IO.File.ReadAllText(file))
-        Assert.False(Campo("flag_sava").GetValue(f))
-        Campo("flag_sava").SetValue(f, True)
+        Assert.False(Campo("flag_salva").GetValue(f))
+        Campo("flag_salva").SetValue(f, True)
         nuovo("No")
-        Assert.False(Campo("flag_sava").GetValue(f))
+        Assert.False(Campo("flag_salva").GetValue(f))
         f.Dispose()
     End Sub
 End Class
