@@ -361,7 +361,7 @@ Partial Public Class main
             ' Mid is 1-based, so flag_off + 1 turns the zero-based offset into Mid's start, and
             ' flag_set is the length. For example, flag_off 10 and flag_set 5 read characters 11
             ' to 15 of the current text block.
-            Dim s As String = Mid(tmp_obj_tts.tts_text(flaf_tts), flag_off + 1, flag_set) 'Parte che deve leggere 
+            Dim s As String = Mid(tmp_obj_tts.tts_text(flag_tts), flag_off + 1, flag_set) 'Parte che deve leggere 
             tts.Leggi_tts(s)
             flag_play = True
         End If
@@ -448,9 +448,9 @@ Partial Public Class main
             If flag = True Then
 
 
-                tmp_obj_tts.tts_wort(Position, Length, flaf_tts, img, tmp_off_x, tmp_off_y, tmp_zoom)
+                tmp_obj_tts.tts_wort(Position, Length, flag_tts, img, tmp_off_x, tmp_off_y, tmp_zoom)
             Else
-                tmp_obj_tts.tts_wort(flag_off + Position, Length, flaf_tts, img, tmp_off_x, tmp_off_y, tmp_zoom)
+                tmp_obj_tts.tts_wort(flag_off + Position, Length, flag_tts, img, tmp_off_x, tmp_off_y, tmp_zoom)
             End If
         End Using
 

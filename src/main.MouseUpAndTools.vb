@@ -208,7 +208,7 @@ Partial Public Class main
 
                         ' Only a widget that accepts the selection becomes the reading target,
                         ' with its offsets stored.
-                        If root_pag.obj_widget(i).tts_select(graph, x1, y1, x2, y2, off, sez, flaf_tts) Then
+                        If root_pag.obj_widget(i).tts_select(graph, x1, y1, x2, y2, off, sez, flag_tts) Then
                             tmp_obj_tts = root_pag.obj_widget(i)
                             flag_off = off
                             flag_set = sez

@@ -172,7 +172,7 @@ Partial Public Class main
     Dim flag As Boolean
     Dim flag_play As Boolean
     Dim tmp_obj_tts As Object
-    Dim flaf_tts As Long
+    Dim flag_tts As Long
 
     'preview panel funzioni
     Dim preview_off_y As Int64

@@ -340,7 +340,7 @@ Public Class WidgetTests
         Drag(f, 50, 50, 50, 50)
         Drag(f, 272, 175, 288, 175)
         Assert.Same(t, Field(f, "tmp_obj_tts"))
-        Assert.Equal(1L, Field(f, "flaf_tts"))
+        Assert.Equal(1L, Field(f, "flag_tts"))
         Pag(f).salva(IO.Path.Combine(Cartella(f), "t.pdf"))
         f.Dispose()
     End Sub
