@@ -414,12 +414,12 @@ Partial Public Class main
         ' Bitmap creation fails for a zero-sized PictureBox, for example when the window is
         ' minimized. In that case the word is skipped.
         Try
-            bmpFolgio = New Bitmap(W, H)
+            bmpFoglio = New Bitmap(W, H)
         Catch ex As Exception
             Exit Sub
         End Try
 
-        Using im = Graphics.FromImage(bmpFolgio)
+        Using im = Graphics.FromImage(bmpFoglio)
 
 
             root_pag.obj_foglio.g(im)
@@ -427,7 +427,7 @@ Partial Public Class main
 
         ' The page background is copied, so widgets are drawn on the copy and the sheet bitmap
         ' stays unchanged.
-        bmpSfondo = New Bitmap(bmpFolgio)
+        bmpSfondo = New Bitmap(bmpFoglio)
 
         Using img As Graphics = Graphics.FromImage(bmpSfondo)
 

@@ -204,7 +204,7 @@ Partial Public Class main
                     Dim img2 As Object
                     img2 = New Bitmap(PictureBox.Width, PictureBox.Height)
 
-                    Using graph As Graphics = Graphics.FromImage(bmpFolgio)
+                    Using graph As Graphics = Graphics.FromImage(bmpFoglio)
 
                         ' Only a widget that accepts the selection becomes the reading target,
                         ' with its offsets stored.

@@ -222,17 +222,17 @@ Partial Public Class main
 
         Try
             ' If the bitmap cannot be created, nothing is redrawn and the previous image stays.
-            bmpFolgio = New Bitmap(Width, Height)
+            bmpFoglio = New Bitmap(Width, Height)
         Catch objExcept As Exception
             Return
         End Try
 
-        Using g = Graphics.FromImage(bmpFolgio)
+        Using g = Graphics.FromImage(bmpFoglio)
             root_pag.obj_foglio.g(g)
         End Using
 
         'init sfondo 
-        bmpSfondo = New Bitmap(bmpFolgio)
+        bmpSfondo = New Bitmap(bmpFoglio)
         Using h = Graphics.FromImage(bmpSfondo)
 
             ' Widgets are drawn in list order, so later widgets cover earlier ones.

@@ -79,7 +79,7 @@ Partial Public Class main
     Friend WithEvents add_tool_preview As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents del_tool_preview As System.Windows.Forms.ToolStripMenuItem
 
-    Dim bmpFolgio As Bitmap
+    Dim bmpFoglio As Bitmap
     Dim bmpSfondo As Bitmap
     Dim bmpCorrente As Bitmap
     Dim logoB As Boolean
