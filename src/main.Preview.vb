@@ -100,14 +100,14 @@ Partial Public Class main
 
 
         Dim width_t As Int16 = tool_preview.Width
-        Dim heigth_t As Int16 = tool_preview.Height
+        Dim height_t As Int16 = tool_preview.Height
         Dim height_t_o As Int16
 
         Dim bmp_preview As Bitmap
 
 
         Try
-            bmp_preview = New Bitmap(width_t, heigth_t)
+            bmp_preview = New Bitmap(width_t, height_t)
 
             Using g_preview As Graphics = Graphics.FromImage(bmp_preview)
 
@@ -172,11 +172,11 @@ Partial Public Class main
             ' If all pages fit, the scrollbar has no range. Otherwise it has 25 steps, and div is
             ' the overflow per step. A total of 1000 px in a 400 px box gives div = 600 / 25 = 24
             ' px. The new div only takes effect on the next redraw.
-            If height_t_o < heigth_t Then
+            If height_t_o < height_t Then
                 Me.V_preview.Maximum = 0
             Else
                 Me.V_preview.Maximum = 25
-                div = (CType((height_t_o - heigth_t), Int16)) / Me.V_preview.Maximum
+                div = (CType((height_t_o - height_t), Int16)) / Me.V_preview.Maximum
             End If
 
         Catch ex As Exception
@@ -187,7 +187,7 @@ Partial Public Class main
 
     ''' <summary>
     ''' Rebuilds the same layout as preview, using the last pag_w and scroll offset, to find the
-    ''' page under the cursor. buff_peg is 1-based.
+    ''' page under the cursor. buff_pag is 1-based.
     ''' </summary>
     Private Sub tool_preview_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tool_preview.MouseUp
 
@@ -212,33 +212,33 @@ Partial Public Class main
 
             pag_v_off = pag_v_off + ((pag_w * p_off) + 15)
 
-            ' A click that falls between thumbnails leaves buff_peg as it was.
-            If height_t_l < (e.Y - preview_off_y + 15) And (e.Y - preview_off_y + 15) < pag_v_off Then buff_peg = k + 1
+            ' A click that falls between thumbnails leaves buff_pag as it was.
+            If height_t_l < (e.Y - preview_off_y + 15) And (e.Y - preview_off_y + 15) < pag_v_off Then buff_pag = k + 1
             height_t_l = pag_v_off
         Next
 
         ' Above the first thumbnail clears the choice. Below the last thumbnail selects the last
         ' page.
         If e.Y < 10 Then
-            buff_peg = 0
+            buff_pag = 0
         ElseIf e.Y > height_t_l Then
-            buff_peg = root_pag.ArrPagina.Count
+            buff_pag = root_pag.ArrPagina.Count
         End If
 
-        If buff_peg <> 0 Then
-            root_pag.set_pag(buff_peg)
+        If buff_pag <> 0 Then
+            root_pag.set_pag(buff_pag)
 
             rendering_pag()
             Me.PictureBox.Select()
         End If
 
-        Logger.Log("MouseUp n ", buff_peg, 210)
+        Logger.Log("MouseUp n ", buff_pag, 210)
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
             ' With a single page, or a click that picks none, only "add" is offered, so no page is
             ' deleted from here by mistake.
-            If root_pag.ArrPagina.Count = 1 Or buff_peg = 0 Then
+            If root_pag.ArrPagina.Count = 1 Or buff_pag = 0 Then
                 add_tool_preview.Visible = True
                 del_tool_preview.Visible = False
             Else
@@ -262,10 +262,10 @@ Partial Public Class main
 
 
     ''' <summary>
-    ''' Acts on buff_peg, the page picked by the click that opened the menu.
+    ''' Acts on buff_pag, the page picked by the click that opened the menu.
     ''' </summary>
     Private Sub add_tool_preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles add_tool_preview.Click
-        root_pag.add_preview(buff_peg)
+        root_pag.add_preview(buff_pag)
         flag_salva = True
 
         rendering_pag()
@@ -275,11 +275,11 @@ Partial Public Class main
     End Sub
 
     ''' <summary>
-    ''' Acts on buff_peg, the page picked by the click that opened the menu.
+    ''' Acts on buff_pag, the page picked by the click that opened the menu.
     ''' </summary>
     Private Sub del_tool_preview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles del_tool_preview.Click
 
-        root_pag.del_pag(buff_peg)
+        root_pag.del_pag(buff_pag)
         flag_salva = True
 
         rendering_pag()

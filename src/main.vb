@@ -178,7 +178,7 @@ Partial Public Class main
     Dim preview_off_y As Int64
     Dim buff_e_Y As Int64
     Dim buff_e_X As Int64
-    Dim buff_peg As Long
+    Dim buff_pag As Long
 
     ''' <summary>
     ''' The debugger steps over this method and does not stop on breakpoints placed inside it.
