@@ -347,10 +347,10 @@ Partial Public Class main
 #End Region
 
 #Region "Talk To Speak"
-    Private Sub B_paly1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_paly1.Click
+    Private Sub B_play1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play1.Click
         tts_play(CB_tts1.Text)
     End Sub
-    Private Sub B_paly2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_paly2.Click
+    Private Sub B_play2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play2.Click
         tts_play(CB_tts2.Text)
     End Sub
 

@@ -56,12 +56,12 @@ Partial Class main
         Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.Tool1 = New System.Windows.Forms.ToolStrip
-        Me.B_paly1 = New System.Windows.Forms.ToolStripButton
+        Me.B_play1 = New System.Windows.Forms.ToolStripButton
         Me.B_stop1 = New System.Windows.Forms.ToolStripButton
         Me.b_Pausa = New System.Windows.Forms.ToolStripButton
         Me.CB_tts1 = New System.Windows.Forms.ToolStripComboBox
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.B_paly2 = New System.Windows.Forms.ToolStripButton
+        Me.B_play2 = New System.Windows.Forms.ToolStripButton
         Me.B_stop2 = New System.Windows.Forms.ToolStripButton
         Me.CB_tts2 = New System.Windows.Forms.ToolStripComboBox
         Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator
@@ -465,20 +465,20 @@ Partial Class main
         '
         'Tool1
         '
-        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_paly1, Me.B_stop1, Me.b_Pausa, Me.CB_tts1, Me.ToolStripSeparator1, Me.B_paly2, Me.B_stop2, Me.CB_tts2, Me.ToolStripSeparator10, Me.ToolStripButton1})
+        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_play1, Me.B_stop1, Me.b_Pausa, Me.CB_tts1, Me.ToolStripSeparator1, Me.B_play2, Me.B_stop2, Me.CB_tts2, Me.ToolStripSeparator10, Me.ToolStripButton1})
         Me.Tool1.Location = New System.Drawing.Point(0, 49)
         Me.Tool1.Name = "Tool1"
         Me.Tool1.Size = New System.Drawing.Size(819, 25)
         Me.Tool1.TabIndex = 18
         Me.Tool1.Text = "ToolStrip1"
         '
-        'B_paly1
+        'B_play1
         '
-        Me.B_paly1.Image = CType(resources.GetObject("B_paly1.Image"), System.Drawing.Image)
-        Me.B_paly1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.B_paly1.Name = "B_paly1"
-        Me.B_paly1.Size = New System.Drawing.Size(56, 22)
-        Me.B_paly1.Text = "Leggi"
+        Me.B_play1.Image = CType(resources.GetObject("B_play1.Image"), System.Drawing.Image)
+        Me.B_play1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_play1.Name = "B_play1"
+        Me.B_play1.Size = New System.Drawing.Size(56, 22)
+        Me.B_play1.Text = "Leggi"
         '
         'B_stop1
         '
@@ -509,13 +509,13 @@ Partial Class main
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
         '
-        'B_paly2
+        'B_play2
         '
-        Me.B_paly2.Image = CType(resources.GetObject("B_paly2.Image"), System.Drawing.Image)
-        Me.B_paly2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.B_paly2.Name = "B_paly2"
-        Me.B_paly2.Size = New System.Drawing.Size(56, 22)
-        Me.B_paly2.Text = "Leggi"
+        Me.B_play2.Image = CType(resources.GetObject("B_play2.Image"), System.Drawing.Image)
+        Me.B_play2.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_play2.Name = "B_play2"
+        Me.B_play2.Size = New System.Drawing.Size(56, 22)
+        Me.B_play2.Text = "Leggi"
         '
         'B_stop2
         '

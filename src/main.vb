@@ -45,12 +45,12 @@ Partial Public Class main
     Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents B_paly1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents b_Pausa As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents B_paly2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts2 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator

@@ -42,7 +42,7 @@ Public Class SpeechTests
         Field(f, "_tts").Leggi_tts("altro testo letto")
         Assert.Empty(Lit(f, box))
 
-        f.B_paly1.PerformClick()
+        f.B_play1.PerformClick()
         Dim lefts = Lit(f, box)
         ' Three words, each lit left of the next, then the page is drawn without highlight.
         Assert.Equal(3, lefts.Count)
