@@ -32,7 +32,7 @@ Partial Public Class main
     Friend WithEvents Lock_on As System.Windows.Forms.ToolStripButton
     Friend WithEvents OpzioniPDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents T_img As System.Windows.Forms.Button
-    Friend WithEvents T_Lince As System.Windows.Forms.Button
+    Friend WithEvents T_Link As System.Windows.Forms.Button
     Friend WithEvents T_B As System.Windows.Forms.Button
     Friend WithEvents T_tabel As System.Windows.Forms.Button
     Friend WithEvents T_fun As System.Windows.Forms.Button

@@ -93,7 +93,7 @@ Partial Class main
         Me.Lock_on = New System.Windows.Forms.ToolStripButton
         Me.TB_tts = New System.Windows.Forms.ToolStripButton
         Me.T_img = New System.Windows.Forms.Button
-        Me.T_Lince = New System.Windows.Forms.Button
+        Me.T_Link = New System.Windows.Forms.Button
         Me.T_B = New System.Windows.Forms.Button
         Me.T_tabel = New System.Windows.Forms.Button
         Me.T_fun = New System.Windows.Forms.Button
@@ -763,14 +763,14 @@ Partial Class main
         Me.T_img.TabIndex = 3
         Me.T_img.UseVisualStyleBackColor = True
         '
-        'T_Lince
+        'T_Link
         '
-        Me.T_Lince.Image = CType(resources.GetObject("T_Lince.Image"), System.Drawing.Image)
-        Me.T_Lince.Location = New System.Drawing.Point(0, 219)
-        Me.T_Lince.Name = "T_Lince"
-        Me.T_Lince.Size = New System.Drawing.Size(36, 36)
-        Me.T_Lince.TabIndex = 5
-        Me.T_Lince.UseVisualStyleBackColor = True
+        Me.T_Link.Image = CType(resources.GetObject("T_Link.Image"), System.Drawing.Image)
+        Me.T_Link.Location = New System.Drawing.Point(0, 219)
+        Me.T_Link.Name = "T_Link"
+        Me.T_Link.Size = New System.Drawing.Size(36, 36)
+        Me.T_Link.TabIndex = 5
+        Me.T_Link.UseVisualStyleBackColor = True
         '
         'T_B
         '
@@ -978,7 +978,7 @@ Partial Class main
         Me.Controls.Add(Me.T_fun)
         Me.Controls.Add(Me.T_tabel)
         Me.Controls.Add(Me.T_B)
-        Me.Controls.Add(Me.T_Lince)
+        Me.Controls.Add(Me.T_Link)
         Me.Controls.Add(Me.T_img)
         Me.Controls.Add(Me.Tool1)
         Me.Controls.Add(Me.ToolStrip)

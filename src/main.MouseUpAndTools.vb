@@ -310,7 +310,7 @@ Partial Public Class main
         flag_mouse = "nodo"
     End Sub
 
-    Private Sub T_Lince_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Lince.Click
+    Private Sub T_Link_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Link.Click
         flag_mouse = "link"
     End Sub
 

@@ -161,7 +161,7 @@ Partial Public Class main
         B_Text.Location = New Point(x, y + 36)
         T_img.Location = New Point(x, y + 36 * 2)
         T_B.Location = New Point(x, y + 36 * 3)
-        T_Lince.Location = New Point(x, y + 36 * 4)
+        T_Link.Location = New Point(x, y + 36 * 4)
         T_tabel.Location = New Point(x, y + 36 * 5)
         T_fun.Location = New Point(x, y + 36 * 6)
         T_IRM.Location = New Point(x, y + 36 * 7)

@@ -262,7 +262,7 @@ Public Class WidgetTests
             f.T_B.PerformClick()
             Drag(f, x, 100, x + 100, 160)
         Next
-        f.T_Lince.PerformClick()
+        f.T_Link.PerformClick()
         Drag(f, 150, 130, 450, 130)
         Dim l As widget_Link = Pag(f).obj_widget(2)
         Assert.Same(Pag(f).obj_widget(0), Field(l, "n1"))
