@@ -45,7 +45,6 @@ Partial Public Class main
         For j As Long = 0 To tool.ArrNodo.Count - 1
             Logger.Log("toolbar n ", tool.ArrNodo(j), 210)
 
-            Dim nodo As New widget_Nodo
             widget = New widget_Nodo
             widget.tts = tts
             widget.conf = conf
@@ -138,11 +137,11 @@ Partial Public Class main
                 ArrSelect(j).loca_x2 = ArrSelect(j).loca_x1 + tmp_w
                 ArrSelect(j).loca_y2 = ArrSelect(j).loca_y1 + tmp_h
             ElseIf ArrSelect(j).GetType().Name = "widget_Images" Then
-                Dim w As Long = CLng(ArrSelect(j).loca_x2 - ArrSelect(j).loca_x1)
-                Dim h As Long = CLng(ArrSelect(j).loca_y2 - ArrSelect(j).loca_y1)
+                Dim w As Long = ArrSelect(j).loca_x2 - ArrSelect(j).loca_x1
+                Dim h As Long = ArrSelect(j).loca_y2 - ArrSelect(j).loca_y1
                 ' An image keeps its aspect ratio: a 200x100 image has ratio 0.5, so a target
                 ' width of 160 gives a height of 80.
-                Dim vett As Decimal = CDec(h / w)
+                Dim vett As Decimal = h / w
                 ArrSelect(j).loca_x2 = ArrSelect(j).loca_x1 + tmp_w
                 ArrSelect(j).loca_y2 = ArrSelect(j).loca_y1 + tmp_w * vett
             End If
@@ -182,9 +181,9 @@ Partial Public Class main
         For index As Long = 1 To ArrSelect.Count - 1 Step 1
             If ArrSelect(index).GetType().Name = "widget_Images" Then
                 s = ArrSelect(index).getRectangle
-                vett = CDec(s.Height / s.Width)
+                vett = s.Height / s.Width
                 s.Width = temp.Width
-                s.Height = CInt(CDec(temp.Width) * CDec(vett))
+                s.Height = temp.Width * vett
                 ArrSelect(index).setRectangle(s)
             Else
                 s = ArrSelect(index).getRectangle
@@ -208,9 +207,9 @@ Partial Public Class main
         For index As Long = 1 To ArrSelect.Count - 1 Step 1
             If ArrSelect(index).GetType().Name = "widget_Images" Then
                 s = ArrSelect(index).getRectangle
-                vett = CDec(s.Width / s.Height)
+                vett = s.Width / s.Height
                 s.Height = temp.Height
-                s.Width = CInt(CDec(temp.Height) * CDec(vett))
+                s.Width = temp.Height * vett
                 ArrSelect(index).setRectangle(s)
             Else
                 s = ArrSelect(index).getRectangle

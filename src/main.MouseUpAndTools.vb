@@ -159,10 +159,8 @@ Partial Public Class main
 
             If sx <> e.X Or sy <> e.Y Then
                 Dim tmpS As String
-                Dim tmp_ver, tmpl As Long
 
                 For X = 0 To ArrSelect.Count - 1
-                    tmp_ver = ArrSelect.Item(X).ver
                     ' The state is saved before the move so the history entry can restore the old
                     ' position.
                     tmpS = ArrSelect.Item(X).salva_srt
@@ -172,7 +170,6 @@ Partial Public Class main
 
                     ArrSelect.Item(X).setSelect = True
 
-                    tmpl = ArrSelect.Item(X).ver
                     storico.input(tmpS, ArrSelect.Item(X).ver, root_pag.corrente_pagine, "M"c, ArrSelect.Item(X).t_obj)
                     flag_salva = True
                 Next
@@ -201,9 +198,6 @@ Partial Public Class main
                 If root_pag.obj_widget(i).mouse(x2, y2, zoom1i) <> 0 Then
                     Logger.Log("tts ", "move " & x1 & " " & y1 & " " & x2 & " " & y2, 125)
 
-                    Dim img2 As Object
-                    img2 = New Bitmap(PictureBox.Width, PictureBox.Height)
-
                     Using graph As Graphics = Graphics.FromImage(bmpFoglio)
 
                         ' Only a widget that accepts the selection becomes the reading target,
@@ -215,9 +209,6 @@ Partial Public Class main
                             tts_se = True
                         End If
                     End Using
-
-                    img2 = Nothing
-
 
                 End If
 

@@ -15,13 +15,13 @@ Partial Public Class main
         Dim ts1 As Rectangle
         Dim ts2 As Rectangle
 
-        ts1 = CType(ArrSelect.Item(0).getRectangle, Rectangle)
-        y_med = CType(ts1.Y + ts1.Height / 2, Int64)
+        ts1 = ArrSelect.Item(0).getRectangle
+        y_med = ts1.Y + ts1.Height / 2
 
         ' Starts at 1 because item 0 is the anchor.
         For k As Int64 = 1 To ArrSelect.Count - 1
-            ts2 = CType(ArrSelect.Item(k).getRectangle, Rectangle)
-            ts2.Y = CType(y_med - (ts2.Height / 2), Int64)
+            ts2 = ArrSelect.Item(k).getRectangle
+            ts2.Y = y_med - (ts2.Height / 2)
             ArrSelect.Item(k).setRectangle(ts2)
         Next
 
@@ -176,7 +176,7 @@ Partial Public Class main
                 Me.V_preview.Maximum = 0
             Else
                 Me.V_preview.Maximum = 25
-                div = (CType((height_t_o - height_t), Int16)) / Me.V_preview.Maximum
+                div = (height_t_o - height_t) / Me.V_preview.Maximum
             End If
 
         Catch ex As Exception
