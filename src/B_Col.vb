@@ -10,7 +10,7 @@ Public Class B_Col
 
     Public WithEvents tts As SintesiVocale
 
-    Private lood As Boolean
+    Private loading As Boolean
 
     Private Sub tts_End_tts() Handles tts.End_tts
         ' When reading ends, the whole text is selected.
@@ -19,7 +19,7 @@ Public Class B_Col
     End Sub
 
     Private Sub B_play1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play1.Click
-        tts.setVoce((CB_tts1.Text))
+        tts.setVoce(CB_tts1.Text)
         tts.Leggi_tts(TextBox.Text)
     End Sub
 
@@ -35,9 +35,9 @@ Public Class B_Col
         Me.Icon = My.Resources.icon
         tts.ComboBoxVoce(CB_tts1, conf.getConf("VociBoxText"))
 
-        ' Filling the combo boxes below raises their SelectedIndexChanged events. While lood is
+        ' Filling the combo boxes below raises their SelectedIndexChanged events. While loading is
         ' True, those handlers return without writing to the format or the configuration.
-        lood = True  'serve ad evitare la condizione scritta sotto in CB_Taille_SelectedIndexChanged e in CB_Police_SelectedIndexChanged
+        loading = True  'serve ad evitare la condizione scritta sotto in CB_Taille_SelectedIndexChanged e in CB_Police_SelectedIndexChanged
         end_bool = False
 
         ' With no format passed in through setText, a new Arial 12 entry is created, and its key
@@ -52,7 +52,7 @@ Public Class B_Col
         ' CLng rounds the point size to a whole number, so 10.5 becomes 10 and 11.5 becomes 12.
         font_Images.get_SizeComboBox(CB_Taille, CLng(font_Images.getFont(hash).Size))
         font_Images.get_FontComboBox(CB_Police, font_Images.getFont(hash).Name)
-        lood = False
+        loading = False
 
     End Sub
 
@@ -102,13 +102,13 @@ Public Class B_Col
 
     Private Sub CB_Taille_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_Taille.SelectedIndexChanged
         ' During Load the list is only being filled, so the size entry must not be overwritten.
-        If lood Then Exit Sub
+        If loading Then Exit Sub
         font_Images.setSize(hash, CLng(CB_Taille.Text))
         TextBox.Font = font_Images.getFont(hash)
     End Sub
 
     Private Sub CB_Police_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_Police.SelectedIndexChanged
-        If lood Then Exit Sub
+        If loading Then Exit Sub
         font_Images.setPolice(hash, CB_Police.Text)
         TextBox.Font = font_Images.getFont(hash)
     End Sub
@@ -168,7 +168,7 @@ Public Class B_Col
 
     Private Sub CB_tts1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_tts1.SelectedIndexChanged
         ' Filling the voice list during Load must not rewrite the saved voice.
-        If lood Then Exit Sub
+        If loading Then Exit Sub
         conf.setConf("VociBoxText", CB_tts1.Text)
     End Sub
 
@@ -205,7 +205,6 @@ Public Class B_Col
             Exit Sub
         End If
 
-        Gindex(TextBox.Text)
         Dim gul As Long = Gindex(TextBox.Text)
 
         MsgBox("Indice Gulpease: " & gul)
