@@ -537,9 +537,9 @@ Partial Public Class main
         Dim filista As FileInfo() = directoryInfo.GetFiles()
         ' Only top-level files are removed. Deletion stops at the first file that cannot be
         ' deleted, such as a PDF still open in a viewer, and the remaining files stay.
-        For Each fiae In filista
+        For Each fi In filista
             Try
-                File.Delete(fiae.FullName)
+                File.Delete(fi.FullName)
             Catch ex As Exception
                 Exit For
             End Try

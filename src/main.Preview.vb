@@ -41,16 +41,16 @@ Partial Public Class main
             Dim ramo = ArrSelect.Item(k)
 
             If ramo.GetType().Name = "widget_Images" Then
-                Dim nomef As String
+                Dim estensione As String
 
                 Dim pathf As String = file_Images.get_path(ramo.img)
 
                 ' The dialog filter keeps the source extension, so ".png" gives "Image
                 ' (*.png)|*.png".
-                nomef = IO.Path.GetExtension(pathf)
+                estensione = IO.Path.GetExtension(pathf)
 
                 Dim SaveFileDialog As New SaveFileDialog
-                SaveFileDialog.Filter = "Image (*" & nomef & ")|*" & nomef
+                SaveFileDialog.Filter = "Image (*" & estensione & ")|*" & estensione
                 SaveFileDialog.RestoreDirectory = True
                 SaveFileDialog.FileName = System.IO.Path.GetFileName(pathf)
 
