@@ -232,10 +232,10 @@ Public Class SintesiVocale
     Private Volume As Short
     Private Tono As Short
     Private coretVoce As String
-    Private flagSPAI As Boolean
+    Private flagSAPI As Boolean
     Private flagPausa As Boolean
     Public Sub New()
-        ' If SAPI cannot start, flagSPAI stays False and every speech method below does nothing.
+        ' If SAPI cannot start, flagSAPI stays False and every speech method below does nothing.
         ' ArrVoice then holds only the placeholder entry.
         Try
             voice = New SpeechLib.SpVoice
@@ -248,7 +248,7 @@ Public Class SintesiVocale
             Next
             TipoVer &= ", SAPI5"
 
-            flagSPAI = True
+            flagSAPI = True
         Catch
             ArrVoice.Add("Non chi sono Voci")
             MsgBox("Errore 3001", vbCritical)
@@ -273,7 +273,7 @@ Public Class SintesiVocale
         Volume = Valore
     End Sub
     Public Sub Leggi_tts(ByVal text As String)
-        If flagSPAI Then
+        If flagSAPI Then
             ' SAPI keeps a paused voice paused until Resume, so a paused voice is resumed first.
             If flagPausa Then Pausa_tts()
             Dim i As Integer
@@ -295,7 +295,7 @@ Public Class SintesiVocale
         End If
     End Sub
     Public Sub Stop_tts()
-        If flagSPAI Then
+        If flagSAPI Then
             If flagPausa Then Pausa_tts()
             ' Purging with no text drops everything still queued and ends the current speech.
             voice.Speak(Nothing, SpeechLib.SpeechVoiceSpeakFlags.SVSFPurgeBeforeSpeak)
@@ -303,7 +303,7 @@ Public Class SintesiVocale
     End Sub
     Public Sub Pausa_tts()
         ' Pressed again, Pausa goes on with the paused reading.
-        If flagSPAI Then
+        If flagSAPI Then
             If flagPausa Then voice.Resume() Else voice.Pause()
             flagPausa = Not flagPausa
         End If
@@ -316,7 +316,7 @@ Public Class SintesiVocale
         RaiseEvent Word_tts(CharacterPosition, Length, False)
     End Sub
     Public Sub ComboBoxVoce(ByRef CB As Object)
-        If flagSPAI Then
+        If flagSAPI Then
             ComboBoxVoce(CB, "")
         End If
     End Sub
@@ -325,7 +325,7 @@ Public Class SintesiVocale
     ''' matching voice is selected, or else index 0.
     ''' </summary>
     Public Sub ComboBoxVoce(ByRef CB As Object, ByVal setVoce As String)
-        If flagSPAI Then
+        If flagSAPI Then
             Dim flag As Boolean = False
             Dim i As Integer
             For i = 0 To ArrVoice.Count - 1
