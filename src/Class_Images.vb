@@ -128,7 +128,7 @@ Public Class Class_Images
             End If
             tmp_md5 = GetMD5(tmp)
             tmp_f = path_file_in.path_i & GetFileName(OFD.FileName)
-            conf.setConf("img", GetPathExtension(tmp))
+            conf.setConf("img", GetDirectoryName(tmp))
             If IO.File.Exists(tmp_f) Then
                 If tmp_md5 = GetMD5(tmp_f) Then
                     Return tmp_md5

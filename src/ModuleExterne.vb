@@ -119,12 +119,12 @@ Module ModuleExterne
         Return System.IO.Path.GetFileName(path)
     End Function
 
-    Function GetFileExtension(ByVal path As String) As String
+    Function GetFullPath(ByVal path As String) As String
         ' Returns the absolute path, resolved against the current directory.
         Return System.IO.Path.GetFullPath(path)
     End Function
 
-    Function GetPathExtension(ByVal path As String) As String
+    Function GetDirectoryName(ByVal path As String) As String
         Return System.IO.Path.GetDirectoryName(path)
     End Function
 
@@ -433,10 +433,7 @@ Module ModuleExterne
 
     Function strtest(ByRef c As Char, ByVal t As String) As Boolean
 
-        Dim ass As Object
-
-        ass = t.IndexOf(c)
-        If ass > -1 Then Return True
+        If t.IndexOf(c) > -1 Then Return True
 
     End Function
 
