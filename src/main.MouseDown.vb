@@ -30,7 +30,7 @@ Partial Public Class main
         ' Ctrl is read from the keyboard: after a dialog opened by a Ctrl shortcut, the Ctrl release
         ' goes to the dialog and KeyUp never clears bool_Ctrl.
         bool_Ctrl = (ModifierKeys And Keys.Control) = Keys.Control
-        Logger.Log("Select", " Select " & ArrSelect.Count, 32)
+        Logger.Log("Select", " Select " & ArrSelect.Count, Logger.LogLevel.Debug)
         flagMouse = True
         sx = e.X
         sy = e.Y
@@ -43,7 +43,7 @@ Partial Public Class main
         ' a double click leaves it unchanged. Before any click it is Date's default, so the first
         ' click never counts as a double.
         t = DateTime.Now - start
-        Logger.Log("Mouse", " Double: " & t.TotalMilliseconds & " ms", 32)
+        Logger.Log("Mouse", " Double: " & t.TotalMilliseconds & " ms", Logger.LogLevel.Debug)
         ' Two left clicks less than 250 ms apart are a double click. It edits items and exits
         ' before any new-item or selection handling runs.
         If t.TotalMilliseconds < 250 Then
@@ -157,7 +157,7 @@ Partial Public Class main
         ElseIf ArrSelect.Count > 1 Then
             tmp_m = 1
         End If
-        Logger.Log("", "Mouse : " & tmp_m, 32)
+        Logger.Log("", "Mouse : " & tmp_m, Logger.LogLevel.Debug)
     End Sub
 
 #End Region

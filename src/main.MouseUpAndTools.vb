@@ -113,7 +113,7 @@ Partial Public Class main
 
             ' With Ctrl held the current selection is kept and the new hit is added to it.
             If bool_Ctrl = False Then
-                Logger.Log("Select", "All Clear", 32)
+                Logger.Log("Select", "All Clear", Logger.LogLevel.Debug)
                 SelectClear()
             End If
 
@@ -282,7 +282,7 @@ Partial Public Class main
         End Try
 
         t = DateTime.Now - start
-        Logger.Log("rendering ", "move: " & t.TotalMilliseconds & " ms", 32)
+        Logger.Log("rendering ", "move: " & t.TotalMilliseconds & " ms", Logger.LogLevel.Debug)
 
     End Sub
 

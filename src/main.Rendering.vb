@@ -255,8 +255,8 @@ Partial Public Class main
         boot_rendering = False
 
         t = DateTime.Now - start
-        ' Full render time, logged at level 32.
-        Logger.Log("rendering ", "full: " & t.TotalMilliseconds & " ms", 32)
+        ' Full render time, logged at the Debug level (32).
+        Logger.Log("rendering ", "full: " & t.TotalMilliseconds & " ms", Logger.LogLevel.Debug)
         preview()
 
     End Sub
