@@ -109,7 +109,7 @@ Public Class shell
             out &= "Versione : " & SoftVer & vbCrLf
             out &= "Biforcazione : " & TipoVer & vbCrLf
             out &= "OS : " & os & vbCrLf
-            Dim p As New Process
+            Dim p As Process
             p = Process.GetCurrentProcess
             out &= "ID : " & p.Id & vbCrLf
 
@@ -117,7 +117,7 @@ Public Class shell
 
         If str = "ProID" Then
 
-            Dim p As New Process
+            Dim p As Process
 
             p = Process.GetCurrentProcess
             out &= "ID : " & p.Id & vbCrLf
