@@ -45,12 +45,12 @@ Partial Public Class main
     Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents B_paly1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents b_Pausa As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents B_paly2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts2 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
@@ -79,7 +79,7 @@ Partial Public Class main
     Friend WithEvents add_tool_preview As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents del_tool_preview As System.Windows.Forms.ToolStripMenuItem
 
-    Dim bmpFolgio As Bitmap
+    Dim bmpFoglio As Bitmap
     Dim bmpSfondo As Bitmap
     Dim bmpCorrente As Bitmap
     Dim logoB As Boolean
@@ -111,7 +111,7 @@ Partial Public Class main
     Dim root_pag As file_pagina
     Dim boot_rendering As Boolean
     Dim boot_load As Boolean
-    Dim flag_sava As Boolean
+    Dim flag_salva As Boolean
     Dim tmp_sta As Class_versioning
     Dim Select_tag As Long
     Dim tmp_file As Class_File
@@ -164,7 +164,7 @@ Partial Public Class main
     Dim tts_se As Boolean
     Dim tmp_Rectangle As Rectangle
 
-    Dim flag_muose As String
+    Dim flag_mouse As String
     Dim bool_key As Boolean
     Dim bool_Ctrl As Boolean
     Dim bool_copy As Boolean
@@ -172,13 +172,13 @@ Partial Public Class main
     Dim flag As Boolean
     Dim flag_play As Boolean
     Dim tmp_obj_tts As Object
-    Dim flaf_tts As Long
+    Dim flag_tts As Long
 
     'preview panel funzioni
     Dim preview_off_y As Int64
     Dim buff_e_Y As Int64
     Dim buff_e_X As Int64
-    Dim buff_peg As Long
+    Dim buff_pag As Long
 
     ''' <summary>
     ''' The debugger steps over this method and does not stop on breakpoints placed inside it.

@@ -262,7 +262,7 @@ Public Class WidgetTests
             f.T_B.PerformClick()
             Drag(f, x, 100, x + 100, 160)
         Next
-        f.T_Lince.PerformClick()
+        f.T_Link.PerformClick()
         Drag(f, 150, 130, 450, 130)
         Dim l As widget_Link = Pag(f).obj_widget(2)
         Assert.Same(Pag(f).obj_widget(0), Field(l, "n1"))
@@ -340,7 +340,7 @@ Public Class WidgetTests
         Drag(f, 50, 50, 50, 50)
         Drag(f, 272, 175, 288, 175)
         Assert.Same(t, Field(f, "tmp_obj_tts"))
-        Assert.Equal(1L, Field(f, "flaf_tts"))
+        Assert.Equal(1L, Field(f, "flag_tts"))
         Pag(f).salva(IO.Path.Combine(Cartella(f), "t.pdf"))
         f.Dispose()
     End Sub

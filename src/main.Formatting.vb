@@ -38,14 +38,13 @@ Partial Public Class main
             root_pag.obj_widget.Add(widget)
 
             ' Marks the document as having unsaved changes.
-            flag_sava = True
+            flag_salva = True
         Next
 
 
         For j As Long = 0 To tool.ArrNodo.Count - 1
             Logger.Log("toolbar n ", tool.ArrNodo(j), 210)
 
-            Dim nodo As New widget_Nodo
             widget = New widget_Nodo
             widget.tts = tts
             widget.conf = conf
@@ -60,7 +59,7 @@ Partial Public Class main
             storico.input(widget.salva_srt, widget.ver, root_pag.corrente_pagine, "A"c, widget.t_obj)
             root_pag.obj_widget.Add(widget)
 
-            flag_sava = True
+            flag_salva = True
 
         Next
 
@@ -138,17 +137,17 @@ Partial Public Class main
                 ArrSelect(j).loca_x2 = ArrSelect(j).loca_x1 + tmp_w
                 ArrSelect(j).loca_y2 = ArrSelect(j).loca_y1 + tmp_h
             ElseIf ArrSelect(j).GetType().Name = "widget_Images" Then
-                Dim w As Long = CLng(ArrSelect(j).loca_x2 - ArrSelect(j).loca_x1)
-                Dim h As Long = CLng(ArrSelect(j).loca_y2 - ArrSelect(j).loca_y1)
+                Dim w As Long = ArrSelect(j).loca_x2 - ArrSelect(j).loca_x1
+                Dim h As Long = ArrSelect(j).loca_y2 - ArrSelect(j).loca_y1
                 ' An image keeps its aspect ratio: a 200x100 image has ratio 0.5, so a target
                 ' width of 160 gives a height of 80.
-                Dim vett As Decimal = CDec(h / w)
+                Dim vett As Decimal = h / w
                 ArrSelect(j).loca_x2 = ArrSelect(j).loca_x1 + tmp_w
                 ArrSelect(j).loca_y2 = ArrSelect(j).loca_y1 + tmp_w * vett
             End If
 
         Next
-        flag_sava = True
+        flag_salva = True
     End Sub
 
 #End Region
@@ -169,7 +168,7 @@ Partial Public Class main
             temp_w.Width = temp_h.Width
             ArrSelect(index).setRectangle(temp_w)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -182,9 +181,9 @@ Partial Public Class main
         For index As Long = 1 To ArrSelect.Count - 1 Step 1
             If ArrSelect(index).GetType().Name = "widget_Images" Then
                 s = ArrSelect(index).getRectangle
-                vett = CDec(s.Height / s.Width)
+                vett = s.Height / s.Width
                 s.Width = temp.Width
-                s.Height = CInt(CDec(temp.Width) * CDec(vett))
+                s.Height = temp.Width * vett
                 ArrSelect(index).setRectangle(s)
             Else
                 s = ArrSelect(index).getRectangle
@@ -192,7 +191,7 @@ Partial Public Class main
                 ArrSelect(index).setRectangle(s)
             End If
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -208,9 +207,9 @@ Partial Public Class main
         For index As Long = 1 To ArrSelect.Count - 1 Step 1
             If ArrSelect(index).GetType().Name = "widget_Images" Then
                 s = ArrSelect(index).getRectangle
-                vett = CDec(s.Width / s.Height)
+                vett = s.Width / s.Height
                 s.Height = temp.Height
-                s.Width = CInt(CDec(temp.Height) * CDec(vett))
+                s.Width = temp.Height * vett
                 ArrSelect(index).setRectangle(s)
             Else
                 s = ArrSelect(index).getRectangle
@@ -218,7 +217,7 @@ Partial Public Class main
                 ArrSelect(index).setRectangle(s)
             End If
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -234,7 +233,7 @@ Partial Public Class main
             temp_w.Y = temp_h.Y
             ArrSelect(index).setRectangle(temp_w)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -248,7 +247,7 @@ Partial Public Class main
             temp_w.X = temp_h.X
             ArrSelect(index).setRectangle(temp_w)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -268,7 +267,7 @@ Partial Public Class main
             s.X = x - s.Width
             ArrSelect(index).setRectangle(s)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -287,7 +286,7 @@ Partial Public Class main
             s.Y = x - s.Height
             ArrSelect(index).setRectangle(s)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub
@@ -308,7 +307,7 @@ Partial Public Class main
             s.X = x - s.Width / 2
             ArrSelect(index).setRectangle(s)
         Next
-        flag_sava = True
+        flag_salva = True
         Me.Visible = True
         rendering()
     End Sub

@@ -77,7 +77,7 @@ Partial Public Class main
 
     End Sub
 
-    Private Sub TB_pdf_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+    Private Sub main_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
     End Sub
 
     Private Sub main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -161,7 +161,7 @@ Partial Public Class main
         B_Text.Location = New Point(x, y + 36)
         T_img.Location = New Point(x, y + 36 * 2)
         T_B.Location = New Point(x, y + 36 * 3)
-        T_Lince.Location = New Point(x, y + 36 * 4)
+        T_Link.Location = New Point(x, y + 36 * 4)
         T_tabel.Location = New Point(x, y + 36 * 5)
         T_fun.Location = New Point(x, y + 36 * 6)
         T_IRM.Location = New Point(x, y + 36 * 7)
@@ -222,17 +222,17 @@ Partial Public Class main
 
         Try
             ' If the bitmap cannot be created, nothing is redrawn and the previous image stays.
-            bmpFolgio = New Bitmap(Width, Height)
+            bmpFoglio = New Bitmap(Width, Height)
         Catch objExcept As Exception
             Return
         End Try
 
-        Using g = Graphics.FromImage(bmpFolgio)
+        Using g = Graphics.FromImage(bmpFoglio)
             root_pag.obj_foglio.g(g)
         End Using
 
         'init sfondo 
-        bmpSfondo = New Bitmap(bmpFolgio)
+        bmpSfondo = New Bitmap(bmpFoglio)
         Using h = Graphics.FromImage(bmpSfondo)
 
             ' Widgets are drawn in list order, so later widgets cover earlier ones.
@@ -255,8 +255,8 @@ Partial Public Class main
         boot_rendering = False
 
         t = DateTime.Now - start
-        ' Full render time, logged at level 32.
-        Logger.Log("rendering ", "full: " & t.TotalMilliseconds & " ms", 32)
+        ' Full render time, logged at the Debug level (32).
+        Logger.Log("rendering ", "full: " & t.TotalMilliseconds & " ms", Logger.LogLevel.Debug)
         preview()
 
     End Sub
@@ -433,7 +433,7 @@ Partial Public Class main
         root_pag.add_pag()
         ' The added page is recorded in the history before it is drawn.
         storico.input(root_pag.corrente_pagine, 0, root_pag.corrente_pagine, "A", "**")
-        flag_sava = True
+        flag_salva = True
         rendering_pag()
         preview()
     End Sub

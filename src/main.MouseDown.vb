@@ -30,7 +30,7 @@ Partial Public Class main
         ' Ctrl is read from the keyboard: after a dialog opened by a Ctrl shortcut, the Ctrl release
         ' goes to the dialog and KeyUp never clears bool_Ctrl.
         bool_Ctrl = (ModifierKeys And Keys.Control) = Keys.Control
-        Logger.Log("Select", " Select " & ArrSelect.Count, 32)
+        Logger.Log("Select", " Select " & ArrSelect.Count, Logger.LogLevel.Debug)
         flagMouse = True
         sx = e.X
         sy = e.Y
@@ -43,7 +43,7 @@ Partial Public Class main
         ' a double click leaves it unchanged. Before any click it is Date's default, so the first
         ' click never counts as a double.
         t = DateTime.Now - start
-        Logger.Log("Mouse", " Double: " & t.TotalMilliseconds & " ms", 32)
+        Logger.Log("Mouse", " Double: " & t.TotalMilliseconds & " ms", Logger.LogLevel.Debug)
         ' Two left clicks less than 250 ms apart are a double click. It edits items and exits
         ' before any new-item or selection handling runs.
         If t.TotalMilliseconds < 250 Then
@@ -67,7 +67,7 @@ Partial Public Class main
                         ' Runs after storico.input so the history holds the item's state from
                         ' before the edit.
                         ArrSelect.Item(i).DoubleClick(t2x, t2y)
-                        flag_sava = True
+                        flag_salva = True
                     End If
                 Next
             End If
@@ -77,71 +77,71 @@ Partial Public Class main
         start = DateTime.Now
         ' "null" means no creation tool. A plain click deselects every item, while Ctrl keeps the
         ' current selection.
-        If flag_muose = "null" And bool_Ctrl = False Then
+        If flag_mouse = "null" And bool_Ctrl = False Then
             Dim i As Long
             For i = 0 To root_pag.obj_widget.Count - 1
                 root_pag.obj_widget(i).setSelect = False
             Next
             flagNuovo = False
-        ElseIf flag_muose = "text" Then
+        ElseIf flag_mouse = "text" Then
             ' Each item kind gets only the shared services it uses. flagNuovo marks that tmp_obj
             ' is a new item still being placed.
             tmp_obj = New widget_text()
             tmp_obj.tts = tts
             tmp_obj.conf = conf
             tmp_obj.font_c = font_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
-        ElseIf flag_muose = "img" Then
+        ElseIf flag_mouse = "img" Then
             tmp_obj = New widget_Images
             tmp_obj.file_Images = file_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
-        ElseIf flag_muose = "nodo" Then
+        ElseIf flag_mouse = "nodo" Then
             tmp_obj = New widget_Nodo
             tmp_obj.tts = tts
             tmp_obj.conf = conf
             tmp_obj.tmp_Font = font_Images
             tmp_obj.file_Images = file_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
-        ElseIf flag_muose = "link" Then
+        ElseIf flag_mouse = "link" Then
             tmp_obj = New widget_Link
             tmp_obj.tts = tts
             tmp_obj.conf = conf
             ' The link gets the page's own item list.
             tmp_obj.obj_widget = root_pag.obj_widget
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
-        ElseIf flag_muose = "tabel" Then
+        ElseIf flag_mouse = "tabel" Then
             tmp_obj = New widget_tabella
             tmp_obj.tts = tts
             tmp_obj.file_Images = file_Images
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
 
-        ElseIf flag_muose = "math" Then
+        ElseIf flag_mouse = "math" Then
             tmp_obj = New widget_math()
             tmp_obj.tts = tts
             tmp_obj.conf = conf
-            flag_sava = True
+            flag_salva = True
             flagNuovo = True
-        ElseIf flag_muose = "obj" Then
+        ElseIf flag_mouse = "obj" Then
             tmp_obj = New widget_objet
             flagNuovo = True
-            flag_sava = True
-        ElseIf flag_muose = "objcb" Then
+            flag_salva = True
+        ElseIf flag_mouse = "objcb" Then
             tmp_obj = New widget_sub_barcode
             flagNuovo = True
-            flag_sava = True
-        ElseIf flag_muose = "objsm" Then
+            flag_salva = True
+        ElseIf flag_mouse = "objsm" Then
             tmp_obj = New widget_sub_tabella
             flagNuovo = True
-            flag_sava = True
-        ElseIf flag_muose = "objtl" Then
+            flag_salva = True
+        ElseIf flag_mouse = "objtl" Then
             tmp_obj = New widget_sub_timeline
             flagNuovo = True
-            flag_sava = True
+            flag_salva = True
         Else
             ' An unknown tool value prepares no new item.
             flagNuovo = False
@@ -157,7 +157,7 @@ Partial Public Class main
         ElseIf ArrSelect.Count > 1 Then
             tmp_m = 1
         End If
-        Logger.Log("", "Mouse : " & tmp_m, 32)
+        Logger.Log("", "Mouse : " & tmp_m, Logger.LogLevel.Debug)
     End Sub
 
 #End Region

@@ -113,7 +113,7 @@ Partial Public Class main
 
             ' With Ctrl held the current selection is kept and the new hit is added to it.
             If bool_Ctrl = False Then
-                Logger.Log("Select", "All Clear", 32)
+                Logger.Log("Select", "All Clear", Logger.LogLevel.Debug)
                 SelectClear()
             End If
 
@@ -138,11 +138,11 @@ Partial Public Class main
                 Next X
             End If
 
-        ElseIf flag_muose = "tabel" Or flag_muose = "math" Or flag_muose = "objcb" Or flag_muose = "objsm" Or flag_muose = "obj" Or flag_muose = "text" Or flag_muose = "img" Or flag_muose = "link" Or flag_muose = "nodo2" Or flag_muose = "nodo" Or flag_muose = "objtl" And flagNuovo = True Then
+        ElseIf flag_mouse = "tabel" Or flag_mouse = "math" Or flag_mouse = "objcb" Or flag_mouse = "objsm" Or flag_mouse = "obj" Or flag_mouse = "text" Or flag_mouse = "img" Or flag_mouse = "link" Or flag_mouse = "nodo2" Or flag_mouse = "nodo" Or flag_mouse = "objtl" And flagNuovo = True Then
 
             Dim logo_funt As logo_math
 
-            If flag_muose = "math" Then
+            If flag_mouse = "math" Then
                 ' The logo dialog appears at most once while logoB stays True.
                 If conf.getConf_default("logo", "on") = "on" And logoB = False Then
                     logoB = True
@@ -159,10 +159,8 @@ Partial Public Class main
 
             If sx <> e.X Or sy <> e.Y Then
                 Dim tmpS As String
-                Dim tmp_ver, tmpl As Long
 
                 For X = 0 To ArrSelect.Count - 1
-                    tmp_ver = ArrSelect.Item(X).ver
                     ' The state is saved before the move so the history entry can restore the old
                     ' position.
                     tmpS = ArrSelect.Item(X).salva_srt
@@ -172,9 +170,8 @@ Partial Public Class main
 
                     ArrSelect.Item(X).setSelect = True
 
-                    tmpl = ArrSelect.Item(X).ver
                     storico.input(tmpS, ArrSelect.Item(X).ver, root_pag.corrente_pagine, "M"c, ArrSelect.Item(X).t_obj)
-                    flag_sava = True
+                    flag_salva = True
                 Next
 
             End If
@@ -201,14 +198,11 @@ Partial Public Class main
                 If root_pag.obj_widget(i).mouse(x2, y2, zoom1i) <> 0 Then
                     Logger.Log("tts ", "move " & x1 & " " & y1 & " " & x2 & " " & y2, 125)
 
-                    Dim img2 As Object
-                    img2 = New Bitmap(PictureBox.Width, PictureBox.Height)
-
-                    Using graph As Graphics = Graphics.FromImage(bmpFolgio)
+                    Using graph As Graphics = Graphics.FromImage(bmpFoglio)
 
                         ' Only a widget that accepts the selection becomes the reading target,
                         ' with its offsets stored.
-                        If root_pag.obj_widget(i).tts_select(graph, x1, y1, x2, y2, off, sez, flaf_tts) Then
+                        If root_pag.obj_widget(i).tts_select(graph, x1, y1, x2, y2, off, sez, flag_tts) Then
                             tmp_obj_tts = root_pag.obj_widget(i)
                             flag_off = off
                             flag_set = sez
@@ -216,16 +210,13 @@ Partial Public Class main
                         End If
                     End Using
 
-                    img2 = Nothing
-
-
                 End If
 
             Next i
         End If
 
         ' The tool mode is reset after every left release, so each tool places one object.
-        flag_muose = "null"
+        flag_mouse = "null"
         flagNuovo = False
         ' The reading path skips the redraw done below.
         If tts_se = True Then
@@ -291,35 +282,35 @@ Partial Public Class main
         End Try
 
         t = DateTime.Now - start
-        Logger.Log("rendering ", "move: " & t.TotalMilliseconds & " ms", 32)
+        Logger.Log("rendering ", "move: " & t.TotalMilliseconds & " ms", Logger.LogLevel.Debug)
 
     End Sub
 
     Private Sub T_Modi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Modi.Click
-        flag_muose = "null"
+        flag_mouse = "null"
         flag = True
     End Sub
     Private Sub B_Text_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_Text.Click
-        flag_muose = "text"
+        flag_mouse = "text"
     End Sub
     Private Sub T_img_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles T_img.Click
-        flag_muose = "img"
+        flag_mouse = "img"
     End Sub
 
     Private Sub T_B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_B.Click
-        flag_muose = "nodo"
+        flag_mouse = "nodo"
     End Sub
 
-    Private Sub T_Lince_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Lince.Click
-        flag_muose = "link"
+    Private Sub T_Link_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_Link.Click
+        flag_mouse = "link"
     End Sub
 
     Private Sub T_tabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_tabel.Click
-        flag_muose = "tabel"
+        flag_mouse = "tabel"
     End Sub
 
     Private Sub T_fun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_fun.Click
-        flag_muose = "math"
+        flag_mouse = "math"
     End Sub
 
     Private Sub T_IRM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_IRM.Click
@@ -329,9 +320,9 @@ Partial Public Class main
 
         ' Cancelling the dialog returns to select mode.
         If finestradi.flag_s = True Then
-            flag_muose = finestradi.obj_tipo
+            flag_mouse = finestradi.obj_tipo
         Else
-            flag_muose = "null"
+            flag_mouse = "null"
             flag = True
         End If
 
