@@ -37,7 +37,7 @@ Partial Class Form_Link
         Me.f_n2 = New System.Windows.Forms.ToolStripComboBox
         Me.TextBox = New System.Windows.Forms.TextBox
         Me.ToolStrip2 = New System.Windows.Forms.ToolStrip
-        Me.B_paly1 = New System.Windows.Forms.ToolStripButton
+        Me.B_play1 = New System.Windows.Forms.ToolStripButton
         Me.B_stop1 = New System.Windows.Forms.ToolStripButton
         Me.CB_tts1 = New System.Windows.Forms.ToolStripComboBox
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
@@ -144,20 +144,20 @@ Partial Class Form_Link
         '
         'ToolStrip2
         '
-        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_paly1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator3, Me.ToolStripButton2})
+        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_play1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator3, Me.ToolStripButton2})
         Me.ToolStrip2.Location = New System.Drawing.Point(0, 25)
         Me.ToolStrip2.Name = "ToolStrip2"
         Me.ToolStrip2.Size = New System.Drawing.Size(627, 25)
         Me.ToolStrip2.TabIndex = 19
         Me.ToolStrip2.Text = "ToolStrip1"
         '
-        'B_paly1
+        'B_play1
         '
-        Me.B_paly1.Image = CType(resources.GetObject("B_paly1.Image"), System.Drawing.Image)
-        Me.B_paly1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.B_paly1.Name = "B_paly1"
-        Me.B_paly1.Size = New System.Drawing.Size(56, 22)
-        Me.B_paly1.Text = "Leggi"
+        Me.B_play1.Image = CType(resources.GetObject("B_play1.Image"), System.Drawing.Image)
+        Me.B_play1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_play1.Name = "B_play1"
+        Me.B_play1.Size = New System.Drawing.Size(56, 22)
+        Me.B_play1.Text = "Leggi"
         '
         'B_stop1
         '
@@ -223,7 +223,7 @@ Partial Class Form_Link
     Friend WithEvents f_n2 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents B_lin_c As System.Windows.Forms.ToolStripButton
-    Friend WithEvents B_paly1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton

@@ -35,7 +35,7 @@ Partial Class Form_Tabella_obj
         Me.CB_tts1 = New System.Windows.Forms.ToolStripComboBox
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
         Me.Tool1 = New System.Windows.Forms.ToolStrip
-        Me.B_paly1 = New System.Windows.Forms.ToolStripButton
+        Me.B_play1 = New System.Windows.Forms.ToolStripButton
         Me.B_stop1 = New System.Windows.Forms.ToolStripButton
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.CB_Police = New System.Windows.Forms.ToolStripComboBox
@@ -149,20 +149,20 @@ Partial Class Form_Tabella_obj
         '
         'Tool1
         '
-        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_paly1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator4, Me.ToolStripButton2})
+        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_play1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator4, Me.ToolStripButton2})
         Me.Tool1.Location = New System.Drawing.Point(0, 25)
         Me.Tool1.Name = "Tool1"
         Me.Tool1.Size = New System.Drawing.Size(641, 25)
         Me.Tool1.TabIndex = 30
         Me.Tool1.Text = "ToolStrip1"
         '
-        'B_paly1
+        'B_play1
         '
-        Me.B_paly1.Image = CType(resources.GetObject("B_paly1.Image"), System.Drawing.Image)
-        Me.B_paly1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.B_paly1.Name = "B_paly1"
-        Me.B_paly1.Size = New System.Drawing.Size(56, 22)
-        Me.B_paly1.Text = "Leggi"
+        Me.B_play1.Image = CType(resources.GetObject("B_play1.Image"), System.Drawing.Image)
+        Me.B_play1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_play1.Name = "B_play1"
+        Me.B_play1.Size = New System.Drawing.Size(56, 22)
+        Me.B_play1.Text = "Leggi"
         '
         'B_stop1
         '
@@ -336,7 +336,7 @@ Partial Class Form_Tabella_obj
     Friend WithEvents CB_tts1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents B_paly1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents CB_Police As System.Windows.Forms.ToolStripComboBox

@@ -15,7 +15,7 @@ Public Class Form_barcode
     Public tmp_gui As String
     Public tmp_enco As String
 
-    Private bmpFolgio As Bitmap
+    Private bmpFoglio As Bitmap
 
     Dim tmp_x As Int16
     Dim tmp_y As Int16
@@ -102,9 +102,9 @@ Public Class Form_barcode
         tmp_x = PictureBox.Width
         tmp_y = PictureBox.Height
 
-        bmpFolgio = New Bitmap(tmp_x, tmp_y)
+        bmpFoglio = New Bitmap(tmp_x, tmp_y)
 
-        Using g As Graphics = Graphics.FromImage(bmpFolgio)
+        Using g As Graphics = Graphics.FromImage(bmpFoglio)
 
             g.Clear(Color.White)
 
@@ -134,7 +134,7 @@ Public Class Form_barcode
 
         End Using
 
-        PictureBox.Image = bmpFolgio
+        PictureBox.Image = bmpFoglio
     End Sub
 
 End Class
