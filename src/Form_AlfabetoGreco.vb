@@ -14,10 +14,9 @@ Public Class Form_AlfabetoGreco
 
 
     ''' <summary>
-    ''' Common path for every letter button. Inside this method, c refers to the parameter, not to
-    ''' the method itself.
+    ''' Common path for every letter button.
     ''' </summary>
-    Public Sub c(ByVal c As Char)
+    Public Sub scegli(ByVal c As Char)
         ' The value is stored before Close, so it is already set when the closing events run and
         ' when the caller regains control.
         char_tmp = c
@@ -31,99 +30,99 @@ Public Class Form_AlfabetoGreco
     ''' not match the one the user clicked.
     ''' </summary>
     Private Sub BMin_a_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BMin_a.Click
-        c("a")
+        scegli("a")
     End Sub
 
     Private Sub BMin_b_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_b.Click
-        c("b")
+        scegli("b")
     End Sub
 
     Private Sub BMin_p_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_p.Click
-        c("p")
+        scegli("p")
     End Sub
 
     Private Sub BMin_g_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_g.Click
-        c("g")
+        scegli("g")
     End Sub
 
     Private Sub BMin_d_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_d.Click
-        c("d")
+        scegli("d")
     End Sub
 
     Private Sub BMin_e_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_e.Click
-        c("e")
+        scegli("e")
     End Sub
 
     Private Sub BMin_z_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_z.Click
-        c("z")
+        scegli("z")
     End Sub
 
     Private Sub BMin_h_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_h.Click
-        c("h")
+        scegli("h")
     End Sub
 
     Private Sub BMin_q_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_q.Click
-        c("q")
+        scegli("q")
     End Sub
 
     Private Sub BMin_i_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_i.Click
-        c("i")
+        scegli("i")
     End Sub
 
     Private Sub BMin_k_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_k.Click
-        c("k")
+        scegli("k")
     End Sub
 
     Private Sub BMin_l_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_l.Click
-        c("l")
+        scegli("l")
     End Sub
 
     Private Sub BMin_m_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_m.Click
-        c("m")
+        scegli("m")
     End Sub
 
     Private Sub BMin_v_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_v.Click
-        c("n")
+        scegli("n")
     End Sub
 
     Private Sub BMin_x_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_x.Click
-        c("x")
+        scegli("x")
     End Sub
 
     Private Sub BMin_o_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_o.Click
-        c("o")
+        scegli("o")
     End Sub
 
     Private Sub BMin_r_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_r.Click
-        c("r")
+        scegli("r")
     End Sub
 
     Private Sub BMin_s_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_s.Click
-        c("s")
+        scegli("s")
     End Sub
 
     Private Sub BMin_t_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_t.Click
-        c("t")
+        scegli("t")
     End Sub
 
     Private Sub BMin_u_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_u.Click
-        c("u")
+        scegli("u")
     End Sub
 
     Private Sub BMin_f_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_f.Click
-        c("f")
+        scegli("f")
     End Sub
 
     Private Sub BMin_c_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_c.Click
-        c("c")
+        scegli("c")
     End Sub
 
     Private Sub BMin_y_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_y.Click
-        c("y")
+        scegli("y")
     End Sub
 
     Private Sub BMin_w_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMin_w.Click
-        c("w")
+        scegli("w")
     End Sub
 #End Region
 
@@ -133,99 +132,99 @@ Public Class Form_AlfabetoGreco
     ''' form in the Symbol font.
     ''' </summary>
     Private Sub BMai_A_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_A.Click
-        c("A")
+        scegli("A")
     End Sub
 
     Private Sub BMai_B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_B.Click
-        c("B")
+        scegli("B")
     End Sub
 
     Private Sub BMai_G_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_G.Click
-        c("G")
+        scegli("G")
     End Sub
 
     Private Sub BMai_D_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_D.Click
-        c("D")
+        scegli("D")
     End Sub
 
     Private Sub BMai_E_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_E.Click
-        c("E")
+        scegli("E")
     End Sub
 
     Private Sub BMai_Z_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_Z.Click
-        c("Z")
+        scegli("Z")
     End Sub
 
     Private Sub BMai_H_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_H.Click
-        c("H")
+        scegli("H")
     End Sub
 
     Private Sub BMai_Q_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_Q.Click
-        c("Q")
+        scegli("Q")
     End Sub
 
     Private Sub BMai_I_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_I.Click
-        c("I")
+        scegli("I")
     End Sub
 
     Private Sub BMai_K_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_K.Click
-        c("K")
+        scegli("K")
     End Sub
 
     Private Sub BMai_L_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_L.Click
-        c("L")
+        scegli("L")
     End Sub
 
     Private Sub BMai_M_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_M.Click
-        c("M")
+        scegli("M")
     End Sub
 
     Private Sub BMai_V_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_V.Click
-        c("N")
+        scegli("N")
     End Sub
 
     Private Sub BMai_X_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_X.Click
-        c("X")
+        scegli("X")
     End Sub
 
     Private Sub BMai_O_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_O.Click
-        c("O")
+        scegli("O")
     End Sub
 
     Private Sub BMai_P_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_P.Click
-        c("P")
+        scegli("P")
     End Sub
 
     Private Sub BMai_R_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_R.Click
-        c("R")
+        scegli("R")
     End Sub
 
     Private Sub BMai_S_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_S.Click
-        c("S")
+        scegli("S")
     End Sub
 
     Private Sub BMai_T_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_T.Click
-        c("T")
+        scegli("T")
     End Sub
 
     Private Sub BMai_U_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_U.Click
-        c("U")
+        scegli("U")
     End Sub
 
     Private Sub BMai_F_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_F.Click
-        c("F")
+        scegli("F")
     End Sub
 
     Private Sub BMai_C_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_C.Click
-        c("C")
+        scegli("C")
     End Sub
 
     Private Sub BMai_Y_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_Y.Click
-        c("Y")
+        scegli("Y")
     End Sub
 
     Private Sub BMai_W_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BMai_W.Click
-        c("W")
+        scegli("W")
     End Sub
 #End Region
 

@@ -491,7 +491,7 @@ Public Class WidgetTests
                                                                      End Sub)
                                     Tasto(d, Keys.P Or Keys.Control) : scrivi("2") : Tasto(d, Keys.G Or Keys.Control) : Tasto(d, Keys.Right)
                                     Tasto(d, Keys.R Or Keys.Control) : scrivi("5") : Tasto(d, Keys.Right)
-                                    WhenShown(Of Form_AlfabetoGreco)(Sub(g) g.c("p"c))
+                                    WhenShown(Of Form_AlfabetoGreco)(Sub(g) g.scegli("p"c))
                                     Tasto(d, Keys.G Or Keys.Control)
                                     scrivi("7") : Tasto(d, Keys.Back)
                                     ' The formula is drawn wider at 125% than at 100%.
