@@ -25,7 +25,7 @@ Partial Class Form_math
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form_math))
         Me.Tool1 = New System.Windows.Forms.ToolStrip()
-        Me.B_paly1 = New System.Windows.Forms.ToolStripButton()
+        Me.B_play1 = New System.Windows.Forms.ToolStripButton()
         Me.B_stop1 = New System.Windows.Forms.ToolStripButton()
         Me.CB_tts1 = New System.Windows.Forms.ToolStripComboBox()
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
@@ -46,20 +46,20 @@ Partial Class Form_math
         '
         'Tool1
         '
-        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_paly1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator4, Me.ToolStripButton2})
+        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_play1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator4, Me.ToolStripButton2})
         Me.Tool1.Location = New System.Drawing.Point(0, 25)
         Me.Tool1.Name = "Tool1"
         Me.Tool1.Size = New System.Drawing.Size(638, 25)
         Me.Tool1.TabIndex = 29
         Me.Tool1.Text = "ToolStrip1"
         '
-        'B_paly1
+        'B_play1
         '
-        Me.B_paly1.Image = CType(resources.GetObject("B_paly1.Image"), System.Drawing.Image)
-        Me.B_paly1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.B_paly1.Name = "B_paly1"
-        Me.B_paly1.Size = New System.Drawing.Size(56, 22)
-        Me.B_paly1.Text = "Leggi"
+        Me.B_play1.Image = CType(resources.GetObject("B_play1.Image"), System.Drawing.Image)
+        Me.B_play1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_play1.Name = "B_play1"
+        Me.B_play1.Size = New System.Drawing.Size(56, 22)
+        Me.B_play1.Text = "Leggi"
         '
         'B_stop1
         '
@@ -181,7 +181,7 @@ Partial Class Form_math
 
     End Sub
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents B_paly1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
