@@ -32,7 +32,7 @@ Partial Class Form_math
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton()
         Me.PictureBox = New System.Windows.Forms.PictureBox()
         Me.ToolStrip = New System.Windows.Forms.ToolStrip()
-        Me.tb_silz = New System.Windows.Forms.ToolStripComboBox()
+        Me.tb_size = New System.Windows.Forms.ToolStripComboBox()
         Me.B_ok = New System.Windows.Forms.ToolStripButton()
         Me.B_A = New System.Windows.Forms.ToolStripButton()
         Me.B_colr = New System.Windows.Forms.ToolStripButton()
@@ -102,18 +102,18 @@ Partial Class Form_math
         '
         'ToolStrip
         '
-        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tb_silz, Me.B_ok, Me.B_A, Me.B_colr, Me.ToolStripSeparator1, Me.ts_zoom})
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tb_size, Me.B_ok, Me.B_A, Me.B_colr, Me.ToolStripSeparator1, Me.ts_zoom})
         Me.ToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip.Name = "ToolStrip"
         Me.ToolStrip.Size = New System.Drawing.Size(638, 25)
         Me.ToolStrip.TabIndex = 27
         Me.ToolStrip.Text = "ToolStrip1"
         '
-        'tb_silz
+        'tb_size
         '
-        Me.tb_silz.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.tb_silz.Name = "tb_silz"
-        Me.tb_silz.Size = New System.Drawing.Size(75, 25)
+        Me.tb_size.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.tb_size.Name = "tb_size"
+        Me.tb_size.Size = New System.Drawing.Size(75, 25)
         '
         'B_ok
         '
@@ -193,6 +193,6 @@ Partial Class Form_math
     Friend WithEvents ts_zoom As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents TimerSelected As System.Windows.Forms.Timer
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents tb_silz As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents tb_size As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents B_colr As ToolStripButton
 End Class

@@ -200,35 +200,35 @@ Public Class Form_math
 
         ComboBoxZoom(ts_zoom)
 
-        tb_silz.Items.Add(8)
-        tb_silz.Items.Add(9)
-        tb_silz.Items.Add(10)
-        tb_silz.Items.Add(12)
-        tb_silz.Items.Add(15)
-        tb_silz.Items.Add(18)
-        tb_silz.Items.Add(20)
-        tb_silz.Items.Add(22)
-        tb_silz.Items.Add(24)
+        tb_size.Items.Add(8)
+        tb_size.Items.Add(9)
+        tb_size.Items.Add(10)
+        tb_size.Items.Add(12)
+        tb_size.Items.Add(15)
+        tb_size.Items.Add(18)
+        tb_size.Items.Add(20)
+        tb_size.Items.Add(22)
+        tb_size.Items.Add(24)
 
         ' If d_txt.s is not one of these sizes, no item is selected.
         If d_txt.s = 8 Then
-            tb_silz.SelectedIndex = 0
+            tb_size.SelectedIndex = 0
         ElseIf d_txt.s = 9 Then
-            tb_silz.SelectedIndex = 1
+            tb_size.SelectedIndex = 1
         ElseIf d_txt.s = 10 Then
-            tb_silz.SelectedIndex = 2
+            tb_size.SelectedIndex = 2
         ElseIf d_txt.s = 12 Then
-            tb_silz.SelectedIndex = 3
+            tb_size.SelectedIndex = 3
         ElseIf d_txt.s = 15 Then
-            tb_silz.SelectedIndex = 4
+            tb_size.SelectedIndex = 4
         ElseIf d_txt.s = 18 Then
-            tb_silz.SelectedIndex = 5
+            tb_size.SelectedIndex = 5
         ElseIf d_txt.s = 20 Then
-            tb_silz.SelectedIndex = 6
+            tb_size.SelectedIndex = 6
         ElseIf d_txt.s = 22 Then
-            tb_silz.SelectedIndex = 7
+            tb_size.SelectedIndex = 7
         ElseIf d_txt.s = 24 Then
-            tb_silz.SelectedIndex = 8
+            tb_size.SelectedIndex = 8
         End If
 
         ArrMain = New System.Collections.ArrayList
@@ -496,11 +496,11 @@ Public Class Form_math
         End If
     End Sub
 
-    Private Sub tb_silz_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles tb_silz.SelectedIndexChanged
+    Private Sub tb_silz_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles tb_size.SelectedIndexChanged
         If Bool_Load Then
             Exit Sub
         End If
-        d_txt.s = tb_silz.Text
+        d_txt.s = tb_size.Text
     End Sub
 
     Private Sub CB_tts1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles CB_tts1.SelectedIndexChanged
