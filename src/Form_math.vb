@@ -67,7 +67,7 @@ Public Class Form_math
     Private i As Int16
 
 
-    Private bmpFolgio As Bitmap
+    Private bmpFoglio As Bitmap
 
     Private Sub Form_math_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ControlPressed = e.Control
@@ -347,12 +347,12 @@ Public Class Form_math
         ' A zero-sized picture box, such as in a minimized window, makes the Bitmap constructor
         ' throw, and the frame is skipped.
         Try
-            bmpFolgio = New Bitmap(tmp_x, tmp_y)
+            bmpFoglio = New Bitmap(tmp_x, tmp_y)
         Catch ex As Exception
             Exit Sub
         End Try
 
-        Using gr As Graphics = Graphics.FromImage(bmpFolgio)
+        Using gr As Graphics = Graphics.FromImage(bmpFoglio)
             gr.Clear(Color.White)
 
             ' Drawing starts 40 pixels from the left, on the line at hm. Every element gets the
@@ -365,7 +365,7 @@ Public Class Form_math
 
         End Using
 
-        PictureBox.Image = bmpFolgio
+        PictureBox.Image = bmpFoglio
 
     End Sub
 
@@ -416,12 +416,12 @@ Public Class Form_math
         tmp_y = PictureBox.Height
 
         Try
-            bmpFolgio = New Bitmap(tmp_x, tmp_y)
+            bmpFoglio = New Bitmap(tmp_x, tmp_y)
         Catch ex As Exception
             Exit Sub
         End Try
 
-        Using gr As Graphics = Graphics.FromImage(bmpFolgio)
+        Using gr As Graphics = Graphics.FromImage(bmpFoglio)
             gr.Clear(Color.White)
 
             Dim pa As Long = 40
@@ -436,7 +436,7 @@ Public Class Form_math
             End If
         End Using
 
-        PictureBox.Image = bmpFolgio
+        PictureBox.Image = bmpFoglio
     End Sub
 
     Private Sub B_stop1_Click(sender As System.Object, e As System.EventArgs) Handles B_stop1.Click
