@@ -443,7 +443,7 @@ Public Class Form_math
         tts_local.Stop_tts()
     End Sub
 
-    Private Sub B_paly1_Click(sender As System.Object, e As System.EventArgs) Handles B_play1.Click
+    Private Sub B_play1_Click(sender As System.Object, e As System.EventArgs) Handles B_play1.Click
         tts_local.setVoce(CB_tts1.Text)
         Logger.Log("tts lang ", tts_local.getLang(), 200)
 
