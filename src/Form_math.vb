@@ -78,7 +78,7 @@ Public Class Form_math
 
         ' Backspace is handled here. KeyPress ignores character 8 so a deletion is not applied
         ' twice.
-        If e.KeyValue = 8 Then
+        If e.KeyValue = Keys.Back Then
             Rendering("", "Back")
         End If
 
@@ -91,41 +91,41 @@ Public Class Form_math
 
         If e.Alt = True Then
 
-            If e.KeyValue = 37 Then
+            If e.KeyValue = Keys.Left Then
                 Console.WriteLine("Left Alt")
-            ElseIf e.KeyValue = 39 Then
+            ElseIf e.KeyValue = Keys.Right Then
                 Console.WriteLine("Right Alt")
-            ElseIf e.KeyValue = 38 Then
+            ElseIf e.KeyValue = Keys.Up Then
                 Console.WriteLine("Up Alt")
-            ElseIf e.KeyValue = 40 Then
+            ElseIf e.KeyValue = Keys.Down Then
                 Console.WriteLine("Down Alt")
             End If
 
 
         ElseIf e.Control = True Then
 
-            If e.KeyValue = 37 Then
+            If e.KeyValue = Keys.Left Then
                 Console.WriteLine("Left Ctrl")
-            ElseIf e.KeyValue = 39 Then
+            ElseIf e.KeyValue = Keys.Right Then
                 Console.WriteLine("Right Ctrl")
-            ElseIf e.KeyValue = 38 Then
+            ElseIf e.KeyValue = Keys.Up Then
                 Console.WriteLine("Up Ctrl")
-            ElseIf e.KeyValue = 40 Then
+            ElseIf e.KeyValue = Keys.Down Then
                 Console.WriteLine("Down Ctrl")
             End If
 
 
             ' Ctrl+F adds a fraction, Ctrl+P a power, Ctrl+R a root and Ctrl+G a Greek letter.
             ' Ctrl+A acts like Esc. KeyCode is read, as Mono's KeyValue keeps the Ctrl bit.
-            If e.KeyCode = 70 Then
+            If e.KeyCode = Keys.F Then
                 Rendering("", "Frazione_r")
-            ElseIf e.KeyCode = 80 Then
+            ElseIf e.KeyCode = Keys.P Then
                 Rendering("", "Potenza_r")
-            ElseIf e.KeyCode = 82 Then
+            ElseIf e.KeyCode = Keys.R Then
                 Rendering("", "Radice_r")
-            ElseIf e.KeyCode = 65 Then
+            ElseIf e.KeyCode = Keys.A Then
                 Rendering("", "esc")
-            ElseIf e.KeyCode = 71 Then
+            ElseIf e.KeyCode = Keys.G Then
                 Dim grec As Form_AlfabetoGreco
                 grec = New Form_AlfabetoGreco
 
@@ -133,24 +133,24 @@ Public Class Form_math
                 Console.WriteLine("grco " & grec.char_tmp)
                 Rendering(grec.char_tmp, "gre")
 
-            ElseIf e.KeyValue = 66 Then
+            ElseIf e.KeyValue = Keys.B Then
             End If
 
         ElseIf e.Control = True And e.Alt = True Then
         Else
 
-            If e.KeyValue = 37 Then
+            If e.KeyValue = Keys.Left Then
                 Console.WriteLine("Left")
-            ElseIf e.KeyValue = 39 Then
+            ElseIf e.KeyValue = Keys.Right Then
                 Console.WriteLine("Right")
                 Rendering("", "Right")
-            ElseIf e.KeyValue = 38 Then
+            ElseIf e.KeyValue = Keys.Up Then
                 Console.WriteLine("Up")
                 Rendering("", "Up")
-            ElseIf e.KeyValue = 40 Then
+            ElseIf e.KeyValue = Keys.Down Then
                 Console.WriteLine("Down")
                 Rendering("", "Down")
-            ElseIf e.KeyValue = 27 Then
+            ElseIf e.KeyValue = Keys.Escape Then
                 Rendering("", "esc")
             End If
 
