@@ -195,8 +195,7 @@ Public Class Form_math
         ' would write the default back to d_txt.s.
         Bool_Load = True
 
-        Dim tts As SintesiVocale = tts_local
-        tts.ComboBoxVoce(CB_tts1, conf.getConf("Voci_math"))
+        tts_local.ComboBoxVoce(CB_tts1, conf.getConf("Voci_math"))
 
         ComboBoxZoom(ts_zoom)
 
@@ -290,7 +289,6 @@ Public Class Form_math
             If flag = "Right" Then
                 Dim x As Long = 0
                 Dim y = Nothing
-                Dim p = Nothing
 
                 tmp_obj.RightA(x, y)
 
