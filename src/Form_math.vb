@@ -354,11 +354,11 @@ Public Class Form_math
             gr.Clear(Color.White)
 
             ' Drawing starts 40 pixels from the left, on the line at hm. Every element gets the
-            ' same pa and tmps variables, in list order.
-            Dim pa As Long = 40
-            Dim tmps As Long = hm
+            ' same loc_x and loc_y variables, in list order.
+            Dim loc_x As Long = 40
+            Dim loc_y As Long = hm
             For i As Long = 0 To ArrMain.Count - 1
-                ArrMain(i).tts_wort(0, 0, 0, gr, pa, tmps, zoom, d_txt)
+                ArrMain(i).tts_wort(0, 0, 0, gr, loc_x, loc_y, zoom, d_txt)
             Next
 
         End Using
@@ -422,10 +422,10 @@ Public Class Form_math
         Using gr As Graphics = Graphics.FromImage(bmpFoglio)
             gr.Clear(Color.White)
 
-            Dim pa As Long = 40
-            Dim tmps As Long = hm
+            Dim loc_x As Long = 40
+            Dim loc_y As Long = hm
             For i As Long = 0 To ArrMain.Count - 1
-                ArrMain(i).tts_wort(0, 0, 0, gr, pa, tmps, zoom, d_txt)
+                ArrMain(i).tts_wort(0, 0, 0, gr, loc_x, loc_y, zoom, d_txt)
             Next
 
             ' Only the last element is marked, whatever tmp_obj is.
