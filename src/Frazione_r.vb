@@ -250,32 +250,32 @@ Public Class Frazione_r
         ' Text not starting with ChrW(5) is ignored and the fraction keeps its current content.
         If Left(tmp, 1) = ChrW(5) Then
 
-            Dim suffl2 As String = Mid(tmp, 2, 4)
+            Dim len_rt As String = Mid(tmp, 2, 4)
             ' apri reads every length field as exactly four characters, so salva output only reads
             ' back while each length stays at or below 9999.
-            Dim suffl As String = Mid(tmp, 6, 4)
+            Dim len_ra As String = Mid(tmp, 6, 4)
 
 
             ' The header is 9 characters (marker plus two four-digit lengths), so the numerator
             ' block starts at position 10 and the denominator block at 10 plus its length.
-            Dim rt As String = Mid(tmp, 5 + 5, CInt(suffl2))
-            Dim ra As String = Mid(tmp, 5 + 5 + CDbl(suffl2), CInt(suffl))
+            Dim rt As String = Mid(tmp, 10, CInt(len_rt))
+            Dim ra As String = Mid(tmp, 10 + CDbl(len_rt), CInt(len_ra))
 
             Dim t As Object
             Dim tip As String
-            Dim suf As String
+            Dim len_el As String
             Dim pay As String
             Do
 
                 If Left(rt, 1) = ChrW(5) Then
                     tip = Mid(rt, 2, 1)
-                    suf = Mid(rt, 3, 4)
+                    len_el = Mid(rt, 3, 4)
                     ' The payload follows a 6-character element header: marker, tipo and
                     ' four-digit length.
-                    pay = Mid(rt, 7, CInt(suf))
+                    pay = Mid(rt, 7, CInt(len_el))
 
 
-                    Ri(rt, 6 + CDbl(suf))
+                    Ri(rt, 6 + CDbl(len_el))
                     t = tipo2obj(tip)
                     t.apri(pay)
                     m1.Add(t)
@@ -285,15 +285,15 @@ Public Class Frazione_r
             Loop Until Len(rt) = 0
             Dim tr2
             Dim tip2 As String
-            Dim suf2 As String
+            Dim len_el2 As String
             Dim pay2 As String
             Do
                 If Left(ra, 1) = ChrW(5) Then
                     tip2 = Mid(ra, 2, 1)
-                    suf2 = Mid(ra, 3, 4)
-                    pay2 = Mid(ra, 7, CInt(suf2))
+                    len_el2 = Mid(ra, 3, 4)
+                    pay2 = Mid(ra, 7, CInt(len_el2))
 
-                    Ri(ra, 6 + CDbl(suf2))
+                    Ri(ra, 6 + CDbl(len_el2))
                     tr2 = tipo2obj(tip2)
                     tr2.apri(pay2)
                     m2.Add(tr2)
