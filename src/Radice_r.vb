@@ -157,45 +157,45 @@ Public Class Radice_r
         If Left(tmp, 1) = Chr(5) Then
             ' Offsets mirror salva: the two lengths sit at 2-5 and 6-9 and the body starts at 10.
             ' The digit strings are converted to numbers implicitly.
-            Dim tmp1 As String = Mid(tmp, 2, 4)
-            Dim tmp2 As String = Mid(tmp, 6, 4)
-            Dim tmpb As String = Mid(tmp, 10, tmp1)
-            Dim tmpm As String = Mid(tmp, 10 + tmp1, tmp2)
+            Dim len_b1 As String = Mid(tmp, 2, 4)
+            Dim len_b2 As String = Mid(tmp, 6, 4)
+            Dim b1 As String = Mid(tmp, 10, len_b1)
+            Dim b2 As String = Mid(tmp, 10 + len_b1, len_b2)
             Dim OBJ As Object
-            Dim tmpS As String, tmpx1 As String, tmpx2 As String
-            Dim TMPS1 As String, tmpx11 As String, tmpx12 As String
+            Dim t_dati As String, t_size As String, t_tipo As String
+            Dim t_dati2 As String, t_size2 As String, t_tipo2 As String
 
             Do
-                If Left(tmpb, 1) = Chr(5) Then
-                    tmpx2 = Mid(tmpb, 2, 1)
-                    tmpx1 = Mid(tmpb, 3, 4)
-                    tmpS = Mid(tmpb, 7, tmpx1)
+                If Left(b1, 1) = Chr(5) Then
+                    t_tipo = Mid(b1, 2, 1)
+                    t_size = Mid(b1, 3, 4)
+                    t_dati = Mid(b1, 7, t_size)
                     ' 6 + length covers one entry's marker, tipo char, four-digit length and
                     ' payload.
-                    Ri(tmpb, 6 + tmpx1)
+                    Ri(b1, 6 + t_size)
                     'create
-                    OBJ = tipo2obj(tmpx2)
-                    OBJ.apri(tmpS)
+                    OBJ = tipo2obj(t_tipo)
+                    OBJ.apri(t_dati)
                     m1.Add(OBJ)
                 Else
-                    Ri(tmpb, 1)
+                    Ri(b1, 1)
                 End If
-            Loop While Len(tmpb) <> 0
+            Loop While Len(b1) <> 0
 
             Do
-                If Left(tmpm, 1) = Chr(5) Then
-                    tmpx12 = Mid(tmpm, 2, 1)
-                    tmpx11 = Mid(tmpm, 3, 4)
-                    TMPS1 = Mid(tmpm, 7, tmpx11)
-                    Ri(tmpm, 6 + tmpx11)
+                If Left(b2, 1) = Chr(5) Then
+                    t_tipo2 = Mid(b2, 2, 1)
+                    t_size2 = Mid(b2, 3, 4)
+                    t_dati2 = Mid(b2, 7, t_size2)
+                    Ri(b2, 6 + t_size2)
                     'create
-                    OBJ = tipo2obj(tmpx12)
-                    OBJ.apri(TMPS1)
+                    OBJ = tipo2obj(t_tipo2)
+                    OBJ.apri(t_dati2)
                     m2.Add(OBJ)
                 Else
-                    Ri(tmpm, 1)
+                    Ri(b2, 1)
                 End If
-            Loop While Len(tmpm) <> 0
+            Loop While Len(b2) <> 0
         End If
     End Sub
 
