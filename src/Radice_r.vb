@@ -39,9 +39,7 @@ Public Class Radice_r
         m1(m1.Count - 1).Selected(g)
     End Sub
     Public Function Back() As Boolean
-        Dim tmp As Boolean
-        tmp = m1(m1.Count - 1).Back()
-        Return tmp
+        Return m1(m1.Count - 1).Back()
     End Function
     Public Sub addData(ByVal v As Object, ByVal flag As String)
         If flag = "Frazione_r" Then
