@@ -24,9 +24,8 @@ Public Class Pedice_r
     ''' </summary>
     Public Sub RightA(ByRef cont As Long, ByRef selt As Object)
         Dim cont_tmp As Long
-        Dim ok, x2
+        Dim ok
         ok = Nothing
-        x2 = Nothing
         ' Needs at least one child. New() without an argument leaves m1 empty.
         Dim tmp = m1.Item(m1.Count - 1)
         tmp.RightA(cont_tmp, ok)
