@@ -75,20 +75,20 @@ Public Class Pedice_r
         Dim tmp_x2, h_tmp, w_tmp As Long
         fnt = New Font("Times New Roman", d_txt.s * zoom)
         Dim b As SizeF = g.MeasureString("B", fnt)
-        Dim q As Long = b.Width
+        Dim w As Long = b.Width
         b = g.MeasureString("B", fnt)
-        Dim w As Long = b.Height
-        Dim w_c As Long
+        Dim h As Long = b.Height
+        Dim h_c As Long
         ' Measure every child first so the highlight spans the whole run.
         For i = 0 To m1.Count - 1
             m1.Item(i).Area(g, tmp_x2, h_tmp, zoom * 0.5, d_txt)
             w_tmp = w_tmp + tmp_x2
-            w_c = Math.Max(h_tmp, w_c)
+            h_c = Math.Max(h_tmp, h_c)
         Next
         ' With a "B" height of 18, y1 sits 9 pixels above y.
-        Dim y1 As Long = y - w / 2
+        Dim y1 As Long = y - h / 2
         If flag = -1 Then
-            g.FillRectangle(New SolidBrush(Color_Select), x, y1, w_tmp, w)
+            g.FillRectangle(New SolidBrush(Color_Select), x, y1, w_tmp, h)
         End If
         For i = 0 To m1.Count - 1
             m1.Item(i).tts_wort(0, 0, 0, g, tmp_x, y1, zoom * 0.5, d_txt)
@@ -99,18 +99,18 @@ Public Class Pedice_r
         by = 0
         bx = 0
         fnt = New Font("Times New Roman", d_txt.s * zoom)
-        Dim q As Long = g.MeasureString("B", fnt).Width
-        Dim w As Long = g.MeasureString("B", fnt).Height
-        Dim w_tmp, h_tmp, w_tmp_c, w_c As Long
+        Dim w As Long = g.MeasureString("B", fnt).Width
+        Dim h As Long = g.MeasureString("B", fnt).Height
+        Dim w_tmp, h_tmp, w_tmp_c, h_c As Long
         For i = 0 To m1.Count - 1
             m1.Item(i).Area(g, w_tmp, h_tmp, zoom, d_txt)
             w_tmp_c = w_tmp_c + w_tmp
-            w_c = Math.Max(h_tmp, w_c)
+            h_c = Math.Max(h_tmp, h_c)
         Next
         ' Widths are measured at full zoom and then halved: widths 40 and 20 give bx 30. by adds
         ' half a "B" height: 24 + 9 = 33.
         bx = w_tmp_c * 0.5
-        by = w_c + w / 2
+        by = h_c + h / 2
     End Sub
     Public Function tts() As String
         Dim s As String = "alla "
