@@ -79,7 +79,7 @@ Public Class Greco_r
         loc_x = x
         loc_y = y
 
-        x = CType(x + textArea.Width, Int64)
+        x = x + textArea.Width
 
     End Sub
 
@@ -94,8 +94,8 @@ Public Class Greco_r
 
     Public Sub Area(ByVal g As System.Drawing.Graphics, ByRef bx As Int64, ByRef by As Int64, ByVal zoom As Decimal, ByVal d_txt As d_gui)
         fnt = New Font("Symbol", d_txt.s * zoom, FontStyle.Regular, GraphicsUnit.Pixel)
-        bx = CType(g.MeasureString(m, fnt).Width, Int64)
-        by = CType(g.MeasureString(m, fnt).Height, Int64)
+        bx = g.MeasureString(m, fnt).Width
+        by = g.MeasureString(m, fnt).Height
     End Sub
 
     ''' <summary>
@@ -192,7 +192,7 @@ Public Class Greco_r
 
         pdf.AddTest(rect.X, rect.Y - (textArea.Height / 2), m, TYPE1.Symbol, d_txt.s, d_txt.c, FontStyle.Regular)
 
-        x = CType(x + textArea.Width, Int64)
+        x = x + textArea.Width
 
         loc_x = x
         loc_y = y

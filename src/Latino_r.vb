@@ -89,7 +89,7 @@ Public Class Latino_r
         g.DrawString(m, fnt, New SolidBrush(d_txt.c), x, y - textArea.Height / 2)
 
 
-        x = CType(x + textArea.Width, Int64)
+        x = x + textArea.Width
 
 
         ' Recorded after x advances, so Selected draws the caret at the right edge of the text.
@@ -110,8 +110,8 @@ Public Class Latino_r
 
     Public Sub Area(ByVal g As System.Drawing.Graphics, ByRef bx As Int64, ByRef by As Int64, ByVal zoom As Decimal, ByVal d_txt As d_gui)
         fnt = New Font("Times New Roman", d_txt.s * zoom, FontStyle.Regular, GraphicsUnit.Pixel)
-        bx = CType(g.MeasureString(m, fnt).Width, Int64)
-        by = CType(g.MeasureString(m, fnt).Height, Int64)
+        bx = g.MeasureString(m, fnt).Width
+        by = g.MeasureString(m, fnt).Height
     End Sub
 
     Public Function tts() As String
@@ -166,7 +166,7 @@ Public Class Latino_r
         'x , y , testo, pdf.?, size,colore, style
         pdf.AddTest(rect.X, yt, m, TYPE1.TimesNewRoman, d_txt.s, d_txt.c, FontStyle.Regular)
 
-        x = CType(x + textArea.Width, Int64)
+        x = x + textArea.Width
 
         loc_x = x
         loc_y = y
