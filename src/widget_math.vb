@@ -52,8 +52,7 @@ Public Class widget_math
         d_txt.s = clone.d_txt.s
 
         ' Contents are copied by saving and re-reading, so the copy gets its own element objects.
-        Dim t As String = clone.salva_math
-        apri(t)
+        apri(clone.salva_math)
     End Sub
 
 
