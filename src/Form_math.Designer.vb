@@ -25,14 +25,14 @@ Partial Class Form_math
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form_math))
         Me.Tool1 = New System.Windows.Forms.ToolStrip()
-        Me.B_paly1 = New System.Windows.Forms.ToolStripButton()
+        Me.B_play1 = New System.Windows.Forms.ToolStripButton()
         Me.B_stop1 = New System.Windows.Forms.ToolStripButton()
         Me.CB_tts1 = New System.Windows.Forms.ToolStripComboBox()
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton()
         Me.PictureBox = New System.Windows.Forms.PictureBox()
         Me.ToolStrip = New System.Windows.Forms.ToolStrip()
-        Me.tb_silz = New System.Windows.Forms.ToolStripComboBox()
+        Me.tb_size = New System.Windows.Forms.ToolStripComboBox()
         Me.B_ok = New System.Windows.Forms.ToolStripButton()
         Me.B_A = New System.Windows.Forms.ToolStripButton()
         Me.B_colr = New System.Windows.Forms.ToolStripButton()
@@ -46,20 +46,20 @@ Partial Class Form_math
         '
         'Tool1
         '
-        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_paly1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator4, Me.ToolStripButton2})
+        Me.Tool1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_play1, Me.B_stop1, Me.CB_tts1, Me.ToolStripSeparator4, Me.ToolStripButton2})
         Me.Tool1.Location = New System.Drawing.Point(0, 25)
         Me.Tool1.Name = "Tool1"
         Me.Tool1.Size = New System.Drawing.Size(638, 25)
         Me.Tool1.TabIndex = 29
         Me.Tool1.Text = "ToolStrip1"
         '
-        'B_paly1
+        'B_play1
         '
-        Me.B_paly1.Image = CType(resources.GetObject("B_paly1.Image"), System.Drawing.Image)
-        Me.B_paly1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.B_paly1.Name = "B_paly1"
-        Me.B_paly1.Size = New System.Drawing.Size(56, 22)
-        Me.B_paly1.Text = "Leggi"
+        Me.B_play1.Image = CType(resources.GetObject("B_play1.Image"), System.Drawing.Image)
+        Me.B_play1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_play1.Name = "B_play1"
+        Me.B_play1.Size = New System.Drawing.Size(56, 22)
+        Me.B_play1.Text = "Leggi"
         '
         'B_stop1
         '
@@ -102,18 +102,18 @@ Partial Class Form_math
         '
         'ToolStrip
         '
-        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tb_silz, Me.B_ok, Me.B_A, Me.B_colr, Me.ToolStripSeparator1, Me.ts_zoom})
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tb_size, Me.B_ok, Me.B_A, Me.B_colr, Me.ToolStripSeparator1, Me.ts_zoom})
         Me.ToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip.Name = "ToolStrip"
         Me.ToolStrip.Size = New System.Drawing.Size(638, 25)
         Me.ToolStrip.TabIndex = 27
         Me.ToolStrip.Text = "ToolStrip1"
         '
-        'tb_silz
+        'tb_size
         '
-        Me.tb_silz.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.tb_silz.Name = "tb_silz"
-        Me.tb_silz.Size = New System.Drawing.Size(75, 25)
+        Me.tb_size.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.tb_size.Name = "tb_size"
+        Me.tb_size.Size = New System.Drawing.Size(75, 25)
         '
         'B_ok
         '
@@ -181,7 +181,7 @@ Partial Class Form_math
 
     End Sub
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents B_paly1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_play1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents B_stop1 As System.Windows.Forms.ToolStripButton
     Friend WithEvents CB_tts1 As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
@@ -193,6 +193,6 @@ Partial Class Form_math
     Friend WithEvents ts_zoom As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents TimerSelected As System.Windows.Forms.Timer
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents tb_silz As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents tb_size As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents B_colr As ToolStripButton
 End Class

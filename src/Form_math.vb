@@ -67,7 +67,7 @@ Public Class Form_math
     Private i As Int16
 
 
-    Private bmpFolgio As Bitmap
+    Private bmpFoglio As Bitmap
 
     Private Sub Form_math_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ControlPressed = e.Control
@@ -78,7 +78,7 @@ Public Class Form_math
 
         ' Backspace is handled here. KeyPress ignores character 8 so a deletion is not applied
         ' twice.
-        If e.KeyValue = 8 Then
+        If e.KeyValue = Keys.Back Then
             Rendering("", "Back")
         End If
 
@@ -91,41 +91,41 @@ Public Class Form_math
 
         If e.Alt = True Then
 
-            If e.KeyValue = 37 Then
+            If e.KeyValue = Keys.Left Then
                 Console.WriteLine("Left Alt")
-            ElseIf e.KeyValue = 39 Then
+            ElseIf e.KeyValue = Keys.Right Then
                 Console.WriteLine("Right Alt")
-            ElseIf e.KeyValue = 38 Then
+            ElseIf e.KeyValue = Keys.Up Then
                 Console.WriteLine("Up Alt")
-            ElseIf e.KeyValue = 40 Then
+            ElseIf e.KeyValue = Keys.Down Then
                 Console.WriteLine("Down Alt")
             End If
 
 
         ElseIf e.Control = True Then
 
-            If e.KeyValue = 37 Then
+            If e.KeyValue = Keys.Left Then
                 Console.WriteLine("Left Ctrl")
-            ElseIf e.KeyValue = 39 Then
+            ElseIf e.KeyValue = Keys.Right Then
                 Console.WriteLine("Right Ctrl")
-            ElseIf e.KeyValue = 38 Then
+            ElseIf e.KeyValue = Keys.Up Then
                 Console.WriteLine("Up Ctrl")
-            ElseIf e.KeyValue = 40 Then
+            ElseIf e.KeyValue = Keys.Down Then
                 Console.WriteLine("Down Ctrl")
             End If
 
 
             ' Ctrl+F adds a fraction, Ctrl+P a power, Ctrl+R a root and Ctrl+G a Greek letter.
             ' Ctrl+A acts like Esc. KeyCode is read, as Mono's KeyValue keeps the Ctrl bit.
-            If e.KeyCode = 70 Then
+            If e.KeyCode = Keys.F Then
                 Rendering("", "Frazione_r")
-            ElseIf e.KeyCode = 80 Then
+            ElseIf e.KeyCode = Keys.P Then
                 Rendering("", "Potenza_r")
-            ElseIf e.KeyCode = 82 Then
+            ElseIf e.KeyCode = Keys.R Then
                 Rendering("", "Radice_r")
-            ElseIf e.KeyCode = 65 Then
+            ElseIf e.KeyCode = Keys.A Then
                 Rendering("", "esc")
-            ElseIf e.KeyCode = 71 Then
+            ElseIf e.KeyCode = Keys.G Then
                 Dim grec As Form_AlfabetoGreco
                 grec = New Form_AlfabetoGreco
 
@@ -133,24 +133,24 @@ Public Class Form_math
                 Console.WriteLine("grco " & grec.char_tmp)
                 Rendering(grec.char_tmp, "gre")
 
-            ElseIf e.KeyValue = 66 Then
+            ElseIf e.KeyValue = Keys.B Then
             End If
 
         ElseIf e.Control = True And e.Alt = True Then
         Else
 
-            If e.KeyValue = 37 Then
+            If e.KeyValue = Keys.Left Then
                 Console.WriteLine("Left")
-            ElseIf e.KeyValue = 39 Then
+            ElseIf e.KeyValue = Keys.Right Then
                 Console.WriteLine("Right")
                 Rendering("", "Right")
-            ElseIf e.KeyValue = 38 Then
+            ElseIf e.KeyValue = Keys.Up Then
                 Console.WriteLine("Up")
                 Rendering("", "Up")
-            ElseIf e.KeyValue = 40 Then
+            ElseIf e.KeyValue = Keys.Down Then
                 Console.WriteLine("Down")
                 Rendering("", "Down")
-            ElseIf e.KeyValue = 27 Then
+            ElseIf e.KeyValue = Keys.Escape Then
                 Rendering("", "esc")
             End If
 
@@ -195,40 +195,39 @@ Public Class Form_math
         ' would write the default back to d_txt.s.
         Bool_Load = True
 
-        Dim tts As SintesiVocale = tts_local
-        tts.ComboBoxVoce(CB_tts1, conf.getConf("Voci_math"))
+        tts_local.ComboBoxVoce(CB_tts1, conf.getConf("Voci_math"))
 
         ComboBoxZoom(ts_zoom)
 
-        tb_silz.Items.Add(8)
-        tb_silz.Items.Add(9)
-        tb_silz.Items.Add(10)
-        tb_silz.Items.Add(12)
-        tb_silz.Items.Add(15)
-        tb_silz.Items.Add(18)
-        tb_silz.Items.Add(20)
-        tb_silz.Items.Add(22)
-        tb_silz.Items.Add(24)
+        tb_size.Items.Add(8)
+        tb_size.Items.Add(9)
+        tb_size.Items.Add(10)
+        tb_size.Items.Add(12)
+        tb_size.Items.Add(15)
+        tb_size.Items.Add(18)
+        tb_size.Items.Add(20)
+        tb_size.Items.Add(22)
+        tb_size.Items.Add(24)
 
         ' If d_txt.s is not one of these sizes, no item is selected.
         If d_txt.s = 8 Then
-            tb_silz.SelectedIndex = 0
+            tb_size.SelectedIndex = 0
         ElseIf d_txt.s = 9 Then
-            tb_silz.SelectedIndex = 1
+            tb_size.SelectedIndex = 1
         ElseIf d_txt.s = 10 Then
-            tb_silz.SelectedIndex = 2
+            tb_size.SelectedIndex = 2
         ElseIf d_txt.s = 12 Then
-            tb_silz.SelectedIndex = 3
+            tb_size.SelectedIndex = 3
         ElseIf d_txt.s = 15 Then
-            tb_silz.SelectedIndex = 4
+            tb_size.SelectedIndex = 4
         ElseIf d_txt.s = 18 Then
-            tb_silz.SelectedIndex = 5
+            tb_size.SelectedIndex = 5
         ElseIf d_txt.s = 20 Then
-            tb_silz.SelectedIndex = 6
+            tb_size.SelectedIndex = 6
         ElseIf d_txt.s = 22 Then
-            tb_silz.SelectedIndex = 7
+            tb_size.SelectedIndex = 7
         ElseIf d_txt.s = 24 Then
-            tb_silz.SelectedIndex = 8
+            tb_size.SelectedIndex = 8
         End If
 
         ArrMain = New System.Collections.ArrayList
@@ -290,7 +289,6 @@ Public Class Form_math
             If flag = "Right" Then
                 Dim x As Long = 0
                 Dim y = Nothing
-                Dim p = Nothing
 
                 tmp_obj.RightA(x, y)
 
@@ -347,25 +345,25 @@ Public Class Form_math
         ' A zero-sized picture box, such as in a minimized window, makes the Bitmap constructor
         ' throw, and the frame is skipped.
         Try
-            bmpFolgio = New Bitmap(tmp_x, tmp_y)
+            bmpFoglio = New Bitmap(tmp_x, tmp_y)
         Catch ex As Exception
             Exit Sub
         End Try
 
-        Using gr As Graphics = Graphics.FromImage(bmpFolgio)
+        Using gr As Graphics = Graphics.FromImage(bmpFoglio)
             gr.Clear(Color.White)
 
             ' Drawing starts 40 pixels from the left, on the line at hm. Every element gets the
-            ' same pa and tmps variables, in list order.
-            Dim pa As Long = 40
-            Dim tmps As Long = hm
+            ' same loc_x and loc_y variables, in list order.
+            Dim loc_x As Long = 40
+            Dim loc_y As Long = hm
             For i As Long = 0 To ArrMain.Count - 1
-                ArrMain(i).tts_wort(0, 0, 0, gr, pa, tmps, zoom, d_txt)
+                ArrMain(i).tts_wort(0, 0, 0, gr, loc_x, loc_y, zoom, d_txt)
             Next
 
         End Using
 
-        PictureBox.Image = bmpFolgio
+        PictureBox.Image = bmpFoglio
 
     End Sub
 
@@ -416,18 +414,18 @@ Public Class Form_math
         tmp_y = PictureBox.Height
 
         Try
-            bmpFolgio = New Bitmap(tmp_x, tmp_y)
+            bmpFoglio = New Bitmap(tmp_x, tmp_y)
         Catch ex As Exception
             Exit Sub
         End Try
 
-        Using gr As Graphics = Graphics.FromImage(bmpFolgio)
+        Using gr As Graphics = Graphics.FromImage(bmpFoglio)
             gr.Clear(Color.White)
 
-            Dim pa As Long = 40
-            Dim tmps As Long = hm
+            Dim loc_x As Long = 40
+            Dim loc_y As Long = hm
             For i As Long = 0 To ArrMain.Count - 1
-                ArrMain(i).tts_wort(0, 0, 0, gr, pa, tmps, zoom, d_txt)
+                ArrMain(i).tts_wort(0, 0, 0, gr, loc_x, loc_y, zoom, d_txt)
             Next
 
             ' Only the last element is marked, whatever tmp_obj is.
@@ -436,14 +434,14 @@ Public Class Form_math
             End If
         End Using
 
-        PictureBox.Image = bmpFolgio
+        PictureBox.Image = bmpFoglio
     End Sub
 
     Private Sub B_stop1_Click(sender As System.Object, e As System.EventArgs) Handles B_stop1.Click
         tts_local.Stop_tts()
     End Sub
 
-    Private Sub B_paly1_Click(sender As System.Object, e As System.EventArgs) Handles B_paly1.Click
+    Private Sub B_play1_Click(sender As System.Object, e As System.EventArgs) Handles B_play1.Click
         tts_local.setVoce(CB_tts1.Text)
         Logger.Log("tts lang ", tts_local.getLang(), 200)
 
@@ -496,11 +494,11 @@ Public Class Form_math
         End If
     End Sub
 
-    Private Sub tb_silz_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles tb_silz.SelectedIndexChanged
+    Private Sub tb_silz_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles tb_size.SelectedIndexChanged
         If Bool_Load Then
             Exit Sub
         End If
-        d_txt.s = tb_silz.Text
+        d_txt.s = tb_size.Text
     End Sub
 
     Private Sub CB_tts1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles CB_tts1.SelectedIndexChanged
