@@ -112,7 +112,7 @@ Public Class Form_Link
         TextBox.Font = big_font
     End Sub
 
-    Private Sub B_paly1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play1.Click
+    Private Sub B_play1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play1.Click
         tts.setVoce(CB_tts1.Text)
         tts.Leggi_tts(TextBox.Text)
     End Sub

@@ -417,7 +417,7 @@ Public Class Form_Nodo
         conf.setConf("VociBoxNodo", CB_tts1.Text)
     End Sub
 
-    Private Sub B_paly1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play1.Click
+    Private Sub B_play1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_play1.Click
         tts.setVoce(CB_tts1.Text)
         If tmp_Font_str = "tit" Then
             tts.Leggi_tts(TextBox_Tio.Text)

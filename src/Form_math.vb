@@ -494,7 +494,7 @@ Public Class Form_math
         End If
     End Sub
 
-    Private Sub tb_silz_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles tb_size.SelectedIndexChanged
+    Private Sub tb_size_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles tb_size.SelectedIndexChanged
         If Bool_Load Then
             Exit Sub
         End If
