@@ -25,6 +25,9 @@ Public Class SpeechTests
 
     <Fact>
     Public Sub ReadingATextBoxHighlightsEachWordInOrderThenEnds()
+        ' The paste lands at the running paste position, which earlier tests move down the page;
+        ' it starts again at the top so the box is inside the drawn picture.
+        pp_x = 0 : pp_y = 0 : pp_y_off = 0
         Dim f As New main
         f.Show()
         Application.DoEvents()
